@@ -1,0 +1,230 @@
+#Region " Imports "
+
+Imports System.IO
+Imports System.Xml
+Imports System.text
+
+#End Region
+
+Public Class Utility
+
+    ''' <summary>
+    ''' Phase code passed as the second argument of Log.Display when the file summary is shown.
+    ''' </summary>
+    Private Const cstFaseDistinta As Integer = 2
+
+    ''' <summary>
+    ''' Re-centres the logo and the three buttons on every resize and stacks Distinta and Ritorno
+    ''' under btnConn with a 10-pixel gap, so only btnConn.Top and the control sizes from the
+    ''' designer decide the vertical layout. With a width of 778 and a button width of 163, (778 -
+    ''' 163) / 2 = 307.5, which becomes 308 on Integer assignment because VB uses banker's rounding.
+    ''' </summary>
+    Private Sub Form1_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+        PicEmens.Left = (Me.Width - PicEmens.Width) / 2
+        btnConn.Left = (Me.Width - btnConn.Width) / 2
+        btnDistinta.Left = btnConn.Left
+        btnEsci.Left = btnConn.Left
+        btnDistinta.Top = btnConn.Top + btnConn.Height + 10
+        btnEsci.Top = btnDistinta.Top + btnDistinta.Height + 10
+        lblVers.Left = Me.Width - lblVers.Width - 20
+        lblCaricamento.Left = (Me.Width - lblCaricamento.Width) / 2
+        ' The loading label is centred on the summary button's row. At 312 by 48 it covers that
+        ' button while a file is processed.
+        lblCaricamento.Top = btnDistinta.Top
+    End Sub
+
+
+    ''' <summary>
+    ''' The summary button stays disabled unless the LogDistinta.xslt stylesheet exists under the
+    ''' application folder. The version label is then rewritten with the same text the designer
+    ''' sets.
+    ''' </summary>
+    Private Sub Utility_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim dirCorrente As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim m_nomefile As String = ""
+        m_nomefile = System.IO.Path.Combine(dirCorrente, "Controlli\XSLT\LogDistinta.xslt")
+        Me.btnDistinta.Enabled = File.Exists(m_nomefile)
+        Me.lblVers.Text = "versione: 3.2"
+    End Sub
+
+    Private Sub btnDistinta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDistinta.Click
+        Dim myFileSelezionato As SceltaFile
+        myFileSelezionato = New SceltaFile
+        myFileSelezionato.ShowDialog()
+        ' Nothing means no file was chosen, so the controls are left untouched. A blank name skips
+        ' processing but still falls through to the reset below.
+        If Not myFileSelezionato.FileScelto Is Nothing Then
+            If Not myFileSelezionato.FileScelto.Trim() = "" Then
+                Me.Cursor = Cursors.WaitCursor
+                lblCaricamento.Visible = True
+                btnConn.Enabled = False
+                btnDistinta.Enabled = False
+                btnEsci.Enabled = False
+                ' Forces the label and the disabled buttons to paint before the synchronous
+                ' MostraDistinta call blocks the UI thread.
+                Me.Refresh()
+                MostraDistinta(myFileSelezionato.FileScelto)
+            End If
+            ' The controls are restored whether or not processing succeeded. The caller ignores
+            ' MostraDistinta's result.
+            lblCaricamento.Visible = False
+            btnConn.Enabled = True
+            btnDistinta.Enabled = True
+            btnEsci.Enabled = True
+            Me.Cursor = Cursors.Default
+            Me.Refresh()
+        End If
+        If Not (myFileSelezionato Is Nothing) Then
+            myFileSelezionato.Dispose()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Returns True only when the file exists, EMensCertificato accepts it and EMensXMLData
+    ''' succeeds. Every failure shows a message box and returns False.
+    ''' </summary>
+    Private Function MostraDistinta(ByVal m_nomefile As String) As Boolean
+        Dim sec As Security
+        Dim DirName As String = ""
+        Dim dirCorrente As String
+        Dim exist As Boolean = False
+        Dim tmp1 As String
+
+        sec = New Security
+
+        DirName = IO.Path.GetDirectoryName(m_nomefile)
+        dirCorrente = AppDomain.CurrentDomain.BaseDirectory
+        Dim tmpFolder As String = IO.Path.Combine(dirCorrente, "Temp")
+
+        MostraDistinta = False
+        exist = File.Exists(m_nomefile)
+        If exist = True Then
+            ' The expected extraction output is Temp\<name without extension>.xml under the
+            ' application folder. For example, D:\dati\feb.emens maps to <app>\Temp\feb.xml.
+            ' Deleting it first keeps a file left over from an earlier run from being displayed.
+            tmp1 = IO.Path.Combine(tmpFolder, IO.Path.GetFileNameWithoutExtension(m_nomefile) & ".xml")
+            If File.Exists(tmp1) Then
+                File.Delete(tmp1)
+            End If
+            Try
+                ' Extraction into tmpFolder runs only after the certification check passes. Both
+                ' failures produce the same "not produced by LANDERIO software" message.
+                MostraDistinta = sec.EMensCertificato(m_nomefile)
+                If MostraDistinta = True Then
+                    MostraDistinta = sec.EMensXMLData(m_nomefile, tmpFolder)
+                End If
+                If MostraDistinta = True Then
+                    Dim distinta As Log
+
+                    distinta = New Log
+                    Me.Cursor = Cursors.WaitCursor
+                    distinta.Text = "LANDERIO - EMENS        Distinta del contenuto del file " & m_nomefile
+                    ' The Log form gets the extracted XML, the phase code and the original path.
+                    ' It is disposed as soon as Display returns.
+                    distinta.Display(tmp1, cstFaseDistinta, m_nomefile)
+                    If Not distinta Is Nothing Then
+                        distinta.Dispose()
+                    End If
+                    Me.Cursor = Cursors.Default
+                Else
+                    MsgBox("File non prodotto con il software di controllo dell'LANDERIO ", MsgBoxStyle.Critical)
+                End If
+            Catch ex As Exception
+                ' Exceptions from Security or Log end up here. The message is built from the Err
+                ' object, which reflects the caught exception.
+                MostraDistinta = False
+                MsgBox("SecurityOK: Err.Number: " & Err.Number & " Err.Description: " & Err.Description & " Err.Source : " & Err.Source & " Err.HelpFile : " & Err.HelpFile, MsgBoxStyle.Critical)
+            Finally
+
+            End Try
+
+        Else
+            MsgBox("File non trovato", MsgBoxStyle.Critical)
+        End If
+    End Function
+
+    Private Sub btnConn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConn.Click
+        ' Only Ritorno is locked while the connection dialog runs. The Boolean result of
+        ' ImpostaParametriConnessione is discarded.
+        Me.btnEsci.Enabled = False
+        ImpostaParametriConnessione()
+        Me.btnEsci.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Shows GestConn on Conn.xml. If the user confirmed (Continua) and the file exists, it reads
+    ''' the children of the root Connessione element. Password comes from the dialog, not the XML.
+    ''' Returns False only when all five values are empty.
+    ''' </summary>
+    Private Function ImpostaParametriConnessione() As Boolean
+        Dim GC As GestConn
+        Dim Utente As String
+        Dim Dominio As String
+        Dim NomeServer As String
+        Dim Porta As String
+        Dim Password As String
+        Dim dirCorrente As String
+
+        dirCorrente = AppDomain.CurrentDomain.BaseDirectory
+        Me.Cursor = Cursors.Default
+        Utente = ""
+        Dominio = ""
+        NomeServer = ""
+        Porta = ""
+        Password = ""
+        Dim parConnexioneFILE As String = IO.Path.Combine(dirCorrente, "Conn.xml")
+        GC = New GestConn
+        GC.Display(parConnexioneFILE, True)
+        If Not GC Is Nothing AndAlso GC.Continua Then
+            If File.Exists(parConnexioneFILE) Then
+                Password = GC.Password
+                Dim m_xmlDocumentParConn As New System.Xml.XPath.XPathDocument(parConnexioneFILE)
+                Dim m_XPathNavigater As System.Xml.XPath.XPathNavigator
+                m_XPathNavigater = m_xmlDocumentParConn.CreateNavigator()
+                Dim m_XPathExpression_PAR As System.Xml.XPath.XPathExpression
+                m_XPathExpression_PAR = m_XPathNavigater.Compile("/Connessione")
+                ' esegue la query
+                Dim m_XPathNodeIterator_PAR As System.Xml.XPath.XPathNodeIterator
+                m_XPathNodeIterator_PAR = m_XPathNavigater.Select(m_XPathExpression_PAR)
+                If m_XPathNodeIterator_PAR.Count > 0 Then
+                    Dim strEl As String
+                    With m_XPathNodeIterator_PAR
+                        .MoveNext()
+                        ' The first child's value is stored as Utente whatever its name. The loop
+                        ' then checks the following siblings by name, so a later Utente element
+                        ' overrides it, and unknown names are ignored.
+                        .Current.MoveToFirstChild()
+                        Utente = .Current.Value
+                        While .Current.MoveToNext()
+                            strEl = .Current.Name
+                            If strEl = "Utente" Then
+                                Utente = .Current.Value
+                            ElseIf strEl = "Dominio" Then
+                                Dominio = .Current.Value
+                            ElseIf strEl = "NomeServer" Then
+                                NomeServer = .Current.Value
+                            ElseIf strEl = "NumeroPorta" Then
+                                Porta = .Current.Value
+                            End If
+                        End While
+                    End With
+                End If
+            End If
+        End If
+        If Not GC Is Nothing Then
+            GC.Dispose()
+        End If
+        If Utente = "" And Password = "" And Dominio = "" And NomeServer = "" And Porta = "" Then
+            Return False
+        Else
+            Return True
+        End If
+    End Function
+
+    Private Sub btnEsci_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEsci.Click
+        ' Disposing the form closes the window.
+        Me.Dispose()
+    End Sub
+
+
+End Class
