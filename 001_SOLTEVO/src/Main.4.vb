@@ -274,6 +274,17 @@ Partial Public Class Main
     End Function
 
     ''' <summary>
+    ''' Stato di una fase di elaborazione, come lo mostra DisplayFase
+    ''' </summary>
+    Private Enum StatoFase As Short
+        STARTING = 0
+        OK = 1
+        KO = 2
+        WARNING = 3
+        OK_WARNING = 4
+    End Enum
+
+    ''' <summary>
     ''' Aggiorna la visualizzazione dello stato delle fasi di elaborazione
     ''' </summary>
     Private Function DisplayFase(ByVal IdFase As Integer, ByVal Stato As Short) As Boolean

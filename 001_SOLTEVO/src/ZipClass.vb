@@ -1,6 +1,6 @@
 Imports System.IO
 Imports ICSharpCode.SharpZipLib.Zip
-Imports ICSharpCode.SharpZipLib.Checksums
+Imports ICSharpCode.SharpZipLib.Checksum
 
 ''' <summary>
 ''' Packs files into a ZIP archive and extracts one chosen entry from an archive. The file-name

@@ -35,7 +35,7 @@ Public Class FENVIRIO
 		End If
 
 		Dim objCF As INPSTOOLS.CodiceFiscale = New INPSTOOLS.CodiceFiscale()
-		objCF.CodiceFiscale = scodFisc
+		objCF.Codice_Fiscale = scodFisc
 
 		' The validated code is returned only when Esatto() is True. Otherwise the result is
 		' an empty string, as in MatricolaEsatta.

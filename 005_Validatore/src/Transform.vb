@@ -43,11 +43,11 @@ Public Class Transform
         Dim xmlDoc As Xml.XPath.XPathDocument
         'Create an instance of an extension object
         Dim ext As FENVIRIO.FENVIRIO
-        Dim exterr As FenviRioErr
+        Dim exterr As FENVIRIOERR.FenviRioErr
         Dim datainizio As Date
 
         ext = New FENVIRIO.FENVIRIO
-        exterr = New FenviRioErr
+        exterr = New FENVIRIOERR.FenviRioErr
         'Add the extension object
         xslargument.AddExtensionObject("urn:LANDERIOExtObjects", ext)
         xslargument.AddExtensionObject("urn:LANDERIOExtERRObjects", exterr)
@@ -131,11 +131,11 @@ Public Class Transform
         Dim xmlDoc As Xml.XPath.XPathDocument
         'Create an instance of an extension object
         Dim ext As FENVIRIO.FENVIRIO
-        Dim exterr As FenviRioErr
+        Dim exterr As FENVIRIOERR.FenviRioErr
         Dim datainizio As Date
 
         ext = New FENVIRIO.FENVIRIO
-        exterr = New FenviRioErr
+        exterr = New FENVIRIOERR.FenviRioErr
         'Add the extension object
         xslargument.AddExtensionObject("urn:LANDERIOExtObjects", ext)
         xslargument.AddExtensionObject("urn:LANDERIOExtERRObjects", exterr)
@@ -197,11 +197,11 @@ Public Class Transform
         Dim xmlDoc As Xml.XPath.XPathDocument
         'Create an instance of an extension object
         Dim ext As FENVIRIO.FENVIRIO
-        Dim exterr As FenviRioErr
+        Dim exterr As FENVIRIOERR.FenviRioErr
         Dim datainizio As Date
 
         ext = New FENVIRIO.FENVIRIO
-        exterr = New FenviRioErr
+        exterr = New FENVIRIOERR.FenviRioErr
         'Add the extension object
         xslargument.AddExtensionObject("urn:LANDERIOExtObjects", ext)
         xslargument.AddExtensionObject("urn:LANDERIOExtERRObjects", exterr)
@@ -268,11 +268,11 @@ Public Class Transform
         Dim xmlDoc As Xml.XPath.XPathDocument
         'Create an instance of an extension object
         Dim ext As FENVIRIO.FENVIRIO
-        Dim exterr As FenviRioErr
+        Dim exterr As FENVIRIOERR.FenviRioErr
         Dim datainizio As Date
 
         ext = New FENVIRIO.FENVIRIO
-        exterr = New FenviRioErr
+        exterr = New FENVIRIOERR.FenviRioErr
         'Add the extension object
         xslargument.AddExtensionObject("urn:LANDERIOExtObjects", ext)
         xslargument.AddExtensionObject("urn:LANDERIOExtERRObjects", exterr)
