@@ -56,11 +56,11 @@ Public Class EliminaAz
             lblCaricamento.Visible = False
             Me.Hide()
             Me.Cursor = Cursors.Default
-            ' Blocks until one of the buttons disposes the form.
+            ' Blocks until one of the buttons closes the form.
             Me.ShowDialog()
         Else
             MsgBox("Impossibile proseguire con l'eleborazione")
-            Me.Dispose()
+            Me.Close()
         End If
     End Sub
     ReadOnly Property Continua() As Boolean
@@ -71,7 +71,7 @@ Public Class EliminaAz
 
     Private Sub btnEsc1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEsc1.Click
         bContinua = False
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub Utente_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -148,7 +148,7 @@ Public Class EliminaAz
         End If
         ' The dialog closes both on success and on failure; the caller learns which one happened
         ' through Continua.
-        Me.Dispose()
+        Me.Close()
     End Sub
     ''' <summary>
     ''' Dry run of btOK_Click's removal steps on a separate LocalEMENS loaded from the same file, so

@@ -288,17 +288,17 @@ Public Class Gest
     End Property
 
     ''' <summary>
-    ''' The choice is recorded before Dispose because the caller reads Continua only after
-    ''' ShowDialog returns. Disposing also releases both data sets through Gest_Disposed.
+    ''' The choice is recorded before Close because the caller reads Continua only after
+    ''' ShowDialog returns. Closing also releases both data sets through Gest_Closed.
     ''' </summary>
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         m_bContinua = True
-        Dispose()
+        Close()
     End Sub
 
     Private Sub btnEsc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEsc.Click
         m_bContinua = False
-        Dispose()
+        Close()
     End Sub
 
     ''' <summary>

@@ -602,11 +602,11 @@ Public Class GestCC
         End Get
     End Property
     ''' <summary>
-    ''' Disposing ends the modal dialog, and the Disposed handler releases m_Dati.
+    ''' Closing ends the modal dialog, and the Closed handler releases m_Dati.
     ''' </summary>
     Private Sub btnAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnnulla.Click
         m_bContinua = False
-        Me.Dispose()
+        Me.Close()
     End Sub
     ''' <summary>
     ''' Saves only when changes are pending. A failed UpdateCC makes Continua False, but the form
@@ -625,7 +625,7 @@ Public Class GestCC
             m_bContinua = True
         End If
 
-        Me.Dispose()
+        Me.Close()
 
     End Sub
  

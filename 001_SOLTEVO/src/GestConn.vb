@@ -247,7 +247,7 @@ Public Class GestConn
     ''' </summary>
     Private Sub btnEsci_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEsci.Click
         m_bContinua = False
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -277,7 +277,7 @@ Public Class GestConn
             ' The five fields are copied before the save because SalvaFile writes from them, not
             ' from the text boxes.
             m_bContinua = SalvaFile()
-            Me.Dispose()
+            Me.Close()
         End If
     End Sub
 
@@ -290,7 +290,7 @@ Public Class GestConn
             System.IO.File.Delete(m_nomeFileConn)
         End If
         m_bContinua = False
-        Me.Dispose()
+        Me.Close()
     End Sub
 
 End Class

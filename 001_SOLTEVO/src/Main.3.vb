@@ -25,9 +25,6 @@ Partial Public Class Main
         ' disk; every later step is gated on it.
         Dim bRes As Boolean = False
 
-        ' Exit stays disabled for the whole run and is re-enabled at the end of this handler,
-        ' whichever branch was taken.
-        btnEsci.Enabled = False
         ' m_Gravita is cleared on every click because phase 3 of Elaborazione stores the
         ' ControlliOK result in it, and a value left from an earlier file must not carry over.
         m_Gravita = 0
@@ -48,6 +45,9 @@ Partial Public Class Main
             Exit Sub
         End If
 
+        ' Exit stays disabled for the whole run and is re-enabled at the end of this handler,
+        ' whichever branch was taken.
+        btnEsci.Enabled = False
         ' vengono impostati i percorsi delle variaboli con i nomi dei file 
         If bRes = True Then
             ' The first successful click runs the full setup: folders, downloads and file names.
