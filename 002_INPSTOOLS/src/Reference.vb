@@ -25,7 +25,7 @@ Public Class CEMENonsline_Int
         MyBase.New
         ' This is the default endpoint. Url can be reassigned after construction, and every
         ' later call on this instance goes to the new address.
-        Me.Url = "http://www.landerio.it/ws/ws_emenscc/ccemensonline.asmx"
+        Me.Url = If(System.Configuration.ConfigurationSettings.AppSettings("INPSTOOLS.CEMENonsline_Int"), "http://www.landerio.it/ws/ws_emenscc/ccemensonline.asmx")
     End Sub
     
     ''' <summary>
@@ -92,7 +92,7 @@ Public Class CCEMENSonline
     
     Public Sub New()
         MyBase.New
-        Me.Url = "http://www.landerio.it/ws/ws_emenscc/ccemensonline.asmx"
+        Me.Url = If(System.Configuration.ConfigurationSettings.AppSettings("INPSTOOLS.CCEMENSonline"), "http://www.landerio.it/ws/ws_emenscc/ccemensonline.asmx")
     End Sub
     
     <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://www.landerio.it/WS_EMENSCC/CCEMENSonline/CCEmens", RequestNamespace:="http://www.landerio.it/WS_EMENSCC/CCEMENSonline", ResponseNamespace:="http://www.landerio.it/WS_EMENSCC/CCEMENSonline", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
