@@ -264,6 +264,9 @@ Public Class Gest
         ' ShowDialog cannot be called on a form that is already visible, so the modeless window
         ' shown at the start is hidden before the modal one opens.
         Hide()
+        ' Under Mono a form whose window was already shown gets no input as a modal dialog, so
+        ' its window is made anew.
+        RecreateHandle()
 
         gbOK.Visible = True
         gbKO.Visible = True
@@ -271,7 +274,7 @@ Public Class Gest
         btnEsc.Visible = True
         lblCaricamento.Visible = False
         Me.Cursor = Cursors.Default
-        ' Blocks until a button disposes the form or the user closes the window.
+        ' Blocks until a button closes the form or the user closes the window.
         ShowDialog()
     End Sub
 
@@ -288,17 +291,17 @@ Public Class Gest
     End Property
 
     ''' <summary>
-    ''' The choice is recorded before Dispose because the caller reads Continua only after
-    ''' ShowDialog returns. Disposing also releases both data sets through Gest_Disposed.
+    ''' The choice is recorded before Close because the caller reads Continua only after
+    ''' ShowDialog returns. Closing also releases both data sets through Gest_Closed.
     ''' </summary>
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         m_bContinua = True
-        Dispose()
+        Close()
     End Sub
 
     Private Sub btnEsc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEsc.Click
         m_bContinua = False
-        Dispose()
+        Close()
     End Sub
 
     ''' <summary>

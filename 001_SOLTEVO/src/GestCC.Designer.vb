@@ -519,7 +519,7 @@ Partial Class GestCC
         Me.txtCSC.Location = New System.Drawing.Point(96, 48)
         Me.txtCSC.MaxLength = 5
         Me.txtCSC.Name = "txtCSC"
-        Me.txtCSC.ReadOnly = True
+        Me.txtCSC.ReadOnly = False
         Me.txtCSC.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.txtCSC.Size = New System.Drawing.Size(56, 22)
         Me.txtCSC.TabIndex = 2

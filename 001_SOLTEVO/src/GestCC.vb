@@ -141,6 +141,9 @@ Public Class GestCC
                 btnContinua.Visible = True
             End If
             Me.Hide()
+            ' Under Mono a form whose window was already shown gets no input as a modal dialog,
+            ' so its window is made anew.
+            Me.RecreateHandle()
             Me.ShowDialog()
         Else
             ' TRATTAMENTO ERRORE
@@ -602,11 +605,11 @@ Public Class GestCC
         End Get
     End Property
     ''' <summary>
-    ''' Disposing ends the modal dialog, and the Disposed handler releases m_Dati.
+    ''' Closing ends the modal dialog, and the Closed handler releases m_Dati.
     ''' </summary>
     Private Sub btnAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnnulla.Click
         m_bContinua = False
-        Me.Dispose()
+        Me.Close()
     End Sub
     ''' <summary>
     ''' Saves only when changes are pending. A failed UpdateCC makes Continua False, but the form
@@ -625,7 +628,7 @@ Public Class GestCC
             m_bContinua = True
         End If
 
-        Me.Dispose()
+        Me.Close()
 
     End Sub
  

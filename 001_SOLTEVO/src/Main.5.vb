@@ -380,8 +380,8 @@ Partial Public Class Main
         Dim nSW As System.IO.StreamWriter
         Dim strNomefile, ext As String
         nomedir = System.AppDomain.CurrentDomain.BaseDirectory()
-        nomeXSLtmp = System.IO.Path.Combine(nomedir, "controlli\xslt\EMens_NoERR.xslt")
-        NomeXSL = System.IO.Path.Combine(nomedir, "controlli\xslt\EMens_SiERR.xslt")
+        nomeXSLtmp = System.IO.Path.Combine(nomedir, "Controlli\XSLT\EMens_NoERR.xslt")
+        NomeXSL = System.IO.Path.Combine(nomedir, "Controlli\XSLT\EMens_SiERR.xslt")
         ' BaseDirectory normally ends with a separator, so this gives <application
         ' folder>\GestErr.
         NomeDirErr = nomedir & "GestErr"
