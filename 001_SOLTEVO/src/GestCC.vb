@@ -141,6 +141,9 @@ Public Class GestCC
                 btnContinua.Visible = True
             End If
             Me.Hide()
+            ' Under Mono a form whose window was already shown gets no input as a modal dialog,
+            ' so its window is made anew.
+            Me.RecreateHandle()
             Me.ShowDialog()
         Else
             ' TRATTAMENTO ERRORE
