@@ -76,11 +76,14 @@ Public Class Phase4Tests
         Assert.Matches("<td>09876543210</td>\s*<td>Alfa srl</td>\s*<td>2024-02</td>\s*<td>2</td>\s*<td>1</td>", html)
     End Sub
 
-    ''' <summary>J2: GestConn in utility mode saves Conn.xml, shows it again, and Connessione diretta deletes it.</summary>
+    ''' <summary>J2: GestConn in utility mode saves Conn.xml, shows it again, and Connessione diretta deletes it;
+    ''' the window below it is usable again afterwards.</summary>
     <Fact>
     Public Sub GestConn_SavesShowsAndDeletesConnXml()
         Dim conn As String = Path.Combine(Cartella(), "Conn.xml")
         Dim okVuoto As Boolean = True, testi As String = ""
+        Dim home As New SOLTEVO.Home
+        home.Show()
         Dim gc As New SOLTEVO.GestConn
         AddHandler gc.Shown, Sub() gc.BeginInvoke(Sub()
                                                       Dim ok As Button = gc.Controls.Find("btnOK", True)(0)
@@ -91,7 +94,7 @@ Public Class Phase4Tests
                                                       gc.Controls.Find("txtPorta", True)(0).Text = "3128"
                                                       gc.ValidateChildren()
                                                       ok.PerformClick()
-                                                      If Not gc.IsDisposed Then gc.Dispose()
+                                                      If gc.Visible Then gc.Close()
                                                   End Sub)
         gc.Display(conn, True)
         Assert.False(okVuoto)
@@ -102,11 +105,13 @@ Public Class Phase4Tests
                                                           testi &= gc.Controls.Find(nome, True)(0).Text & ";"
                                                       Next
                                                       CType(gc.Controls.Find("btnRipristina", True)(0), Button).PerformClick()
-                                                      If Not gc.IsDisposed Then gc.Dispose()
+                                                      If gc.Visible Then gc.Close()
                                                   End Sub)
         gc.Display(conn, True)
         Assert.Equal("mario;ufficio;127.0.0.1;3128;", testi)
         Assert.False(File.Exists(conn))
+        Assert.True(home.Enabled)
+        home.Dispose()
     End Sub
 
 End Class

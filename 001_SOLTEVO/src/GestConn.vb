@@ -43,7 +43,7 @@ Public Class GestConn
 
     ''' <summary>
     ''' Fills the form from NomeFile if it exists, sets the mode, then blocks in ShowDialog until a
-    ''' button handler disposes the form.
+    ''' button handler closes the form.
     ''' </summary>
     Public Function Display(ByVal NomeFile As String, Optional ByVal DaUtility As Boolean = False) As Boolean
 
@@ -138,7 +138,7 @@ Public Class GestConn
                 Next 'i
             End If
         End If
-        ' Returns only after btnEsci, btnOK or btnRipristina calls Dispose, or the window is
+        ' Returns only after btnEsci, btnOK or btnRipristina calls Close, or the window is
         ' closed.
         Me.ShowDialog()
     End Function
@@ -247,7 +247,7 @@ Public Class GestConn
     ''' </summary>
     Private Sub btnEsci_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEsci.Click
         m_bContinua = False
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -277,7 +277,7 @@ Public Class GestConn
             ' The five fields are copied before the save because SalvaFile writes from them, not
             ' from the text boxes.
             m_bContinua = SalvaFile()
-            Me.Dispose()
+            Me.Close()
         End If
     End Sub
 
@@ -290,7 +290,7 @@ Public Class GestConn
             System.IO.File.Delete(m_nomeFileConn)
         End If
         m_bContinua = False
-        Me.Dispose()
+        Me.Close()
     End Sub
 
 End Class

@@ -152,7 +152,7 @@ Public Class Log
     End Sub
 
     Private Sub btnEsc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEsc.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub Log_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -350,10 +350,10 @@ Partial Public Class Main
     End Sub
 
     ''' <summary>
-    ''' Disposing the main form closes the window.
+    ''' Closes the window; Dispose would leave Home disabled under Mono.
     ''' </summary>
     Private Sub btnEsci_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEsci.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub btnContinua_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnContinua.Click

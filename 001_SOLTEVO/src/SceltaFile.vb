@@ -21,7 +21,7 @@ Public Class SceltaFile
     End Sub
 
     Private Sub btnEsci_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEsci.Click
-        Me.Dispose()
+        Me.Close()
 	End Sub
 
 	Public ReadOnly Property FileScelto() As String
@@ -74,7 +74,7 @@ Public Class SceltaFile
 		End If
 
 		If bOk Then
-			Me.Dispose()
+			Me.Close()
 		Else
 			Me.btnEsci.Enabled = True
 		End If

@@ -222,8 +222,8 @@ Public Class Utility
     End Function
 
     Private Sub btnEsci_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEsci.Click
-        ' Disposing the form closes the window.
-        Me.Dispose()
+        ' Close, not Dispose: under Mono a modal form disposing itself leaves its owner disabled.
+        Me.Close()
     End Sub
 
 
