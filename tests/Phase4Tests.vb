@@ -7,7 +7,7 @@ Public Class Phase4Tests
     Private Shared ReadOnly Distinta As String = Path.Combine(Radice, "tests", "data", "Distinta.xml")
 
     Private Shared Function Cartella() As String
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "Phase4Tests_" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Phase4", Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
         Return dir
     End Function

@@ -38,7 +38,7 @@ Public Class SceltaFile
 			.ValidateNames = True
 			.Title = "Apertura file EMens da elaborare "
 			.InitialDirectory = Application.StartupPath
-			.Filter = "Tutti i files (*.LANDERIO)|*.LANDERIO"
+			.Filter = "Tutti i files (*.LANDERIO)|*.LANDERIO;*.Landerio"
 
             Try
 				.ShowDialog()
