@@ -87,8 +87,8 @@ Partial Public Class Main
             Dim sAppPath As String
             sAppPath = System.AppDomain.CurrentDomain.BaseDirectory
             'definisce le sottodirectory
-            sOutPutpath = Path.Combine(sAppPath, "output")
-            sBackupPath = Path.Combine(sAppPath, "backup")
+            sOutPutpath = Path.Combine(sAppPath, "Output")
+            sBackupPath = Path.Combine(sAppPath, "Backup")
 
             'definizione dei file locali
             sInputFileName = ImpostaNomeFile(System.IO.Path.GetFileNameWithoutExtension(m_NomeFile))
