@@ -43,7 +43,7 @@ Public Class GestConn
 
     ''' <summary>
     ''' Fills the form from NomeFile if it exists, sets the mode, then blocks in ShowDialog until a
-    ''' button handler disposes the form.
+    ''' button handler closes the form.
     ''' </summary>
     Public Function Display(ByVal NomeFile As String, Optional ByVal DaUtility As Boolean = False) As Boolean
 
@@ -138,7 +138,7 @@ Public Class GestConn
                 Next 'i
             End If
         End If
-        ' Returns only after btnEsci, btnOK or btnRipristina calls Dispose, or the window is
+        ' Returns only after btnEsci, btnOK or btnRipristina calls Close, or the window is
         ' closed.
         Me.ShowDialog()
     End Function
