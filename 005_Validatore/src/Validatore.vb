@@ -135,6 +135,8 @@ Public Class Validatore
     Public Sub ValidationCallBack(ByVal sender As Object, ByVal args As Xml.Schema.ValidationEventArgs)
         Dim pos As Integer, laststringpos As Integer, posSlash As Integer
         Dim riga As Integer, colonna As Integer, pospunto As Integer
+        ' Warnings, such as an element the schema leaves free, are not faults.
+        If args.Severity = Xml.Schema.XmlSeverityType.Warning Then Exit Sub
         ''se ancora nessun errore scrive la lime '<Errori>'
         If (m_success = True) Then
             If (Not IsNothing(txtwriter)) Then
@@ -145,23 +147,11 @@ Public Class Validatore
         End If
         m_success = False 'è presente errore grave
         Dim msgerr As String = args.Message
-        ' The position comes from the last parenthesised pair in the message, read as "line,
-        ' column". A message ending "(12, 34)." splits into "12" and " 34", giving riga 12 and
-        ' colonna 34. A part that CInt cannot convert becomes 0.
-        laststringpos = msgerr.LastIndexOf("(")
-        pos = msgerr.LastIndexOf(")")
-
-        Dim mypos() As String = msgerr.Substring(laststringpos + 1, pos - laststringpos - 1).Split(",")
-        Try
-            riga = CInt(mypos(0))
-        Catch
-            riga = 0
-        End Try
-        Try
-            colonna = CInt(mypos(1))
-        Catch
-            colonna = 0
-        End Try
+        ' The position is the line and column the exception carries; they stay 0 without one.
+        If Not args.Exception Is Nothing Then
+            riga = args.Exception.LineNumber
+            colonna = args.Exception.LinePosition
+        End If
 
         ' The message is cut just after the period before ". Error" (or ".  Error"), which drops
         ' the location text: "Invalid value. Error at ..." becomes "Invalid value.". With neither
@@ -210,8 +200,6 @@ Public Class Validatore
 
         Try
             vr = New Xml.XmlValidatingReader(txtreader)
-            'non risolve entità e riferimenti esterni
-            vr.XmlResolver = Nothing
             ' Attaches the schemas built in the constructor; ValidationType Schema selects XSD
             ' validation.
             vr.Schemas.Add(xsc)

@@ -1,0 +1,69 @@
+Imports System.IO
+
+''' <summary>J6: phase 1, EMens_TCTL.xslt and then the check with EMens.xsd through Validatore.</summary>
+Public Class Phase1Tests
+
+    Private Shared ReadOnly Radice As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
+
+    ''' <summary>Runs a declaration through phase 1 as SchemaOK does and returns the report.</summary>
+    Private Shared Function Valida(ByVal dichiarazione As String, ByRef esito As Boolean) As Xml.XmlDocument
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "Phase1Tests_" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Dim sorgente As String = Path.Combine(dir, "den.xml")
+        File.WriteAllText(sorgente, dichiarazione, Text.Encoding.GetEncoding("ISO-8859-1"))
+        Dim tctl As String = Path.Combine(dir, "den_TCTL.xml")
+        Dim sw As New StreamWriter(tctl, False, Text.Encoding.UTF8)
+        Assert.True(New Validatore.Transform(Path.Combine(Radice, "Pubblicazione", "XSLT", "EMens_TCTL.xslt")).TransformXML(sorgente, sw))
+        sw.Close()
+        Dim log As String = Path.Combine(dir, "LogVal.xml")
+        Dim vv As New Validatore.Validatore(Path.Combine(Radice, "Pubblicazione", "XSD", "EMens.xsd"))
+        esito = vv.Validate(tctl, New Xml.XmlTextWriter(log, Text.Encoding.UTF8))
+        vv.Dispose()
+        Dim report As New Xml.XmlDocument
+        report.Load(log)
+        Return report
+    End Function
+
+    Private Shared Function Campione(ByVal nome As String) As String
+        Return File.ReadAllText(Path.Combine(Radice, "tests", "data", nome), Text.Encoding.GetEncoding("ISO-8859-1"))
+    End Function
+
+    <Fact>
+    Public Sub ValidFilePasses_AndEachFaultIsOneErroreWithItsKeysAndPlace()
+        Dim esito As Boolean
+        Dim report As Xml.XmlDocument = Valida(Campione("EMensConCC.xml"), esito)
+        Assert.True(esito)
+        Assert.Null(report.SelectSingleNode("/Elaborazione/Errori"))
+        Assert.NotNull(report.SelectSingleNode("/Elaborazione[NomeFile and Inizio and Fine]"))
+
+        report = Valida(Campione("EMensErrata.xml"), esito)
+        Assert.False(esito)
+        Dim errori As Xml.XmlNodeList = report.SelectNodes("/Elaborazione/Errori/Errore")
+        Assert.Equal(2, errori.Count)
+        Dim e1 As Xml.XmlElement = errori(0), e2 As Xml.XmlElement = errori(1)
+        Assert.Equal({"2005-03", "01234567897", "12345ABCDE", "", "15"}, {e1.GetAttribute("AnnoMeseDenuncia"), e1.GetAttribute("CFAzienda"), e1.GetAttribute("Matricola"), e1.GetAttribute("CFLavoratore"), e1.GetAttribute("riga")})
+        Assert.Contains("Matricola", e1.InnerText)
+        Assert.Contains("12345ABCDE", e1.InnerText)
+        Assert.Equal({"2345678901", "VRDLGU75B02F205A", "46"}, {e2.GetAttribute("Matricola"), e2.GetAttribute("CFLavoratore"), e2.GetAttribute("riga")})
+        Assert.Contains("Imponibile", e2.InnerText)
+        Assert.NotNull(report.SelectSingleNode("/Elaborazione/Fine"))
+    End Sub
+
+    ''' <summary>The schema's other rules: each change of the valid file gives one Errore naming the fault.</summary>
+    <Theory>
+    <InlineData("<AnnoMeseDenuncia>2005-03<", "<AnnoMeseDenuncia>2005-3<", "AnnoMeseDenuncia")>
+    <InlineData("<DatiMittente>", "<DatiMittente Stato=""A"">", "Stato")>
+    <InlineData("<SettimaneUtili>4</SettimaneUtili>", "<DatiParticolari><ContribAtipica><NumSettimane>4a</NumSettimane></ContribAtipica></DatiParticolari>", "NumSettimane")>
+    <InlineData("</Azienda>", "<ListaCollaboratori><CAP>00100</CAP></ListaCollaboratori></Azienda>", "ISTAT")>
+    Public Sub SchemaRule_GivesOneErroreNamingTheFault(ByVal valido As String, ByVal errato As String, ByVal nome As String)
+        Dim dichiarazione As String = Campione("EMensSenzaCC.xml")
+        Dim pos As Integer = dichiarazione.IndexOf(valido)
+        dichiarazione = dichiarazione.Substring(0, pos) & errato & dichiarazione.Substring(pos + valido.Length)
+        Dim esito As Boolean
+        Dim errori As Xml.XmlNodeList = Valida(dichiarazione, esito).SelectNodes("/Elaborazione/Errori/Errore")
+        Assert.False(esito)
+        Assert.Equal(1, errori.Count)
+        Assert.Contains(nome, errori(0).InnerText)
+    End Sub
+
+End Class
