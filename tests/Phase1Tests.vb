@@ -49,6 +49,29 @@ Public Class Phase1Tests
         Assert.NotNull(report.SelectSingleNode("/Elaborazione/Fine"))
     End Sub
 
+    ''' <summary>
+    ''' btn_V: Log with LogVal.xslt shows each Errore with its keys, and its Ritorno gives the
+    ''' window it was opened from back.
+    ''' </summary>
+    <Fact>
+    Public Sub LogVal_ShowsTheErrors_AndRitornoGivesTheWindowBack()
+        Dim esito As Boolean
+        Dim report As String = Path.Combine(Path.GetTempPath(), "Phase1Tests_" & Guid.NewGuid().ToString("N") & "_LogVal.xml")
+        Valida(Campione("EMensErrata.xml"), esito).Save(report)
+        Dim base As String = AppDomain.CurrentDomain.BaseDirectory
+        Directory.CreateDirectory(Path.Combine(base, "Temp"))
+        Directory.CreateDirectory(Path.Combine(base, "Controlli", "XSLT"))
+        File.Copy(Path.Combine(Radice, "Pubblicazione", "XSLT", "LogVal.xslt"), Path.Combine(base, "Controlli", "XSLT", "LogVal.xslt"), True)
+        Dim lg As New SOLTEVO.Log, testo As String = "", mostrato As Boolean
+        Assert.True(Rispondi(lg, Sub()
+                                     testo = lg.Controls.OfType(Of TextBox)().First().Text
+                                     CType(lg.Controls.Find("btnEsc", True)(0), Button).PerformClick()
+                                 End Sub, Sub() mostrato = lg.Display(report, 1)))
+        Assert.True(mostrato)
+        Assert.Matches("15\t30\t2005-03\t01234567897\t12345ABCDE\t\t\tThe 'Matricola' element", testo)
+        Assert.Matches("46\t32\t2005-03\t01234567897\t2345678901\tVRDLGU75B02F205A\t\tThe 'Imponibile' element", testo)
+    End Sub
+
     ''' <summary>The schema's other rules: each change of the valid file gives one Errore naming the fault.</summary>
     <Theory>
     <InlineData("<AnnoMeseDenuncia>2005-03<", "<AnnoMeseDenuncia>2005-3<", "AnnoMeseDenuncia")>

@@ -55,8 +55,10 @@ Public Class EliminaAz
             btnEsc1.Visible = True
             lblCaricamento.Visible = False
             Me.Hide()
+            ' Mono's ShowDialog disables every open form, this one too while its window exists.
+            Me.DestroyHandle()
             Me.Cursor = Cursors.Default
-            ' Blocks until one of the buttons disposes the form.
+            ' Blocks until one of the buttons closes the form.
             Me.ShowDialog()
         Else
             MsgBox("Impossibile proseguire con l'eleborazione")
@@ -71,7 +73,7 @@ Public Class EliminaAz
 
     Private Sub btnEsc1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEsc1.Click
         bContinua = False
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub Utente_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -147,8 +149,8 @@ Public Class EliminaAz
             MsgBox(strmsg, 16)
         End If
         ' The dialog closes both on success and on failure; the caller learns which one happened
-        ' through Continua.
-        Me.Dispose()
+        ' through Continua. Closing, not disposing, lets Mono enable again the forms it disabled.
+        Me.Close()
     End Sub
     ''' <summary>
     ''' Dry run of btOK_Click's removal steps on a separate LocalEMENS loaded from the same file, so

@@ -152,7 +152,8 @@ Public Class Log
     End Sub
 
     Private Sub btnEsc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEsc.Click
-        Me.Dispose()
+        ' Closing, not disposing, lets Mono enable again the forms the dialog disabled.
+        Me.Close()
     End Sub
 
     Private Sub Log_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -1,0 +1,30 @@
+''' <summary>Answers the program's dialogs in the tests that open them.</summary>
+Friend Module Dialoghi
+
+    ''' <summary>
+    ''' Runs apri, which shows the dialog and waits for it, and runs azione on the dialog once it is
+    ''' up, from the window it is opened from (as Main is); returns whether that window takes input
+    ''' again afterwards. A message of the program waiting for a click is closed, so the test fails
+    ''' rather than waits.
+    ''' </summary>
+    Friend Function Rispondi(ByVal dialogo As Form, ByVal azione As Action, ByVal apri As Action) As Boolean
+        Dim fatto As Boolean
+        Dim attesa As New Timer With {.Interval = 200, .Enabled = True}
+        AddHandler attesa.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                        If f.GetType().Name.Contains("MessageBox") Then f.Close()
+                                    Next
+                                    If Not fatto AndAlso dialogo.Visible Then
+                                        fatto = True
+                                        azione()
+                                    End If
+                                End Sub
+        Dim chiamante As New Form
+        chiamante.Show()
+        apri()
+        attesa.Dispose()
+        Rispondi = chiamante.Enabled
+        chiamante.Dispose()
+    End Function
+
+End Module
