@@ -22,7 +22,7 @@ Public Class AxWebBrowser
         html = System.Text.RegularExpressions.Regex.Replace(html, "<(br|/tr|/p|/h\d|/div|/table|/li)[^>]*>", vbCrLf, System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         html = System.Text.RegularExpressions.Regex.Replace(html, "</td>", vbTab, System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         html = System.Text.RegularExpressions.Regex.Replace(html, "<[^>]*>", "")
-        Text = System.Text.RegularExpressions.Regex.Replace(System.Web.HttpUtility.HtmlDecode(html), "(\r?\n\s*){2,}", vbCrLf)
+        Text = System.Text.RegularExpressions.Regex.Replace(System.Net.WebUtility.HtmlDecode(html), "(\r?\n\s*){2,}", vbCrLf)
     End Sub
 
     Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
