@@ -55,6 +55,9 @@ Public Class EliminaAz
             btnEsc1.Visible = True
             lblCaricamento.Visible = False
             Me.Hide()
+            ' Under Mono a form whose window was already shown gets no input as a modal dialog,
+            ' so its window is made anew.
+            Me.RecreateHandle()
             Me.Cursor = Cursors.Default
             ' Blocks until one of the buttons closes the form.
             Me.ShowDialog()
