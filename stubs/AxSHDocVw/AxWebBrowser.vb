@@ -19,10 +19,11 @@ Public Class AxWebBrowser
 
     Public Sub Navigate(ByVal URL As String)
         Dim html As String = System.IO.File.ReadAllText(URL)
-        html = System.Text.RegularExpressions.Regex.Replace(html, "<(br|/tr|/p|/h\d|/div|/table|/li)[^>]*>", vbCrLf, System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+        html = System.Text.RegularExpressions.Regex.Replace(html, "<(br|/title|/tr|/p|/h\d|/div|/table|/li)[^>]*>", vbCrLf, System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         html = System.Text.RegularExpressions.Regex.Replace(html, "</t[dh]>", vbTab, System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         html = System.Text.RegularExpressions.Regex.Replace(html, "<[^>]*>", "")
         Text = System.Text.RegularExpressions.Regex.Replace(System.Net.WebUtility.HtmlDecode(html), "(\r?\n\s*){2,}", vbCrLf)
+        [Select](0, 0)
     End Sub
 
     Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
