@@ -310,24 +310,22 @@ Public Class Settimana
         End Try
     End Function
     ''' <summary>
-    ''' Returns a new array holding the codes in their stored order, not the internal array
-    ''' itself. The locally sorted array v has no bearing on the result.
+    ''' Returns a new array holding the codes sorted, not the internal array itself, or Nothing
+    ''' when there are no codes.
     ''' </summary>
     Public Property StringaCodiciEvento() As String()
         Get
+            If m_CodiceEvento Is Nothing Then Return Nothing
             Dim v As String()
-            Dim i As Integer
-            ' Requires event codes to be present: when m_CodiceEvento is Nothing, reading
-            ' Length raises a null-reference error. When the array is empty, the property
-            ' returns Nothing.
             Dim u As Integer = m_CodiceEvento.Length - 1
             ReDim v(m_CodiceEvento.Length - 1)
             If m_CodiceEvento.Length > 0 Then
                 ReDim StringaCodiciEvento(u)
+                m_CodiceEvento.CopyTo(v, 0)
                 Array.Sort(v)
-                For i = 0 To v.Length - 1
-                    StringaCodiciEvento(i) = m_CodiceEvento(i)
-                Next
+                ' Indexing the property's own name would call the getter again, so the sorted
+                ' codes are copied into the result in one step.
+                v.CopyTo(StringaCodiciEvento, 0)
             End If
         End Get
         Set(ByVal Value As String())

@@ -258,6 +258,7 @@ Public Class DatiParticolari : Implements IDisposable
     ' Proprietà RaccEstero ritornata in base al tipo di contribuzione all'estero
     Public ReadOnly Property RaccEstero(ByVal TipoContribEstero As String) As Partita
         Get
+            If m_Estero Is Nothing Then Return Nothing
             ' Returns the first Partita whose TipoContribuzioneEstero equals the given string, or
             ' Nothing. The repeated check after the loop covers a loop that ended on the last,
             ' non-matching item.
@@ -276,6 +277,7 @@ Public Class DatiParticolari : Implements IDisposable
     ' Proprietà Estero ritornata in base all'indice
     Public ReadOnly Property RaccEstero(ByVal index As Integer) As Partita
         Get
+            If m_Estero Is Nothing Then Return Nothing
             ' Valid indexes run from 0 to Count - 1; anything else returns Nothing.
             If index <= m_Estero.Count - 1 And index >= 0 Then
                 Return CType(m_Estero(index), Partita)
@@ -301,6 +303,7 @@ Public Class DatiParticolari : Implements IDisposable
     ' Proprietà RaccContribSindAnno ritornata in base all'anno
     Public ReadOnly Property RaccContribSindAnno(ByVal Anno As String) As ContribSindAnno
         Get
+            If m_RaccContribSindAnno Is Nothing Then Return Nothing
             ' Converts the year with CDbl before comparing, so a non-numeric string raises instead
             ' of returning Nothing. As in the other lookups, the check after the loop rejects a
             ' last item that did not match.
@@ -319,6 +322,7 @@ Public Class DatiParticolari : Implements IDisposable
     ' Proprietà RaccContribSindAnno ritornata in base all'indice
     Public ReadOnly Property RaccContribSindAnno(ByVal index As Integer) As ContribSindAnno
         Get
+            If m_RaccContribSindAnno Is Nothing Then Return Nothing
             If index <= m_RaccContribSindAnno.Count - 1 And index >= 0 Then
                 Return CType(m_RaccContribSindAnno(index), ContribSindAnno)
             Else

@@ -267,6 +267,7 @@ Public Class DatiRetributivi : Implements IDisposable
     ' Proprietà VarRetributiva ritornata in base all'anno
     Default Public ReadOnly Property VarRetributiva(ByVal Anno As String) As VarRetributiva
         Get
+            If m_RaccVarRetributive Is Nothing Then Return Nothing
             ' Parses Anno with CInt and returns the first item whose Anno equals it, or Nothing.
             ' Both overloads are Default, so obj("2005") searches by year, while obj(2005) goes to
             ' the index overload and returns Nothing unless the list has more than 2005 items.
@@ -287,6 +288,7 @@ Public Class DatiRetributivi : Implements IDisposable
     ' Proprietà VarRetributiva ritornata in base all'indice
     Default Public ReadOnly Property VarRetributiva(ByVal index As Integer) As VarRetributiva
         Get
+            If m_RaccVarRetributive Is Nothing Then Return Nothing
             ' Valid indexes run from 0 to Count - 1. With 3 items, index 3 or -1 returns Nothing
             ' instead of raising.
             If index <= m_RaccVarRetributive.Count - 1 And index >= 0 Then
@@ -316,6 +318,7 @@ Public Class DatiRetributivi : Implements IDisposable
     ' Proprietà Settimana ritornata in base all' identificativo della settimana
     Public ReadOnly Property Settimana(ByVal idSett As String) As Settimana
         Get
+            If m_RaccSettimane Is Nothing Then Return Nothing
             ' Same search as the year lookup, matching IdSettimana against CInt(idSett); a
             ' non-numeric idSett raises instead of returning Nothing.
             Dim oSett As Settimana
@@ -333,6 +336,7 @@ Public Class DatiRetributivi : Implements IDisposable
     ' Proprietà Settimana ritornata in base all'indice
     Public ReadOnly Property Settimana(ByVal index As Integer) As Settimana
         Get
+            If m_RaccSettimane Is Nothing Then Return Nothing
             If index <= m_RaccSettimane.Count - 1 And index >= 0 Then
                 Return CType(m_RaccSettimane(index), Settimana)
             Else
@@ -358,6 +362,7 @@ Public Class DatiRetributivi : Implements IDisposable
     ' Proprietà DifferenzeAccredito ritornata in base al codice evento
     Public ReadOnly Property DifferenzeAccredito(ByVal CodEvento As String) As DifferenzeAccredito
         Get
+            If m_RaccDifferenzeAccredito Is Nothing Then Return Nothing
             ' Matches CodiceEvento by plain string equality with no numeric conversion, so "01"
             ' and "1" are different codes.
             Dim oDiffAcc As DifferenzeAccredito
@@ -375,6 +380,7 @@ Public Class DatiRetributivi : Implements IDisposable
     ' Proprietà DifferenzeAccredito ritornata in base all'indice
     Public ReadOnly Property DifferenzeAccredito(ByVal index As Integer) As DifferenzeAccredito
         Get
+            If m_RaccDifferenzeAccredito Is Nothing Then Return Nothing
             If index <= m_RaccDifferenzeAccredito.Count - 1 And index >= 0 Then
                 Return CType(m_RaccDifferenzeAccredito(index), DifferenzeAccredito)
             Else

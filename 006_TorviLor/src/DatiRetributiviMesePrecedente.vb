@@ -185,10 +185,11 @@ Public Class DatiRetributiviMesePrecedente
     ''' Looks up a week by its number given as text, and CInt throws for non-numeric text. The loop
     ''' stops at the first match; otherwise nn ends on the last week, so the check afterwards
     ''' separates a hit from a miss. With weeks 1, 2, 3 and "5", nn is week 3 and Nothing is
-    ''' returned; with an empty list nn stays Nothing. The list must already exist.
+    ''' returned; with an empty list nn stays Nothing. With no list yet it returns Nothing.
     ''' </summary>
     Default Public ReadOnly Property Settimana(ByVal idSett As String) As Settimana
         Get
+            If m_RaccSettimane Is Nothing Then Return Nothing
             Dim nn As Settimana
             For Each nn In m_RaccSettimane
                 If nn.IdSettimana = CInt(idSett) Then
@@ -206,10 +207,12 @@ Public Class DatiRetributiviMesePrecedente
 
     ''' <summary>
     ''' The index is zero-based: with 3 weeks, index 2 returns the third week, while 3 or -1 return
-    ''' Nothing. And does not short-circuit, so both comparisons run, and the list must exist.
+    ''' Nothing, as it does when there is no list yet. And does not short-circuit, so both
+    ''' comparisons run.
     ''' </summary>
     Default Public ReadOnly Property Settimana(ByVal index As Integer) As Settimana
         Get
+            If m_RaccSettimane Is Nothing Then Return Nothing
             If index <= m_RaccSettimane.Count - 1 And index >= 0 Then
                 Return CType(m_RaccSettimane(index), Settimana)
             Else
@@ -238,6 +241,7 @@ Public Class DatiRetributiviMesePrecedente
     ''' </summary>
     Public ReadOnly Property DifferenzeAccredito(ByVal CodEvento As String) As DifferenzeAccredito
         Get
+            If m_RaccDifferenzeAccredito Is Nothing Then Return Nothing
             Dim nn As DifferenzeAccredito
             For Each nn In m_RaccDifferenzeAccredito
                 If nn.CodiceEvento = CodEvento Then
@@ -256,6 +260,7 @@ Public Class DatiRetributiviMesePrecedente
     ''' </summary>
     Public ReadOnly Property DifferenzeAccredito(ByVal index As Integer) As DifferenzeAccredito
         Get
+            If m_RaccDifferenzeAccredito Is Nothing Then Return Nothing
             If index <= m_RaccDifferenzeAccredito.Count - 1 And index >= 0 Then
                 Return CType(m_RaccDifferenzeAccredito(index), DifferenzeAccredito)
             Else

@@ -534,12 +534,12 @@ Public Class DenunciaIndividuale
 
 
    ''' <summary>
-   ''' Returns the first DatiRetributivi whose TipoLavoratore equals the argument, or Nothing.
-   ''' The list must exist, so this indexer works after the XML constructor or after
-   ''' RaccDatiRetributivi has been read.
+   ''' Returns the first DatiRetributivi whose TipoLavoratore equals the argument, or Nothing,
+   ''' which is also the result while there is no list (parameterless constructor or Dispose).
    ''' </summary>
    Default ReadOnly Property NodoDatiRetributivi(ByVal TipoLavoratore As String) As DatiRetributivi
       Get
+         If m_RaccDatiRetributivi Is Nothing Then Return Nothing
 
          Dim Nodo As DatiRetributivi
          ' When no item matches, For Each finishes with Nodo holding the last item, and with an
@@ -567,6 +567,7 @@ Public Class DenunciaIndividuale
    ''' </summary>
    Default Public ReadOnly Property NodoDatiRetributivi(ByVal index As Integer) As DatiRetributivi
       Get
+         If m_RaccDatiRetributivi Is Nothing Then Return Nothing
          ' And evaluates both sides; with a list of 2 items, indexes 0 and 1 pass, while 2 and
          ' -1 return Nothing.
          If index <= m_RaccDatiRetributivi.Count - 1 And index >= 0 Then

@@ -310,7 +310,7 @@ Public Class DestinazioneTFR
             If Not xmlSubNode Is Nothing Then
                 m_TipoScelta = xmlSubNode.InnerText
             Else
-                m_TipoScelta = 0
+                m_TipoScelta = ""
             End If
 
             xmlSubNode = .SelectSingleNode("DataScelta")
@@ -807,10 +807,10 @@ Public Class SceltaPrevCompl
 
             xmlSubNode = .SelectSingleNode("MisuraPercPrevCompl")
             If Not xmlSubNode Is Nothing Then
-                ' InnerText is converted to Double by Visual Basic's implicit conversion, which
-                ' throws if the text is not a number, including the empty text of an empty
-                ' element.
-                m_MisuraPercPrevCompl = xmlSubNode.InnerText
+                ' InnerText is read as an XML number, with a dot for decimals whatever the
+                ' culture; it throws if the text is not a number, including the empty text of an
+                ' empty element.
+                m_MisuraPercPrevCompl = Xml.XmlConvert.ToDouble(xmlSubNode.InnerText)
             Else
                 m_MisuraPercPrevCompl = 0
             End If
@@ -844,8 +844,8 @@ Public Class SceltaPrevCompl
             ' <MisuraPercPrevCompl>0</MisuraPercPrevCompl>, always as the last child.
             If m_DataAdesione.Trim <> "" Or m_FormaPrevCompl.Trim <> "" Or m_TipoQuotaPrevCompl.Trim <> "" Then
                 xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "MisuraPercPrevCompl", ""), Nothing)
-                ' The Double is turned into text by implicit conversion, so 0 is written as "0".
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_MisuraPercPrevCompl), Nothing)
+                ' The Double is written as an XML number, so 0 is written as "0" and 2.5 as "2.5".
+                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(Xml.XmlConvert.ToString(m_MisuraPercPrevCompl)), Nothing)
                 xmlAttribute = Nothing
             End If
         End With

@@ -217,21 +217,22 @@ Public Class Esattoriali
     End Property
 
     ''' <summary>
-    ''' Returns the first entry whose MeseRiferimento equals the key, otherwise Nothing. After Exit
-    ''' For the loop variable still holds the match, and when the loop runs to the end it holds the
-    ''' last entry, so the second comparison tells a match from no match. For example, with entries
-    ''' keyed X and Y and key Z, the loop ends on Y, the comparison fails, and the result is
-    ''' Nothing.
+    ''' Returns the first entry whose MeseRiferimento equals the key, otherwise Nothing, also when
+    ''' there is no list or it is empty. After Exit For the loop variable still holds the match, and
+    ''' when the loop runs to the end it holds the last entry, so the second comparison tells a
+    ''' match from no match. For example, with entries keyed X and Y and key Z, the loop ends on
+    ''' Y, the comparison fails, and the result is Nothing.
     ''' </summary>
     Public ReadOnly Property RaccArretratiEsattoriali(ByVal MeseRiferimento As String) As ArretratiEsattoriali
         Get
+            If m_RaccArretratiEsattoriali Is Nothing Then Return Nothing
             Dim objArretratiEsattoriali As ArretratiEsattoriali
             For Each objArretratiEsattoriali In m_RaccArretratiEsattoriali
                 If objArretratiEsattoriali.MeseRiferimento = MeseRiferimento Then
                     Exit For
                 End If
             Next
-            If objArretratiEsattoriali.MeseRiferimento = MeseRiferimento Then
+            If Not objArretratiEsattoriali Is Nothing AndAlso objArretratiEsattoriali.MeseRiferimento = MeseRiferimento Then
                 RaccArretratiEsattoriali = objArretratiEsattoriali
             Else
                 Return Nothing
@@ -245,6 +246,7 @@ Public Class Esattoriali
     ''' </summary>
     Public ReadOnly Property RaccArretratiEsattoriali(ByVal index As Integer) As ArretratiEsattoriali
         Get
+            If m_RaccArretratiEsattoriali Is Nothing Then Return Nothing
             If index <= m_RaccArretratiEsattoriali.Count - 1 And index >= 0 Then
                 Return m_RaccArretratiEsattoriali(index)
             End If

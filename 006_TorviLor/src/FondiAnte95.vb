@@ -51,7 +51,7 @@ Public Class FondiAnte95
                 nodoTMPList = .SelectNodes("ContribSindAnnoFondi")
                 ' The list is created only when at least one ContribSindAnnoFondi element exists;
                 ' with none, the loop below runs zero times and the field stays Nothing, a case
-                ' that Nodo and the parameterless collection property both check for.
+                ' that Nodo, the lookups and the parameterless collection property check for.
                 If nodoTMPList.Count > 0 Then
                     m_RaccContribSindAnnoFondi = New ArrayList
                 End If
@@ -155,6 +155,7 @@ Public Class FondiAnte95
     ' Indexer che permette di riferirsi ai singoli componenti della collection tramite determinate propietà
     Public ReadOnly Property RaccContribSindAnnoFondi(ByVal Anno As String) As ContribSindAnnoFondi
         Get
+            If m_RaccContribSindAnnoFondi Is Nothing Then Return Nothing
             Dim contributo As ContribSindAnnoFondi
 
             'Restituisce il Riferimento all'oggetto con l'anno specificato nella collection
@@ -164,12 +165,13 @@ Public Class FondiAnte95
                 If contributo.Anno = CInt(Anno) Then Exit For
             Next
             'Restituisce l'oggetto con l'anno specificato se è stato trovato 
-            If contributo.Anno = CInt(Anno) Then Return contributo
+            If Not contributo Is Nothing AndAlso contributo.Anno = CInt(Anno) Then Return contributo
 
         End Get
     End Property
     Public ReadOnly Property RaccContribSindAnnoFondi(ByVal index As Integer) As ContribSindAnnoFondi
         Get
+            If m_RaccContribSindAnnoFondi Is Nothing Then Return Nothing
             ' An index outside 0 to Count - 1, for example -1 or Count itself, reaches the end of
             ' the getter and returns Nothing.
             If index <= m_RaccContribSindAnnoFondi.Count - 1 And index >= 0 Then

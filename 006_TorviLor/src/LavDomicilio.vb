@@ -14,8 +14,8 @@ Public Class LavDomicilio
 	Private m_Imponibile As Integer
 	Private m_GiorniRetribuiti As Integer
 	''' <summary>
-	''' Stays Nothing when no Settimana children were read. Nodo and Dispose test for Nothing before
-	''' using it.
+	''' Stays Nothing when no Settimana children were read. Nodo, Dispose and the lookups test for
+	''' Nothing before using it.
 	''' </summary>
 	Private m_RaccSettimane As ArrayList
 	Private m_RaccDifferenzeAccredito As ArrayList
@@ -165,6 +165,7 @@ Public Class LavDomicilio
 	''' </summary>
 	Public ReadOnly Property RaccSettimane(ByVal idSett As String) As Settimana
 		Get
+			If m_RaccSettimane Is Nothing Then Return Nothing
 			Dim Settim As Settimana
 			
 			For	Each  Settim In m_RaccSettimane
@@ -175,7 +176,7 @@ Public Class LavDomicilio
 			' After the loop, Settim holds the item where Exit For stopped, or otherwise the last
 			' one visited. Repeating the comparison tells a real match from a pass that ran to the
 			' end.
-			If Settim.IdSettimana = CInt(idSett) Then
+			If Not Settim Is Nothing AndAlso Settim.IdSettimana = CInt(idSett) Then
 				RaccSettimane = Settim
 			Else
 				RaccSettimane = Nothing
@@ -199,6 +200,7 @@ Public Class LavDomicilio
 	
 	Public ReadOnly Property RaccSettimane(ByVal index As Integer) As Settimana
 		Get
+			If m_RaccSettimane Is Nothing Then Return Nothing
 			' Valid indexes run from 0 to Count-1. Any other value returns Nothing instead of
 			' raising.
 			If index <= m_RaccSettimane.Count - 1 And index >= 0 Then
@@ -215,6 +217,7 @@ Public Class LavDomicilio
 	''' </summary>
 	Public ReadOnly Property RaccDifferenzeAccredito(ByVal CodEvento As String) As DifferenzeAccredito
 		Get
+			If m_RaccDifferenzeAccredito Is Nothing Then Return Nothing
 			Dim DiffAccr As DifferenzeAccredito
 			
 			For	Each  DiffAccr In m_RaccDifferenzeAccredito
@@ -222,7 +225,7 @@ Public Class LavDomicilio
 					Exit For
 				End If
 			Next 
-			If DiffAccr.CodiceEvento = CodEvento Then
+			If Not DiffAccr Is Nothing AndAlso DiffAccr.CodiceEvento = CodEvento Then
 				RaccDifferenzeAccredito = DiffAccr
 			Else
 				RaccDifferenzeAccredito = Nothing
@@ -232,6 +235,7 @@ Public Class LavDomicilio
 	
 	Public ReadOnly Property RaccDifferenzeAccredito(ByVal index As Integer) As DifferenzeAccredito
 		Get
+			If m_RaccDifferenzeAccredito Is Nothing Then Return Nothing
 			If index <= m_RaccDifferenzeAccredito.Count - 1 And index >= 0 Then
 				RaccDifferenzeAccredito = m_RaccDifferenzeAccredito.Item(index)
 			Else

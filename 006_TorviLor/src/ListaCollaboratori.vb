@@ -14,21 +14,22 @@ Public Class ListaCollaboratori
     Private m_Anno As Integer
     Private m_Mese As Integer
     ''' <summary>
-    ''' Stays Nothing after the four-argument constructor. It is created only by the XML
-    ''' constructor, so code that reads it must allow for Nothing; QuantiCollaboratori already does.
+    ''' Created by both constructors; it is Nothing only after Dispose, which QuantiCollaboratori
+    ''' allows for.
     ''' </summary>
     Private m_RaccCollaboratori As ArrayList
     Private m_Stato As Integer  'stato record: 0 senza modifiche, 1 da inserire, 2 modificato, 3 da cancellare
 
     ''' <summary>
-    ''' Leaves the collaborator list Nothing and Stato at 0. A later Nodo call then writes only the
-    ''' Stato attribute, CAP and ISTAT, because QuantiCollaboratori returns 0.
+    ''' Starts with an empty collaborator list and Stato at 0. A Nodo call before any collaborator
+    ''' is added writes only the Stato attribute, CAP and ISTAT, because QuantiCollaboratori returns 0.
     ''' </summary>
     Public Sub New(ByVal cap As String, ByVal istat As String, ByVal Anno As Integer, ByVal Mese As Integer)
         m_CAP = cap
         m_ISTAT = istat
         m_Anno = Anno
         m_Mese = Mese
+        m_RaccCollaboratori = New ArrayList
     End Sub
 
     ''' <summary>
@@ -639,11 +640,12 @@ Public Class Collaboratore
 
     ''' <summary>
     ''' Default property: an index from 0 to Count-1 returns that incentive, anything else returns
-    ''' Nothing. It needs the list to exist, which the XML constructor and a read of
-    ''' RaccAgevolazioni both ensure.
+    ''' Nothing, as it does while no list exists (before the XML constructor or a read of
+    ''' RaccAgevolazioni created one).
     ''' </summary>
     Default Public ReadOnly Property Agevolazione(ByVal index As Integer) As Agevolazione
         Get
+            If m_RaccAgevolazioni Is Nothing Then Return Nothing
             If index <= m_RaccAgevolazioni.Count - 1 And index >= 0 Then
                 Return CType(m_RaccAgevolazioni.Item(index), Agevolazione)
             Else
@@ -733,8 +735,8 @@ Public Class CaratteristicheContributive
             Tmp = Value.Trim
             If Tmp.Length > 0 Then
                 ' Value is expected to hold whole two-character codes; the count is half its
-                ' trimmed length, 4 characters giving 2 codes.
-                Quante = CInt(Tmp.Length / 2)
+                ' trimmed length, 4 characters giving 2 codes, and an odd last character is left out.
+                Quante = Tmp.Length \ 2
                 ReDim m_CA(Quante - 1)
                 For I = 0 To Quante - 1
                     m_CA(I) = Tmp.Substring(I * 2, 2)

@@ -382,8 +382,8 @@ Public Class Azienda
     Dim m_ListeDenunceIndividuali As ArrayList
     Dim m_ListeCollaboratori As ArrayList
     ''' <summary>
-    ''' Set by the constructor to the last ListaCollaboratori read from the node; Nodo writes and
-    ''' Dispose releases only this one.
+    ''' Set by the constructor to the last ListaCollaboratori read from the node; Dispose releases
+    ''' only this one, while Nodo writes every list in m_ListeCollaboratori.
     ''' </summary>
     Dim m_ListaCollaboratori As ListaCollaboratori
     ''' <summary>
@@ -468,8 +468,8 @@ Public Class Azienda
 
     ''' <summary>
     ''' Writes the Azienda element in this order: AnnoMeseDenuncia, CFAzienda, RagSocAzienda, then
-    ''' the individual lists, then the collaborator list. conStato is passed down to the child
-    ''' nodes.
+    ''' the individual lists, then the collaborator lists that hold collaborators. conStato is
+    ''' passed down to the child nodes.
     ''' </summary>
     Public Function Nodo(ByVal xmldoc As XmlDocument, Optional ByVal conStato As Boolean = True) As XmlNode
 
@@ -509,10 +509,12 @@ Public Class Azienda
                     Next
                 End If
             End If
-            If Not m_ListaCollaboratori Is Nothing Then
-                If m_ListaCollaboratori.QuantiCollaboratori > 0 Then
-                    Nodo.AppendChild(m_ListaCollaboratori.Nodo(xmldoc, conStato))
-                End If
+            If Not m_ListeCollaboratori Is Nothing Then
+                For Each mySingolaListaCollaboratori As ListaCollaboratori In m_ListeCollaboratori
+                    If mySingolaListaCollaboratori.QuantiCollaboratori > 0 Then
+                        Nodo.AppendChild(mySingolaListaCollaboratori.Nodo(xmldoc, conStato))
+                    End If
+                Next
             End If
         Catch ex As Exception
             Err.Raise(Err.Number, "Azienda:Nodo-->" & Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
@@ -642,6 +644,7 @@ Public Class Azienda
     ''' </summary>
     Public ReadOnly Property ListaDenunceIndividuali(ByVal index As Integer) As ListaDenunceIndividuali
         Get
+            If m_ListeDenunceIndividuali Is Nothing Then Return Nothing
             If CInt(index) <= m_ListeDenunceIndividuali.Count - 1 And CInt(index) >= 0 Then
                 Return m_ListeDenunceIndividuali.Item(index)
             Else

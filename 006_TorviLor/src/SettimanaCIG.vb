@@ -115,6 +115,7 @@ Public Class SettimanaCIG
 		
 	Public Property [StringaCodiciEventoCIG]() As String()
 		Get
+			If m_CodiceEventoCIG Is Nothing Then Return Nothing
 			Dim Ubound_CodiciEventoCIG As Integer
 			Ubound_CodiciEventoCIG = UBound(m_CodiceEventoCIG)
 			Dim j As Integer
@@ -126,10 +127,11 @@ Public Class SettimanaCIG
 			
 				ReDim CodiciEventoCIG(Ubound_CodiciEventoCIG)
 				
+				m_CodiceEventoCIG.CopyTo(ElencoCodiciEventoCIG, 0)
 				Array.Sort(ElencoCodiciEventoCIG)
 				
 				For j = 0 To UBound(ElencoCodiciEventoCIG)
-					CodiciEventoCIG(j) = m_CodiceEventoCIG(j)
+					CodiciEventoCIG(j) = ElencoCodiciEventoCIG(j)
 				Next
 			End If
 			Return CodiciEventoCIG

@@ -158,6 +158,7 @@ Public Class DatiMese
     ''' </summary>
     ReadOnly Property RaccMaggiorazione(ByVal Tipo As String) As Maggiorazione
         Get
+            If m_RaccMaggiorazione Is Nothing Then Return Nothing
             Dim obj As Maggiorazione
 
             For Each obj In m_RaccMaggiorazione
@@ -166,7 +167,7 @@ Public Class DatiMese
                 End If
             Next
 
-            If obj.Tipo = Tipo Then
+            If Not obj Is Nothing AndAlso obj.Tipo = Tipo Then
                 Return obj
             Else
                 Return Nothing
@@ -180,6 +181,7 @@ Public Class DatiMese
 	''' </summary>
 	ReadOnly Property RaccMaggiorazione(ByVal index As Integer) As Maggiorazione
         Get
+            If m_RaccMaggiorazione Is Nothing Then Return Nothing
             If index <= m_RaccMaggiorazione.Count - 1 And index >= 0 Then
                 Return CType(m_RaccMaggiorazione.Item(index), Maggiorazione)
             Else

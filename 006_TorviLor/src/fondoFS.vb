@@ -14,8 +14,8 @@ Public Class FondoFS
     Private m_PreavvisoFS As PreavvisoFS
     ''' <summary>
     ''' Stays Nothing until the XML holds at least one ContribSindAnnoFS element or the
-    ''' parameterless RaccContribSindAnnoFS property is read. The indexed lookups below expect it to
-    ''' be set.
+    ''' parameterless RaccContribSindAnnoFS property is read. The lookups below then return
+    ''' Nothing.
     ''' </summary>
     Private m_RaccContribSindAnnoFS As ArrayList
 
@@ -138,6 +138,7 @@ Public Class FondoFS
     ''' </summary>
     ReadOnly Property RaccContribSindAnnoFS(ByVal Anno As String) As ContribSindAnnoFS
         Get
+            If m_RaccContribSindAnnoFS Is Nothing Then Return Nothing
             Dim obj As ContribSindAnnoFS
 
             For Each obj In m_RaccContribSindAnnoFS
@@ -146,7 +147,7 @@ Public Class FondoFS
                 End If
             Next
 
-            If obj.Anno = CInt(Anno) Then
+            If Not obj Is Nothing AndAlso obj.Anno = CInt(Anno) Then
                 Return obj
             Else
                 Return Nothing
@@ -160,6 +161,7 @@ Public Class FondoFS
 	''' </summary>
 	ReadOnly Property RaccContribSindAnnoFS(ByVal index As Integer) As ContribSindAnnoFS
         Get
+            If m_RaccContribSindAnnoFS Is Nothing Then Return Nothing
             If index <= m_RaccContribSindAnnoFS.Count - 1 And index >= 0 Then
                 Return CType(m_RaccContribSindAnnoFS.Item(index), ContribSindAnnoFS)
             Else

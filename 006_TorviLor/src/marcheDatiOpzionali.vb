@@ -220,12 +220,12 @@ Public Class ValoriCodificati
         Dim Abilita As Boolean
 
         navePercorsoFile = percorsoFile.CreateNavigator()
-        ' Appending "-31" turns "2005-03" into "2005-03-31", which is never earlier than any real
-        ' day of that month. Plain string comparison against yyyy-mm-dd dates then tests validity
+        ' Appending the month's last day turns "2005-03" into "2005-03-31" and "2005-04" into
+        ' "2005-04-30". Plain string comparison against yyyy-mm-dd dates then tests validity
         ' for the month. With an empty AnnoMese, no element with a non-empty start date passes the
         ' <= test in Aliquota, and none passes in CSC/CA.
         If sAnnoMese <> "" Then
-            sAnnoMese = sAnnoMese & "-31"
+            sAnnoMese = sAnnoMese & "-" & Date.DaysInMonth(CInt(Mid(sAnnoMese, 1, 4)), CInt(Mid(sAnnoMese, 6, 2)))
         End If
         ' Selects Elemento nodes at any depth below the document element.
         espressione = navePercorsoFile.Compile("*//Elemento")

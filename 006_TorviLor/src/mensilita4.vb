@@ -846,6 +846,7 @@ Public Class MesePrecedente
        ''' </summary>
        Default Public ReadOnly Property NodoDatiRetributiviMesePrecedente(ByVal TipoLavoratore As String) As DatiRetributiviMesePrecedente
            Get
+               If m_RaccDatiRetributiviMesePrecedente Is Nothing Then Return Nothing
                Dim DatiRetributivi As DatiRetributiviMesePrecedente
                For Each DatiRetributivi In m_RaccDatiRetributiviMesePrecedente
                    If DatiRetributivi.TipoLavoratore = TipoLavoratore Then
@@ -867,6 +868,7 @@ Public Class MesePrecedente
        ''' </summary>
        Default Public ReadOnly Property NodoDatiRetributiviMesePrecedente(ByVal index As Integer) As DatiRetributiviMesePrecedente
            Get
+               If m_RaccDatiRetributiviMesePrecedente Is Nothing Then Return Nothing
                If index <= m_RaccDatiRetributiviMesePrecedente.Count - 1 And index >= 0 Then
                    NodoDatiRetributiviMesePrecedente = CType(m_RaccDatiRetributiviMesePrecedente.Item(index), TorviLor.DatiRetributiviMesePrecedente)
                Else
