@@ -214,6 +214,11 @@ Public Class Phase3Tests
         Assert.False(ext.SettimanaMeseConCess(12, "2005-03", 10))
         Assert.True(ext.SettimanaMeseConAssCess(12, "2005-03", 8, 16))
         Assert.False(ext.SettimanaMeseConAssCess(13, "2005-03", 8, 16))
+        ' One instance: a home worker's check after a month check still counts from the job start
+        ' (20 Dec 2004: weeks 52, 53 and 1 to 6 of 2005).
+        Dim gs As New FENVIRIO.GestoreSettimane
+        Assert.True(gs.SettimanaMese(10, "2005-03"))
+        Assert.True(gs.SettimanaLavoratoriDomicilio(52, "2004-12-20", "2005-01"))
     End Sub
 
     <Fact>
@@ -232,6 +237,25 @@ Public Class Phase3Tests
         Assert.False(ext.CompatibilitaTipoLav("A", "2005-03", "11101", "2", "P", "11"))
         Assert.True(ext.CompatibilitaTipoLav("1", "2005-03", "40101", "1", "F", "10"))
         Assert.False(ext.CompatibilitaTipoLav("Z", "2005-03", "11101", "1", "F", "10"))
+        ' One instance: a part-time "3" does not make a later full-time pair need a part-time row.
+        Dim gc As New FENVIRIO.GestoreControlli
+        Assert.True(gc.Compatibile("3", "P", "11"))
+        Assert.True(gc.Compatibile("1", "F", "10"))
+        ' The Object overload takes a node set or a result tree fragment from a transform, or a
+        ' plain string.
+        Dim xsl As New Xml.Xsl.XslTransform
+        xsl.Load(New Xml.XmlTextReader(New IO.StringReader("<xsl:stylesheet version='1.0' " & _
+            "xmlns:xsl='http://www.w3.org/1999/XSL/Transform' xmlns:ext='urn:LANDERIOExtObjects'><xsl:output method='text'/><xsl:template match='/'>" & _
+            "<xsl:variable name='cc'><xsl:value-of select='*/CaratteristicheContributive'/></xsl:variable>" & _
+            "<xsl:value-of select=""concat(ext:CompatibilitaTipoLav1('A', '2005-03', */CaratteristicheContributive, '2', 'P', '11'), " & _
+            "ext:CompatibilitaTipoLav1('A', '2005-03', $cc, '2', 'P', '11'))""/></xsl:template></xsl:stylesheet>")))
+        Dim args As New Xml.Xsl.XsltArgumentList
+        args.AddExtensionObject("urn:LANDERIOExtObjects", ext)
+        Dim esito As New IO.StringWriter
+        xsl.Transform(New Xml.XPath.XPathDocument(New IO.StringReader("<Lista><CaratteristicheContributive>" & _
+            "<CSC>11101</CSC><CA>3A</CA></CaratteristicheContributive></Lista>")), args, esito, Nothing)
+        Assert.Equal("truetrue", esito.ToString())
+        Assert.True(ext.CompatibilitaTipoLav1("A", "2005-03", "111013A", "2", "P", "11"))
 
         ' GestCC's list of authorisation codes: the expired one is left out.
         Dim codici As New List(Of String)

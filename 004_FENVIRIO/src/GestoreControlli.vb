@@ -9,8 +9,8 @@ Imports System.Xml.XPath
 Imports System.Configuration
 
 ''' <summary>
-''' The only shared state is bCercaPT: Compatibile sets it and CompatibileQTC reads it, and nothing
-''' shown sets it back to False, so once set it stays True for later calls on the same instance.
+''' The only shared state is bCercaPT: Compatibile clears it, sets it for a part-time pair and
+''' CompatibileQTC reads it, so it never carries over to a later call on the same instance.
 ''' Every other method works only from its arguments, and some also read XML rule tables.
 ''' </summary>
 Public Class GestoreControlli
@@ -32,9 +32,9 @@ Public Class GestoreControlli
         Dim strRes As String = ""
 
         bTC1 = False
+        bCercaPT = False
 
-        ' An empty or "00" contribution type is accepted at once, without reading any table or
-        ' touching bCercaPT.
+        ' An empty or "00" contribution type is accepted at once, without reading any table.
         If TipoContribuzione = "" Or TipoContribuzione = "00" Then
             bRes = True
         Else
@@ -542,12 +542,17 @@ Public Class GestoreControlli
         Dim li As XPathNodeIterator = Nothing
 
         Try
-            ' A failed cast is swallowed, which leaves li as Nothing.
+            ' A failed cast is swallowed, which leaves li as Nothing and strCC as it came.
             li = CType(strCC, XPathNodeIterator)
         Catch ex As System.Exception
         End Try
-        ' Moves li onto the first node of the passed node set.
-        li.MoveNext()
+        ' Moves li onto the first node of the passed node set and takes its value, as string() does;
+        ' a result tree fragment comes as a navigator and gives its value too.
+        If Not li Is Nothing Then
+            If li.MoveNext() Then strCC = li.Current.Value Else strCC = ""
+        ElseIf TypeOf strCC Is XPathNavigator Then
+            strCC = CType(strCC, XPathNavigator).Value
+        End If
 
         Try
             strPathBase = System.AppDomain.CurrentDomain.BaseDirectory
@@ -561,8 +566,8 @@ Public Class GestoreControlli
         End Try
 
 
-        ' Left and Right get the Object argument, which late binding converts to String before the
-        ' split.
+        ' Left and Right get strCC, by now the node's value or the value passed, which late binding
+        ' converts to String before the split.
         LeggeSpeciale = Left(strCC, 5)
         CdSpeciale = Right(strCC, Len(strCC) - 5)
 

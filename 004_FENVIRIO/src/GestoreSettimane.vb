@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Calls on one instance share and overwrite the fields below, and the four Boolean flags keep
-''' their values from one call to the next, so earlier calls decide which week builder
-''' ConfiguraSettimane picks.
+''' their values from one call to the next; each public check sets the ones that pick its week
+''' builder in ConfiguraSettimane, except SettimanaMese, which leaves bAssunto and bLicenziato.
 ''' </summary>
 Public Class GestoreSettimane
 #Region "Dichiarazione Variabili"
@@ -29,8 +29,8 @@ Public Class GestoreSettimane
     Private GGCommessa As Integer
     Private Compatibile As Boolean = False
     ''' <summary>
-    ''' Set True by the SettimanaMese* methods and never set back to False; ConfiguraSettimane tests
-    ''' it before SettimanaLavDomicilio.
+    ''' Set True by the SettimanaMese* methods and back to False by SettimanaLavoratoriDomicilio;
+    ''' ConfiguraSettimane tests it before SettimanaLavDomicilio.
     ''' </summary>
     Private SettimanaDenuncia As Boolean = False
     Private SettimanaLavDomicilio As Boolean = False
@@ -285,8 +285,9 @@ Public Class GestoreSettimane
         ' The range runs from the job start to the end of the report month, and it may span
         ' several months or a change of year.
         Fine = DateSerial(Anno, Mese + 1, 0)
-        ' ConfiguraSettimane reaches SettimaneLavDom only while SettimanaDenuncia is False, which
-        ' holds only on an instance where no SettimanaMese* method has run.
+        ' ConfiguraSettimane reaches SettimaneLavDom only while SettimanaDenuncia is False, so an
+        ' earlier SettimanaMese* call on this instance is cleared here.
+        SettimanaDenuncia = False
         SettimanaLavDomicilio = True
         '
         Compatibile = SettimanaValida()
@@ -303,7 +304,8 @@ Public Class GestoreSettimane
         '
         SettimanaValida = False
         Settimane = ConfiguraSettimane()
-        '
+        ' A builder that finds no week returns Nothing, and no week is then valid.
+        If Settimane Is Nothing Then Exit Function
         For I = 0 To UBound(Settimane)
             ' A 0 ends the search, because week numbers start at 1 and SettimaneAssLice pads its
             ' fixed-size array with zeros after the last real week.
