@@ -174,6 +174,21 @@ Public Class Phase3Tests
         Assert.True(err.EsistonoErroriSuAzienda(am, "09876543217"))
         Assert.False(err.EsistonoErroriSuAzienda(am, "12345678901"))
 
+        ' Several errors of each kind: no key of an earlier Errore stands in for one that a later
+        ' Errore lacks or has not yet given, so each answer is False.
+        IO.File.Copy(Dati("LogPiuErrori.xml"), LogVal, True)
+        Assert.False(err.EsisteErroreAzienda(1, "2005-02", "12345678901"))
+        Assert.False(err.EsisteErroreListaDenunceIndividuali(1, am, "12345678901", "1234567890"))
+        Assert.False(err.EsisteErroreDen(1, am, "09876543217", "1234567890", "BNCLRA85M41F205C", "1", "10"))
+        Assert.False(err.EsistonoErroriDen(am, "12345678901", "1234567890"))
+        Assert.False(err.EsistonoErroriSuListaDenunceIndividuali(am, "12345678901", "1234567890"))
+        Assert.False(err.EsisteErroreColl(1, am, "09876543217", "00100", "058091", "RSSMRA80A01H501U", "02", "10"))
+        ' A collaborator without Aliquota is not the one whose error gives Aliquota last.
+        Assert.False(err.EsisteErroreColl(1, am, "09876543217", "00100", "058091", "GLLLCU90T10H501X", "01", ""))
+        Assert.False(err.EsistonoErroriColl(am, "12345678901", "00100", "058091"))
+        Assert.False(err.EsisteErroreListaCollaboratori(1, am, "12345678901", "00100", "058091"))
+        Assert.False(err.EsistonoErroriSuListaCollaboratori(am, "12345678901", "00100", "058091"))
+
         Controlla("pulito_CC.xml")
         Assert.False(err.EsistonoErrori())
         Assert.False(err.EsisteErroreAzienda(0, am, "12345678903"))

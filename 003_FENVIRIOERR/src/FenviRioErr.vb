@@ -39,10 +39,9 @@ Public Class FenviRioErr
     ''' EsisteErroreAzienda. A True from that chain is returned without reading declaration errors.
     ''' </summary>
     Public Function EsisteErroreDen(ByVal TipoControllo As Short, ByVal AnnoMeseDen As String, ByVal CFAz As String, ByVal matr As String, ByVal cf As String, ByVal qual As String, ByVal tc As String) As Boolean
-        ' These are declared outside both loops, so a value read from one Errore stays in place
-        ' while later Errore elements are scanned, and a key missing from a later element keeps
-        ' the earlier value. VB compares a Nothing string as equal to "", so a key never read
-        ' matches an empty argument.
+        ' These are cleared at the start of each Errore, so a key that an Errore lacks, or has
+        ' not given yet, is never taken from an earlier one. VB compares a Nothing string as
+        ' equal to "", so a key never read matches an empty argument.
         Dim AnnoMeseDenLog, CFAzLog, CFLog, MatrLog, QualLog, TcLog As String
         Dim EsisteErrore As Boolean = False
 
@@ -86,7 +85,7 @@ Public Class FenviRioErr
                     If itDen.Count > 0 Then
 
                         While itDen.MoveNext
-
+                            AnnoMeseDenLog = Nothing : CFAzLog = Nothing : CFLog = Nothing : MatrLog = Nothing : QualLog = Nothing : TcLog = Nothing
 
                             itDen.Current.SelectChildren("chiave", "")
 
@@ -133,7 +132,7 @@ Public Class FenviRioErr
 ' Control arrives here whether or not the first child held a known key; the sibling walk that
 ' follows does the actual matching.
 esci:
-                            ' Each following sibling updates the key it names, and after every
+                            ' Each following sibling updates the key it names, and after the last
                             ' sibling the full comparison is tried. A match therefore needs at
                             ' least two chiave children, and an Errore with a single chiave is
                             ' never matched.
@@ -146,12 +145,13 @@ esci:
                                     Case "Qualifica" : QualLog = itDen.Current.Value
                                     Case "TipoContribuzione" : TcLog = itDen.Current.Value
                                 End Select
+                                If itDen.Current.Clone.MoveToNext Then Continue While
 
                                 ' For example, an Errore whose six chiave children hold period P,
                                 ' company C, matricola M, worker W, qualifica Q and contribution
                                 ' type T, called with the same six values: the first is stored
-                                ' before the loop, the test fails after siblings two to five, and
-                                ' it succeeds after the sixth.
+                                ' before the loop, siblings two to six in it, and the test after
+                                ' the last sibling succeeds.
                                 If AnnoMeseDenLog = AnnoMeseDen And CFAzLog = CFAz And MatrLog = matr And CFLog = cf And QualLog = qual And TcLog = tc Then
                                     EsisteErrore = True
                                     ' Exit While leaves only this inner sibling loop; the check
@@ -226,6 +226,7 @@ esci:
 
 
                         While itColl.MoveNext
+                            AliquotaLog = Nothing : AnnoMeseDenLog = Nothing : CapLog = Nothing : CFAzLog = Nothing : CFCollLog = Nothing : IstatLog = Nothing : TrLog = Nothing
 
                             itColl.Current.SelectChildren("chiave", "")
                             itColl.Current.MoveToFirstChild()
@@ -270,8 +271,8 @@ esci:
 
 esci:
                             ' Every sibling updates its key and the seven-way comparison runs
-                            ' again, so a collaborator error needs all seven keys to line up after
-                            ' the same sibling.
+                            ' after the last one, so a collaborator error needs all seven keys of
+                            ' its own to line up.
                             While itColl.Current.MoveToNext
                                 Select Case itColl.Current.GetAttribute("valore", "")
                                     Case "AnnoMeseDenuncia" : AnnoMeseDenLog = itColl.Current.Value
@@ -282,6 +283,7 @@ esci:
                                     Case "TipoRapporto" : TrLog = itColl.Current.Value
                                     Case "Aliquota" : AliquotaLog = itColl.Current.Value
                                 End Select
+                                If itColl.Current.Clone.MoveToNext Then Continue While
                                 ' Aliquota is compared as text, so two rates that are numerically
                                 ' equal but written differently do not match.
                                 If AnnoMeseDenLog = AnnoMeseDen And CFAzLog = cfAz And CapLog = Cap And IstatLog = ISTAT And CFCollLog = cfColl And TrLog = tr And AliquotaLog = aliquota Then
@@ -392,6 +394,7 @@ esci:
                     If itAzie.Count > 0 Then
 
                         While itAzie.MoveNext
+                            AnnoMeseDenLog = Nothing : CFLog = Nothing
 
                             itAzie.Current.SelectChildren("chiave", "")
                             itAzie.Current.MoveToFirstChild()
@@ -412,15 +415,16 @@ esci:
                             End If
 
 esci1:
-                            ' The pair is compared after each sibling. With chiave children
+                            ' The pair is compared after the last sibling. With chiave children
                             ' CFAzienda=C and AnnoMeseDenuncia=P and a call with (P, C), the test
-                            ' succeeds on the second child.
+                            ' succeeds once the second child is read.
                             While itAzie.Current.MoveToNext
 
                                 Select Case itAzie.Current.GetAttribute("valore", "")
                                     Case "CFAzienda" : CFLog = itAzie.Current.Value
                                     Case "AnnoMeseDenuncia" : AnnoMeseDenLog = itAzie.Current.Value
                                 End Select
+                                If itAzie.Current.Clone.MoveToNext Then Continue While
 
                                 'se sono uguali le variabili di confronto ho già trovato l'errore rispetto ad una tabella
                                 If CFLog = cf And AnnoMeseDenLog = AnnoMeseDen Then
@@ -522,6 +526,7 @@ esci1:
                 If itAzie.Count > 0 Then
 
                     While itAzie.MoveNext
+                        AnnoMeseDenLog = Nothing : CFAzLog = Nothing : MatrLog = Nothing
 
                         itAzie.Current.SelectChildren("chiave", "")
                         itAzie.Current.MoveToFirstChild()
@@ -561,6 +566,7 @@ esci1:
                                 MatrLog = ""
                             End If
 
+                            If itAzie.Current.Clone.MoveToNext Then Continue While
                             'se sono uguali le variabili di confronto ho già trovato l'errore rispetto ad una tabella
                             If AnnoMeseDenLog = AnnoMeseDen And CFAzLog = CfAz And MatrLog = matr Then
 
@@ -624,6 +630,7 @@ esci1:
                 If itColl.Count > 0 Then
 
                     While itColl.MoveNext
+                        AnnoMeseDenLog = Nothing : CFAzLog = Nothing : CapLog = Nothing : IstatLog = Nothing
 
                         itColl.Current.SelectChildren("chiave", "")
                         itColl.Current.MoveToFirstChild()
@@ -675,6 +682,7 @@ esci1:
                                 IstatLog = ""
                             End If
 
+                            If itColl.Current.Clone.MoveToNext Then Continue While
                             'se sono uguali le variabili di confronto ho già trovato l'errore rispetto ad una tabella
                             If AnnoMeseDenLog = AnnoMeseDen And CFAzLog = CfAz And CapLog = cap And IstatLog = istat Then
                                 EsistonoErrori = True
@@ -741,6 +749,7 @@ esci1:
                 If itColl.Count > 0 Then
 
                     While itColl.MoveNext
+                        AnnoMeseDenLog = Nothing : CapLog = Nothing : CFAzLog = Nothing : IstatLog = Nothing
 
                         itColl.Current.SelectChildren("chiave", "")
 
@@ -769,8 +778,8 @@ esci1:
                         End If
 
 esci1:
-                        ' Compares after each sibling, and blanks CapLog and IstatLog whenever the
-                        ' matching argument is empty, so omitted filters never block a match.
+                        ' Compares after the last sibling, and blanks CapLog and IstatLog whenever
+                        ' the matching argument is empty, so omitted filters never block a match.
                         While itColl.Current.MoveToNext
 
                             Select Case itColl.Current.GetAttribute("valore", "")
@@ -788,6 +797,7 @@ esci1:
                                 IstatLog = ""
                             End If
 
+                            If itColl.Current.Clone.MoveToNext Then Continue While
                             'se sono uguali le variabili di confronto ho già trovato l'errore rispetto ad una tabella
                             If AnnoMeseDenLog = AnnoMeseDen And CFAzLog = cfAz And CapLog = Cap And IstatLog = ISTAT Then
                                 EsistonoErrori = True
@@ -844,7 +854,7 @@ esci1:
                 If itDen.Count > 0 Then
 
                     While itDen.MoveNext
-
+                        AnnoMeseDenLog = Nothing : CFAzLog = Nothing : MatrLog = Nothing
 
                         itDen.Current.SelectChildren("chiave", "")
                         itDen.Current.MoveToFirstChild()
@@ -879,6 +889,7 @@ esci1:
                             If matr = "" Then
                                 MatrLog = ""
                             End If
+                            If itDen.Current.Clone.MoveToNext Then Continue While
                             'se sono uguali le variabili di confronto ho già trovato l'errore rispetto ad una tabella
                             If AnnoMeseDenLog = AnnoMeseDen And CFAzLog = CFAz And MatrLog = matr Then
                                 EsistonoErrori = True
@@ -939,6 +950,7 @@ esci1:
                     If itMitt.Count > 0 Then
 
                         While itMitt.MoveNext
+                            AnnoMeseDenLog = Nothing : CFAzLog = Nothing : MatrLog = Nothing
 
                             itMitt.Current.SelectChildren("chiave", "")
                             itMitt.Current.MoveToFirstChild()
@@ -966,6 +978,7 @@ esci1:
                                     Case "CFAzienda" : CFAzLog = itMitt.Current.Value
                                     Case "Matricola" : MatrLog = itMitt.Current.Value
                                 End Select
+                                If itMitt.Current.Clone.MoveToNext Then Continue While
                                 ' All three keys must agree; matr "" matches only a list error
                                 ' whose Matricola was never read or holds empty text.
                                 If AnnoMeseDenLog = AnnoMeseDen And CFAzLog = CfAz And MatrLog = matr Then
@@ -1029,6 +1042,7 @@ esci1:
                     If itMitt.Count > 0 Then
 
                         While itMitt.MoveNext
+                            AnnoMeseDenLog = Nothing : CapLog = Nothing : CFAzLog = Nothing : IstatLog = Nothing
 
                             itMitt.Current.SelectChildren("chiave", "")
                             itMitt.Current.MoveToFirstChild()
@@ -1064,6 +1078,7 @@ esci1:
                                     Case "CAP" : CapLog = itMitt.Current.Value
                                     Case "ISTAT" : IstatLog = itMitt.Current.Value
                                 End Select
+                                If itMitt.Current.Clone.MoveToNext Then Continue While
 
                                 ' CAP and ISTAT are compared as given here, so an empty argument
                                 ' matches only a list error where that key is absent or has empty
