@@ -47,6 +47,28 @@ Public Class Phase1Tests
         Assert.Equal({"2345678901", "VRDLGU75B02F205A", "46"}, {e2.GetAttribute("Matricola"), e2.GetAttribute("CFLavoratore"), e2.GetAttribute("riga")})
         Assert.Contains("Imponibile", e2.InnerText)
         Assert.NotNull(report.SelectSingleNode("/Elaborazione/Fine"))
+
+        ' An empty identifier element (<Matricola />) leaves the keys of the errors after it as they are.
+        Dim den As String = Path.Combine(Path.GetTempPath(), "Phase1Tests_" & Guid.NewGuid().ToString("N") & ".xml")
+        File.WriteAllText(den, Campione("EMensErrata.xml").Replace("<Matricola>12345ABCDE</Matricola>", "<Matricola />"))
+        Dim log As New StringWriter, vv As New Validatore.Validatore(Path.Combine(Radice, "Pubblicazione", "XSD", "EMens.xsd"))
+        Assert.False(vv.Validate(den, New Xml.XmlTextWriter(log)))
+        vv.Dispose()
+        report.LoadXml(log.ToString())
+        e2 = report.SelectSingleNode("/Elaborazione/Errori/Errore[contains(., 'Imponibile')]")
+        Assert.Equal({"2345678901", "VRDLGU75B02F205A"}, {e2.GetAttribute("Matricola"), e2.GetAttribute("CFLavoratore")})
+    End Sub
+
+    ''' <summary>Transform hands the stylesheet the user's codfisc, pin and classeut.</summary>
+    <Fact>
+    Public Sub Transform_PassesTheUsersParameters()
+        Dim xsl As String = Path.Combine(Path.GetTempPath(), "Phase1Tests_" & Guid.NewGuid().ToString("N") & ".xslt")
+        File.WriteAllText(xsl, "<xsl:stylesheet version=""1.0"" xmlns:xsl=""http://www.w3.org/1999/XSL/Transform""><xsl:output method=""text""/>" &
+            "<xsl:param name=""codfisc""/><xsl:param name=""pin""/><xsl:param name=""classeut""/>" &
+            "<xsl:template match=""/""><xsl:value-of select=""concat($codfisc, '|', $pin, '|', $classeut)""/></xsl:template></xsl:stylesheet>")
+        Dim sw As IO.TextWriter = New StringWriter
+        Assert.True(New Validatore.Transform(xsl).TransformXML(Path.Combine(Radice, "tests", "data", "EMensConCC.xml"), sw, "RSSMRA80A01H501U", "12345678", 0))
+        Assert.Equal("RSSMRA80A01H501U|12345678|0", sw.ToString())
     End Sub
 
     ''' <summary>

@@ -192,6 +192,13 @@ Public Class Phase3Tests
         Assert.Equal("12345678903", ext.CodiceFiscaleEsatto("12345678903"))
         Assert.Equal("", ext.CodiceFiscaleEsatto("12345678901"))
         Assert.Equal("", ext.CodiceFiscaleEsatto("RSSMRA80A01"))
+        ' Born this year: the birth date is in this year, not a hundred years before.
+        Dim cf As New INPSTOOLS.CodiceFiscale
+        For Each c As Char In "ABCDEFGHIJKLMNOPQRSTUVWXYZ"
+            cf.Codice_Fiscale = "RSSMRA" & Format(Now, "yy") & "A01H501" & c
+            If cf.Esatto Then Exit For
+        Next
+        Assert.Equal(New Date(Now.Year, 1, 1), cf.DataNascita)
 
         Assert.Equal("1234567860", ext.MatricolaEsatta("1234567860"))
         Assert.Equal("", ext.MatricolaEsatta("1234567890"))

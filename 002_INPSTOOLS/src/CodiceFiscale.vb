@@ -123,7 +123,7 @@ Public Class CodiceFiscale
         Dim nCurrentCentury As Integer = CDbl(Right(Format(nCurrentYear, "0000"), 2))
         nCentury = CDbl(Left(Format(nCurrentYear, "0000"), 2))
 
-        If nCentury * 100 + nYear + 1 <= nCurrentYear Then
+        If nCentury * 100 + nYear <= nCurrentYear Then
             Dim x As String = Format(nCentury, "00")
             sDate = x + Mid(m_sAppoCodFisc, 7, 2)
         Else
@@ -132,6 +132,8 @@ Public Class CodiceFiscale
             sDate = y + Mid(m_sAppoCodFisc, 7, 2)
         End If
 
+        ' An impossible day would roll into another date: it gives CDateZero instead.
+        If Val(Giorno()) < 1 Or Val(Giorno()) > Date.DaysInMonth(CInt(sDate), CInt(Mese())) Then Return CDateZero
         Return DateSerial(CDbl(sDate), CDbl(Mese()), CDbl(Giorno()))
     End Function
     Public Overloads Function CorrispondeCognome(ByVal sCognome As String) As Boolean
@@ -495,6 +497,8 @@ Public Class CodiceFiscale
     End Function
     Private Sub Inizializza()
         m_bPersonaFisica = True
+        m_bPersonaGiuridica = False
+        m_bVaticano = False
         m_bEsatto = False
         m_bInaccettabile = False
         m_bOmocodice = False

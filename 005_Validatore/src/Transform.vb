@@ -76,7 +76,7 @@ Public Class Transform
             End With
             ' The guard requires CF and Pin to be non-blank after trimming and classeUt to be 0 or
             ' more. With the defaults ("", "", -1) nothing is added. The parameters added are
-            ' codfisc and classeut, the latter as a boxed Short.
+            ' codfisc, pin and classeut, the last as a boxed Short.
             If Trim(CF) <> "" And Trim(Pin) <> "" And classeUt > -1 Then
                 With param
                     .Name = "codfisc"
@@ -84,6 +84,7 @@ Public Class Transform
                     xslargument.AddParam(.Name, "", .Value)
                     .Name = "pin"
                     .Value = Pin
+                    xslargument.AddParam(.Name, "", .Value)
                     .Name = "classeut"
                     .Value = classeUt
                     xslargument.AddParam(.Name, "", .Value)
@@ -105,9 +106,9 @@ Public Class Transform
 
             ''lancia evento di fine trasformazione
             datainizio = Date.Now
-            ' The file-name overloads report the stylesheet path here. Since TransformXML is
-            ' already True, the error flag is always False.
-            RaiseEvent TerminataTrasformazione(xslFileName.ToString, datainizio, Not TransformXML)
+            ' The file-name overloads report the transformed file here, as at the start. Since
+            ' TransformXML is already True, the error flag is always False.
+            RaiseEvent TerminataTrasformazione(xmlFileName.ToString, datainizio, Not TransformXML)
 
         Catch
             ' Rethrows with the original error details; the end event is not raised on failure.
@@ -160,6 +161,7 @@ Public Class Transform
                     xslargument.AddParam(.Name, "", .Value)
                     .Name = "pin"
                     .Value = Pin
+                    xslargument.AddParam(.Name, "", .Value)
                     .Name = "classeut"
                     .Value = classeUt
                     xslargument.AddParam(.Name, "", .Value)
@@ -229,6 +231,7 @@ Public Class Transform
                     xslargument.AddParam(.Name, "", .Value)
                     .Name = "pin"
                     .Value = Pin
+                    xslargument.AddParam(.Name, "", .Value)
                     .Name = "classeut"
                     .Value = classeUt
                     xslargument.AddParam(.Name, "", .Value)
@@ -244,8 +247,8 @@ Public Class Transform
 
             ''lancia evento di fine trasformazione
             datainizio = Date.Now
-            ' As in the first overload, reports the stylesheet path with a False error flag.
-            RaiseEvent TerminataTrasformazione(xslFileName.ToString, datainizio, Not TransformXML)
+            ' As in the first overload, reports the transformed file with a False error flag.
+            RaiseEvent TerminataTrasformazione(xmlFileName.ToString, datainizio, Not TransformXML)
 
         Catch
             Err.Raise(Err.Number, Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
@@ -297,6 +300,7 @@ Public Class Transform
                     xslargument.AddParam(.Name, "", .Value)
                     .Name = "pin"
                     .Value = Pin
+                    xslargument.AddParam(.Name, "", .Value)
                     .Name = "classeut"
                     .Value = classeUt
                     xslargument.AddParam(.Name, "", .Value)

@@ -38,9 +38,10 @@ Public Class Validatore
     Private CFLavoratore As String = ""
     Private CFCollaboratore As String = ""
     ''' <summary>
-    ''' Each flag flips on both the start tag and the end tag of the element with the matching name.
-    ''' It is therefore True only while the reader is inside that element, so the element's text
-    ''' node goes to the matching field.
+    ''' Each flag flips on both the start tag and the end tag of the element with the matching name;
+    ''' an empty element such as &lt;Matricola /&gt;, which has no end tag, leaves it as it is. It is
+    ''' therefore True only while the reader is inside that element, so the element's text node goes
+    ''' to the matching field.
     ''' </summary>
     Private swMatricola As Boolean = False
     Private swAnnoMese As Boolean = False
@@ -258,15 +259,15 @@ Public Class Validatore
                 Case "Collaboratore"
                     CFCollaboratore = ""
                 Case "CFAzienda"
-                    swCFAzienda = Not swCFAzienda
+                    If Not vr.IsEmptyElement Then swCFAzienda = Not swCFAzienda
                 Case "AnnoMeseDenuncia"
-                    swAnnoMese = Not swAnnoMese
+                    If Not vr.IsEmptyElement Then swAnnoMese = Not swAnnoMese
                 Case "Matricola"
-                    swMatricola = Not swMatricola
+                    If Not vr.IsEmptyElement Then swMatricola = Not swMatricola
                 Case "CFLavoratore"
-                    swCFLavoratore = Not swCFLavoratore
+                    If Not vr.IsEmptyElement Then swCFLavoratore = Not swCFLavoratore
                 Case "CFCollaboratore"
-                    swCFCollaboratore = Not swCFCollaboratore
+                    If Not vr.IsEmptyElement Then swCFCollaboratore = Not swCFCollaboratore
                 ' A text node's value goes to the first field whose flag is on, checked in this
                 ' order. For example, with only swMatricola on, the text becomes Matricola.
                 Case ""
