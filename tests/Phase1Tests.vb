@@ -72,6 +72,34 @@ Public Class Phase1Tests
         Assert.Matches("46\t32\t2005-03\t01234567897\t2345678901\tVRDLGU75B02F205A\t\tThe 'Imponibile' element", testo)
     End Sub
 
+    ''' <summary>
+    ''' SchemaOK as Main runs it: a schema that cannot be loaded fails the phase without keeping the
+    ''' log open, so the next validation in the session writes it again.
+    ''' </summary>
+    <Fact>
+    Public Sub SchemaOK_SchemaNonCaricato_IlLogRestaScrivibile()
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "Phase1Tests_" & Guid.NewGuid().ToString("N"))
+        Dim xslt As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Controlli", "XSLT")
+        Directory.CreateDirectory(dir)
+        Directory.CreateDirectory(xslt)
+        File.Copy(Path.Combine(Radice, "Pubblicazione", "XSLT", "EMens_TCTL.xslt"), Path.Combine(xslt, "EMens_TCTL.xslt"), True)
+        Dim frm As New SOLTEVO.Main
+        Dim campo As Action(Of String, String) = Sub(nome, valore) GetType(SOLTEVO.Main).GetField(nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frm, valore)
+        campo("m_NomeFile", Path.Combine(Radice, "tests", "data", "EMensConCC.xml"))
+        campo("NomeFileTCTL", Path.Combine(dir, "EMensConCC_TCTL.xml"))
+        campo("NomefileLOG", Path.Combine(dir, "LogVal.xml"))
+        campo("NomefileXSD_Local", Path.Combine(dir, "EMens.xsd"))
+        Dim schemaOK As Reflection.MethodInfo = GetType(SOLTEVO.Main).GetMethod("SchemaOK", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        ' The program's message waits for a click: the timer closes it.
+        Dim attesa As New Timer With {.Interval = 500, .Enabled = True}
+        AddHandler attesa.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot frm).ToList().ForEach(Sub(f) f.Close())
+        Assert.False(schemaOK.Invoke(frm, Nothing))
+        campo("NomefileXSD_Local", Path.Combine(Radice, "Pubblicazione", "XSD", "EMens.xsd"))
+        Assert.True(schemaOK.Invoke(frm, Nothing))
+        attesa.Dispose()
+        frm.Dispose()
+    End Sub
+
     ''' <summary>The schema's other rules: each change of the valid file gives one Errore naming the fault.</summary>
     <Theory>
     <InlineData("<AnnoMeseDenuncia>2005-03<", "<AnnoMeseDenuncia>2005-3<", "AnnoMeseDenuncia")>

@@ -82,6 +82,28 @@ Public Class Phase3Tests
         Assert.Equal(0, possibili(0).OwnerDocument.SelectNodes("*//Errore[@gravita != '1']").Count)
     End Sub
 
+    ''' <summary>
+    ''' Phase 3 as Main runs it when the controls cannot run (their stylesheet is missing): the
+    ''' phase ends in red and Esci and Continua take input again.
+    ''' </summary>
+    <Fact>
+    Public Sub Fase3_ControlliNonEseguiti_FaseInRossoConEsciEContinua()
+        Dim frm As New SOLTEVO.Main
+        Dim campo As Action(Of String, String) = Sub(nome, valore) GetType(SOLTEVO.Main).GetField(nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frm, valore)
+        campo("NomefileCC", Dati("pulito_CC.xml"))
+        campo("NomefileLOG", LogVal)
+        campo("NomefileXSL_Local", IO.Path.Combine(Base, "Controlli", "XSLT", "Manca.xslt"))
+        ' The program's message waits for a click: the timer closes it.
+        Dim attesa As New Timer With {.Interval = 500, .Enabled = True}
+        AddHandler attesa.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot frm).ToList().ForEach(Sub(f) f.Close())
+        GetType(SOLTEVO.Main).GetMethod("Elaborazione", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {"3"})
+        attesa.Dispose()
+        Assert.True(frm.Controls.Find("btnEsci", True)(0).Enabled)
+        Assert.True(frm.Controls.Find("btnContinua", True)(0).Enabled)
+        Assert.Equal(": presenti errori nel file.", frm.Controls.Find("lblControllo", True)(0).Text)
+        frm.Dispose()
+    End Sub
+
     <Fact>
     Public Sub LogControlli_MostraGliErrori_ConGravita1SoloIPossibili()
         Controlla("tuttoerrato_CC.xml")

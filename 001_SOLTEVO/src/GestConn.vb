@@ -87,12 +87,10 @@ Public Class GestConn
                 With iterator
                     .MoveNext()
                     Dim nome As String
-                    ' The first child's value goes to m_UserName whatever its name, and the loop
-                    ' then reads only the following siblings by name. SalvaFile writes Utente
-                    ' first, so a saved file loads correctly. Unknown element names are skipped.
+                    ' The loop reads the children by name from the first, whatever their order.
+                    ' Unknown element names are skipped.
                     .Current.MoveToFirstChild()
-                    m_UserName = .Current.Value
-                    While .Current.MoveToNext()
+                    Do
                         nome = .Current.Name
                         Select Case nome
                             Case "Utente"
@@ -104,7 +102,7 @@ Public Class GestConn
                             Case "NumeroPorta"
                                 m_NumeroPorta = .Current.Value
                         End Select
-                    End While
+                    Loop While .Current.MoveToNext()
                 End With
             End If
 
@@ -171,9 +169,8 @@ Public Class GestConn
 
     ''' <summary>
     ''' Writes a new document with an ISO-8859-1 declaration and the four values under Connessione,
-    ''' replacing any existing file. On failure it clears all fields and re-raises the error with
-    ''' the source prefixed "GestConn:SalvaFile--&gt;". The error therefore reaches btnOK_Click, and
-    ''' the line after its call is skipped.
+    ''' replacing any existing file. On failure it clears all fields, shows the error with the
+    ''' source prefixed "GestConn:SalvaFile--&gt;" and returns False.
     ''' </summary>
     Private Function SalvaFile() As Boolean
         Dim ret As Boolean = False
@@ -185,8 +182,7 @@ Public Class GestConn
             Dim nodeRoot As XmlNode = doc.CreateNode(XmlNodeType.Element, "Connessione", "")
             With nodeRoot
                 ' InsertBefore with a Nothing reference appends the node at the end, so the
-                ' children keep the order Utente, Dominio, NomeServer, NumeroPorta that Display
-                ' relies on.
+                ' children keep the order Utente, Dominio, NomeServer, NumeroPorta.
                 With .InsertBefore(doc.CreateNode(XmlNodeType.Element, "Utente", ""), Nothing)
                     .InsertBefore(doc.CreateTextNode(m_UserName), Nothing)
                 End With
@@ -213,7 +209,7 @@ Public Class GestConn
             m_NumeroPorta = ""
             m_Password = ""
             ret = False
-            Err.Raise(Err.Number, "GestConn:SalvaFile-->" & Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
+            MsgBox("GestConn:SalvaFile-->" & Err.Source & " " & Err.Description, MsgBoxStyle.Critical)
         End Try
         Return ret
     End Function

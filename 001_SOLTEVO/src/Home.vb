@@ -22,6 +22,7 @@ Public Class Home
         ' ShowDialog blocks until Main is closed, so the home screen cannot be used in the
         ' meantime.
         Mymain.ShowDialog()
+        Mymain.Dispose()
     End Sub
 
     Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -58,6 +59,7 @@ Public Class Home
         'chiama form Utility da menù principale
         Dim MyUtility As New Utility
         MyUtility.ShowDialog()
+        MyUtility.Dispose()
     End Sub
 
     Private Sub btnEsc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEsc.Click

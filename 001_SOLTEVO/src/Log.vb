@@ -99,10 +99,11 @@ Public Class Log
         Dim xPath As System.Xml.XPath.XPathNavigator = xmlDoc.CreateNavigator()
 
         Dim xsl As New System.Xml.Xsl.XslTransform()
+        Dim writer As System.Xml.XmlTextWriter
 
         Try
             xsl.Load(strStyleLog)
-            Dim writer As New System.Xml.XmlTextWriter(strFileLog, swXML)
+            writer = New System.Xml.XmlTextWriter(strFileLog, swXML)
             ' Only the declaration stylesheet receives the NomeFile argument.
             If idFase = cstFaseDistinta Then
                 xsl.Transform(xPath, argsToXSLT, writer, Nothing)
@@ -120,6 +121,9 @@ Public Class Log
             retVal = True
         Catch ex As Exception
             retVal = False
+            ' A failed transform leaves the writer open; closing it lets the next report
+            ' overwrite the file.
+            If Not writer Is Nothing Then writer.Close()
             ' In VB, Err is filled from the caught exception, and 16 is MsgBoxStyle.Critical.
             MsgBox("errore n." & Err.Number & "Err.Description: " & Err.Description & "Err.Source : " & Err.Source & "Err.HelpFile : " & Err.HelpFile, 16)
         End Try
@@ -144,8 +148,8 @@ Public Class Log
 
         lblVers.Left = Me.Width - lblVers.Width - 20
 
-        wbLog.Top = Me.Top + PicEmens.Height + 5
-        wbLog.Left = Me.Left
+        wbLog.Top = PicEmens.Top + PicEmens.Height + 5
+        wbLog.Left = 0
         wbLog.Width = Me.Width
         wbLog.Height = Me.Height - btnEsc.Height - PicEmens.Height - 40
 

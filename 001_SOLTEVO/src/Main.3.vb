@@ -381,6 +381,8 @@ Partial Public Class Main
                 ' Second attempt, with an explicitly assigned XmlUrlResolver; a failure here is
                 ' treated as a sign that a proxy is needed.
                 bRes = True
+                ' Cleared so that only a failure of this attempt opens the connection dialog.
+                lngErr = 0
                 Try
                     doc.XmlResolver = New System.Xml.XmlUrlResolver
                     doc.Load(NomefileIndex)
@@ -660,7 +662,7 @@ Partial Public Class Main
                 Dim myNavigator As XPathNavigator = doc1.CreateNavigator
                 Dim xpath As XPathExpression
                 ' Only the children of the root Connessione element are read; their order does not
-                ' matter, except for the first child.
+                ' matter.
                 xpath = myNavigator.Compile("/Connessione")
                 Dim nodes As XPathNodeIterator = myNavigator.Select(xpath)
 
@@ -671,13 +673,9 @@ Partial Public Class Main
                         ' moved through its children.
                         .MoveNext()
                         .Current.MoveToFirstChild()
-                        ' The first child's value is stored as the user name whatever its element
-                        ' name. If that first child is not Utente, a later Utente element
-                        ' overwrites it, but the value stays in m_UserName when no Utente follows.
-                        m_UserName = .Current.Value
-                        ' Walks the remaining siblings and dispatches on the element name; unknown
-                        ' names are ignored.
-                        Do While .Current.MoveToNext()
+                        ' Walks the children from the first and dispatches on the element name;
+                        ' unknown names are ignored.
+                        Do
                             NomeNodo = .Current.Name
                             If NomeNodo = "Utente" Then
                                 m_UserName = .Current.Value
@@ -688,7 +686,7 @@ Partial Public Class Main
                             ElseIf NomeNodo = "NumeroPorta" Then
                                 m_NumeroPorta = .Current.Value
                             End If
-                        Loop
+                        Loop While .Current.MoveToNext()
                     End With
                 End If
             End If
@@ -767,11 +765,12 @@ Partial Public Class Main
             Case "3"
                 DisplayFase(3, 0)
                 ' ControlliOK returns a severity level that is also kept in m_Gravita; 0 continues
-                ' to phase 4, 1 ends the chain with the btn_CCGest button hidden.
+                ' to phase 4, 1 ends the chain with the btn_CCGest button hidden, 4 (the controls
+                ' could not run) ends it in red.
                 m_Gravita = ControlliOK()
                 ' The codes passed to DisplayFase follow the level: 1 for a clean pass, 3 for
                 ' level 1 or for transmittable level-3 data, 2 for level-3 data that cannot be
-                ' transmitted.
+                ' transmitted and for a check that could not run.
                 Select Case m_Gravita
                     Case 0
                         DisplayFase(3, 1)
@@ -782,7 +781,11 @@ Partial Public Class Main
                         DisplayFase(3, 3)
                         Cursor = Cursors.Default
                         btn_CCGest.Visible = False
-                    Case 2
+                    Case 2, 4
+                        btnEsci.Enabled = True
+                        btnContinua.Enabled = True
+                        DisplayFase(3, 2)
+                        Cursor = Cursors.Default
                     Case 3
                         btnEsci.Enabled = True
                         btnContinua.Enabled = True

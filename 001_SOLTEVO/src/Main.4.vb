@@ -214,7 +214,9 @@ Partial Public Class Main
         Dim NomeTemp As String
         SaveFileDialog1.CheckPathExists = True
         SaveFileDialog1.ValidateNames = True
-        SaveFileDialog1.OverwritePrompt = False
+        ' A file of the same name in the chosen folder is replaced once the dialog's prompt is
+        ' confirmed.
+        SaveFileDialog1.OverwritePrompt = True
         SaveFileDialog1.Title = "Salvataggio file EMens elaborato "
 
         SaveFileDialog1.InitialDirectory = System.IO.Path.GetDirectoryName(Nomefile)
@@ -245,7 +247,7 @@ Partial Public Class Main
         If System.IO.Path.GetFileName(NomeTemp).ToUpper = _
            System.IO.Path.GetFileName(Nomefile).ToUpper Then
             If Not (Nomefile.ToUpper = NomeTemp.ToUpper) Then
-                System.IO.File.Copy(Nomefile, NomeTemp)
+                System.IO.File.Copy(Nomefile, NomeTemp, True)
                 If System.IO.File.Exists(NomeTemp) Then
                     Nomefile = NomeTemp
                     bOK = True
@@ -603,9 +605,10 @@ Partial Public Class Main
             NomeFileDaValidare = m_NomeFile
         End If
 
+        Dim Xtw As XmlTextWriter
         Try
             ' Open stream and write log data.
-            Dim Xtw As New XmlTextWriter(NomefileLOG, System.Text.Encoding.UTF8)
+            Xtw = New XmlTextWriter(NomefileLOG, System.Text.Encoding.UTF8)
             ' The validator is built from the local schema NomefileXSD_Local. It is held in the
             ' field vv and disposed after the Try, whatever the outcome.
             vv = New Validatore.Validatore(Me.NomefileXSD_Local)
@@ -628,6 +631,9 @@ Partial Public Class Main
             ' btn_V.
             b_DaErrore = True
             bOk = False
+            ' The log is closed here too, for a schema that cannot be loaded leaves no validator
+            ' to close it, and the next validation rewrites the same file.
+            If Not Xtw Is Nothing Then Xtw.Close()
 
         End Try
 
@@ -657,11 +663,12 @@ Partial Public Class Main
 
         Dim sPath As String = System.AppDomain.CurrentDomain.BaseDirectory
         Dim nomefileXSL As String = System.IO.Path.Combine(sPath, "Controlli\XSLT\EMens_TCTL.xslt")
+        Dim sw As System.IO.StreamWriter
         Try
 
             ' The StreamWriter is opened with append set to False, so NomeFileTCTL is rewritten
             ' from scratch on every run.
-            Dim sw As New System.IO.StreamWriter(NomeFileTCTL, False, System.Text.Encoding.UTF8)
+            sw = New System.IO.StreamWriter(NomeFileTCTL, False, System.Text.Encoding.UTF8)
             tr = New Validatore.Transform(nomefileXSL)
             If IsNothing(tr) = False Then
 
@@ -683,9 +690,11 @@ Partial Public Class Main
 
         Catch
             ' Any exception is cleared and turned into False without a message. SchemaOK then
-            ' validates the original file instead.
+            ' validates the original file instead. The writer is closed, so the next run can
+            ' rewrite NomeFileTCTL.
             Err.Clear()
             ImpostaTCTL = False
+            If Not sw Is Nothing Then sw.Close()
 
         End Try
         Me.Refresh()

@@ -31,6 +31,9 @@ Partial Public Class Main
         Catch
             Err.Clear()
             ImpostaQuanteDenunce = False
+        Finally
+            ' Still open only when the transform failed; closing it frees NomeFileOK.
+            If Not nSW Is Nothing Then nSW.Close()
         End Try
         ' Repaints the form after the transform, which may have run long on the UI thread.
         Me.Refresh()
@@ -41,8 +44,8 @@ Partial Public Class Main
     ''' <summary>
     ''' Builds the error log from NomefileCC using NomefileXSL_Local, then grades it. Returns 0 when
     ''' there are no errors, 1 when there are only informational ones and 3 when at least one is
-    ''' serious (PresentiErrori codes). Returns 4 when an exception occurs, and sets b_DaErrore in
-    ''' that case.
+    ''' serious (PresentiErrori codes). Returns 4 when the transform fails or an exception occurs,
+    ''' and sets b_DaErrore in that case.
     ''' </summary>
     Private Function ControlliOK() As Integer
         Dim nSW As System.IO.StreamWriter
@@ -61,6 +64,10 @@ Partial Public Class Main
                     nSW.Close()
                     nSW = Nothing
                     ControlliOK = PresentiErrori(NomefileLOG)
+                Else
+                    ' A log the transform did not complete cannot be graded.
+                    ControlliOK = 4
+                    b_DaErrore = True
                 End If
             End If
         Catch
@@ -75,6 +82,10 @@ Partial Public Class Main
             ' Uses 4 so a crash can be told apart from the grading codes 0, 1 and 3.
             ControlliOK = 4
             b_DaErrore = True
+        Finally
+            ' Still open only when the transform failed; closing it lets the next run rewrite the
+            ' log.
+            If Not nSW Is Nothing Then nSW.Close()
         End Try
         If Not tr Is Nothing Then tr.Dispose()
     End Function
@@ -108,6 +119,9 @@ Partial Public Class Main
             MsgBox(String.Concat(strErr), MsgBoxStyle.Critical)
             b_DaErrore = True
             InserisciCarContr = False
+        Finally
+            ' Still open only when the transform failed; closing it frees NomefileCC.
+            If Not nSW Is Nothing Then nSW.Close()
         End Try
         Me.Refresh()
 
@@ -410,6 +424,7 @@ Partial Public Class Main
             'CREAZIONE FILE ESATTO
             If CreaFiles_Esatto_Errato Then
                 nSW = New System.IO.StreamWriter(NomefileSenzaErrori, False, System.Text.Encoding.UTF8)
+                tr.Dispose()
                 tr = New Validatore.Transform(nomeXSLtmp)
                 If Not IsNothing(tr) Then
                     If tr.TransformXML(NomefileCC, nSW, , , -1) Then
@@ -435,6 +450,9 @@ Partial Public Class Main
 
         Catch
             CreaFiles_Esatto_Errato = False
+        Finally
+            ' Still open only when a transform failed; closing it frees that split file.
+            If Not nSW Is Nothing Then nSW.Close()
         End Try
         Me.Refresh()
         If Not tr Is Nothing Then tr.Dispose()

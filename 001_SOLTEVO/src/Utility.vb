@@ -190,12 +190,10 @@ Public Class Utility
                     Dim strEl As String
                     With m_XPathNodeIterator_PAR
                         .MoveNext()
-                        ' The first child's value is stored as Utente whatever its name. The loop
-                        ' then checks the following siblings by name, so a later Utente element
-                        ' overrides it, and unknown names are ignored.
+                        ' The loop checks the children by name from the first, and unknown names
+                        ' are ignored.
                         .Current.MoveToFirstChild()
-                        Utente = .Current.Value
-                        While .Current.MoveToNext()
+                        Do
                             strEl = .Current.Name
                             If strEl = "Utente" Then
                                 Utente = .Current.Value
@@ -206,7 +204,7 @@ Public Class Utility
                             ElseIf strEl = "NumeroPorta" Then
                                 Porta = .Current.Value
                             End If
-                        End While
+                        Loop While .Current.MoveToNext()
                     End With
                 End If
             End If
