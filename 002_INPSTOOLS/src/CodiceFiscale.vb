@@ -132,8 +132,8 @@ Public Class CodiceFiscale
             sDate = y + Mid(m_sAppoCodFisc, 7, 2)
         End If
 
-        ' An impossible day would roll into another date: it gives CDateZero instead.
-        If Val(Giorno()) < 1 Or Val(Giorno()) > Date.DaysInMonth(CInt(sDate), CInt(Mese())) Then Return CDateZero
+        ' An impossible month or day would roll into another date: it gives CDateZero instead.
+        If Val(Mese()) < 1 OrElse Val(Giorno()) < 1 OrElse Val(Giorno()) > Date.DaysInMonth(CInt(sDate), CInt(Mese())) Then Return CDateZero
         Return DateSerial(CDbl(sDate), CDbl(Mese()), CDbl(Giorno()))
     End Function
     Public Overloads Function CorrispondeCognome(ByVal sCognome As String) As Boolean
