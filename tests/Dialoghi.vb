@@ -27,4 +27,9 @@ Friend Module Dialoghi
         chiamante.Dispose()
     End Function
 
+    ''' <summary>Raises the Click event of a control that has no PerformClick, as a mouse click does.</summary>
+    Friend Sub Clicca(ByVal c As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, New Object() {EventArgs.Empty})
+    End Sub
+
 End Module

@@ -1,9 +1,9 @@
 ''' <summary>
-''' J8, L1, L2, L4, L5: the controls stylesheet, its views, the split into correct and wrong parts
-''' and the library checks they call. The published files are copied from Pubblicazione into
-''' BaseDirectory\Controlli. The controls log goes where FenviRioErr reads it, BaseDirectory &amp;
-''' "Temp\LogVal.xml": the test host's BaseDirectory has no trailing separator, so there that is
-''' a folder beside BaseDirectory.
+''' J8, L1, L2, L4, L5: the controls stylesheet, its views, the split into correct and wrong parts,
+''' the Gest and GestCC dialogs and the library checks they call. The published files are copied
+''' from Pubblicazione into BaseDirectory\Controlli. The controls log goes where FenviRioErr reads
+''' it, BaseDirectory &amp; "Temp\LogVal.xml": the test host's BaseDirectory has no trailing
+''' separator, so there that is a folder beside BaseDirectory.
 ''' </summary>
 Public Class Phase3Tests
 
@@ -152,6 +152,69 @@ Public Class Phase3Tests
         ' Everything is in the wrong part, marked or not.
         Assert.Equal(4, doc.SelectNodes("//DenunciaIndividuale").Count)
     End Sub
+
+    ''' <summary>Gest on the wrong part of a file whose sender is wrong, with a correct part that
+    ''' cannot be read: the sender shows among the wrong data only.</summary>
+    <Fact>
+    Public Sub Gest_MittenteErrato_SoloTraIDatiErrati()
+        Controlla("tuttoerrato_CC.xml")
+        Dim errato As String = IO.Path.Combine(Base, "GestErr", "gest_Errato.xml")
+        Trasforma("EMens_SiERR.xslt", Dati("tuttoerrato_CC.xml"), errato)
+        Dim g As New SOLTEVO.Gest, visibili As String = ""
+        Assert.True(Rispondi(g, Sub()
+                                    For Each nome As String In {"lblMittOK", "lblMittEsatto", "lblMittKO"}
+                                        visibili &= nome & "=" & g.Controls.Find(nome, True)(0).Visible & ";"
+                                    Next
+                                    CType(g.Controls.Find("btnEsc", True)(0), Button).PerformClick()
+                                End Sub, Sub() g.Display(errato, IO.Path.Combine(Base, "GestErr", "assente.xml"), LogVal, "tuttoerrato.xml")))
+        Assert.Equal("lblMittOK=False;lblMittEsatto=False;lblMittKO=True;", visibili)
+    End Sub
+
+    ''' <summary>GestCC: deleting the third of the codes 2B 3A 2B saves 2B 3A; a save that fails
+    ''' is not taken for done, so the dialog does not go on.</summary>
+    <Fact>
+    Public Sub GestCC_EliminaUnCodice_ESalvataggioFallito()
+        Dim cc As String = CopiaConCodici()
+        Assert.True(ModificaCC(cc, Sub(gc)
+                                       Clicca(gc.Controls.Find("CA2", True)(0))
+                                       CType(gc.Controls.Find("btnElimina", True)(0), Button).PerformClick()
+                                   End Sub))
+        Dim carContr = CType(New TorviLor.LocalEMENS(cc).ListaAziende(0).ListeDenunceIndividuali(0), TorviLor.ListaDenunceIndividuali).CaratteristicheContributive
+        Assert.Equal("2B3A", carContr.StringaCA)
+
+        cc = CopiaConCodici()
+        Assert.False(ModificaCC(cc, Sub(gc) IO.Directory.Delete(IO.Path.GetDirectoryName(cc), True)))
+    End Sub
+
+    ''' <summary>A clean sample whose first list has the codes 2B 3A 2B, in a folder of its own.</summary>
+    Private Shared Function CopiaConCodici() As String
+        Dim cc As String = IO.Path.Combine(Base, "GestCC", Guid.NewGuid().ToString("N"), "cc_CC.xml")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(cc))
+        IO.File.WriteAllText(cc, IO.File.ReadAllText(Dati("pulito_CC.xml")).Replace("<CA>3A</CA>", "<CA>2B</CA><CA>3A</CA><CA>2B</CA>"))
+        Return cc
+    End Function
+
+    ''' <summary>Opens GestCC on the file, picks the first row, runs modifica, saves with OK and goes
+    ''' on with Continua; returns Continua. The clicks run after the timer's tick, so that it can
+    ''' close a message they show; an error they raise closes the dialog and fails the test.</summary>
+    Private Shared Function ModificaCC(ByVal cc As String, ByVal modifica As Action(Of SOLTEVO.GestCC)) As Boolean
+        Dim gc As New SOLTEVO.GestCC, errore As Exception = Nothing
+        Assert.True(Rispondi(gc, Sub() gc.BeginInvoke(Sub()
+                                                          Try
+                                                              Dim lista As ListView = gc.Controls.Find("list", True)(0)
+                                                              lista.Items(0).Selected = True
+                                                              Clicca(lista)
+                                                              modifica(gc)
+                                                              CType(gc.Controls.Find("btnOkCC", True)(0), Button).PerformClick()
+                                                              CType(gc.Controls.Find("btnContinua", True)(0), Button).PerformClick()
+                                                          Catch ex As Exception
+                                                              errore = ex
+                                                              gc.Close()
+                                                          End Try
+                                                      End Sub), Sub() gc.Display(cc)))
+        Assert.Null(errore)
+        Return gc.Continua
+    End Function
 
     <Fact>
     Public Sub FenviRioErr_RisponePerOgniLivelloDelLog()

@@ -36,15 +36,15 @@ Public Class CryptClass
 		Dim StrmDest As Stream
 
 		StrmSrc = File.OpenRead(NameFileSrc)
-		StrmDest = File.Create(NameFileDest)
 
 		Try
+			StrmDest = File.Create(NameFileDest)
 			Return ExecuteCrypt(StrmSrc, StrmDest)
 		Catch
 			ExecuteCrypt = False
 			Err.Raise(Err.Number, Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
 		Finally
-			StrmDest.Close()
+			If StrmDest IsNot Nothing Then StrmDest.Close()
 			StrmSrc.Close()
 		End Try
 	End Function 'ExecuteCrypt
@@ -93,15 +93,15 @@ Public Class CryptClass
 		Dim StrmDest As Stream
 
 		StrmSrc = File.OpenRead(NameFileSrc)
-		StrmDest = File.Create(NameFileDest)
 
 		Try
+			StrmDest = File.Create(NameFileDest)
 			Return ExecuteDecrypt(StrmSrc, StrmDest)
 		Catch
 			ExecuteDecrypt = False
 			Err.Raise(Err.Number, Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
 		Finally
-			StrmDest.Close()
+			If StrmDest IsNot Nothing Then StrmDest.Close()
 			StrmSrc.Close()
 		End Try
 	End Function 'ExecuteDecrypt

@@ -110,12 +110,13 @@ Public Class Gest
         End If
 
         lblMittEsatto.Text = iMittOK.ToString
+        ' The one sender shows by its caption in one panel: the valid one, or else the wrong one.
         If iMittOK > 0 Then
             lblMittOK.Visible = True
             lblMittKO.Visible = False
         Else
-            lblMittEsatto.Visible = True
-            lblMittErrato.Visible = False
+            lblMittOK.Visible = False
+            lblMittKO.Visible = True
         End If
         ' Each count is written even when it is zero, but a zero hides both the number and its
         ' caption, so the panel shows only the categories that have records.

@@ -22,7 +22,8 @@ Public Class GestCC
     ''' </summary>
     Private m_CarContr As TorviLor.CaratteristicheContributive
     ''' <summary>
-    ''' Text CaricaListeDenLav puts in txtMsg when m_bFileElaborabile is False.
+    ''' Message assembled in Display that CaricaListeDenLav puts in txtMsg when m_bFileElaborabile
+    ''' is False.
     ''' </summary>
     Private msgAssentiCC As String
     ''' <summary>
@@ -57,8 +58,8 @@ Public Class GestCC
     ''' </summary>
     Private m_bContinua As Boolean
     ''' <summary>
-    ''' btnContinua calls UpdateCC only when this is True. Compila resets it to False after a
-    ''' successful save.
+    ''' btnContinua calls UpdateCC only when this is True. Compila sets it when it writes an edit
+    ''' into m_CarContr and resets it to False after a successful save.
     ''' </summary>
     Private m_bDaSalvare As Boolean = False
     ''' <summary>
@@ -121,6 +122,8 @@ Public Class GestCC
         msgOkCC += "se gli errori riscontrati sono riconducibili ad un mancato aggiornamento dell'inquadramento aziendale," + vbNewLine
         msgOkCC += "è possibile modificare provvisoriamente i Codici Autorizzazione. " + vbNewLine
         msgOkCC += "Ciò in attesa che la sede competente aggiorni effettivamente la posizione aziendale. "
+        msgAssentiCC = " ATTENZIONE: mancano le caratteristiche contributive di una o più posizioni," + vbNewLine
+        msgAssentiCC += "non è possibile proseguire con l'elaborazione del file. "
 
         m_nomeFileCC = NomeFileCC
         m_Dati = New TorviLor.LocalEMENS(m_nomeFileCC)
@@ -335,6 +338,7 @@ Public Class GestCC
                 btnOkCC.Enabled = False
             End If
         End If
+        Return bOK
 
     End Function
     ''' <summary>
@@ -433,7 +437,8 @@ Public Class GestCC
 
     ''' <summary>
     ''' Does nothing when no characteristics are selected. After a successful UpdateCC the group box
-    ''' is cleared. btnOkCC then reloads the list so the row shows the saved values.
+    ''' is cleared. btnOkCC then reloads the list so the row shows the saved values. A failed save
+    ''' is shown and stays pending, so btnContinua tries it again.
     ''' </summary>
     Private Function Compila()
         If Not m_CarContr Is Nothing Then
@@ -441,11 +446,16 @@ Public Class GestCC
                 .CSC = m_CSC
                 .StringaCA = m_StringaCa
             End With
+            m_bDaSalvare = True
 
-            If m_Dati.UpdateCC(m_nomeFileCC) Then
-                ReimpostaCC()
-                m_bDaSalvare = False
-            End If
+            Try
+                If m_Dati.UpdateCC(m_nomeFileCC) Then
+                    ReimpostaCC()
+                    m_bDaSalvare = False
+                End If
+            Catch
+                MsgBox("Impossibile salvare il file: " & Err.Description, MsgBoxStyle.Critical)
+            End Try
 
         End If
     End Function
@@ -612,18 +622,23 @@ Public Class GestCC
         Me.Close()
     End Sub
     ''' <summary>
-    ''' Saves only when changes are pending. A failed UpdateCC makes Continua False, but the form
-    ''' still closes.
+    ''' Saves only when changes are pending. A failed UpdateCC is shown and makes Continua False,
+    ''' but the form still closes.
     ''' </summary>
     Private Sub btnContinua_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnContinua.Click
 
         ' Effettua un UPDATE del file solo se ci sono delle modifiche
         If m_bDaSalvare Then
-            If m_Dati.UpdateCC(m_nomeFileCC) Then
-                m_bContinua = True
-            Else
+            Try
+                If m_Dati.UpdateCC(m_nomeFileCC) Then
+                    m_bContinua = True
+                Else
+                    m_bContinua = False
+                End If
+            Catch
                 m_bContinua = False
-            End If
+                MsgBox("Impossibile salvare il file: " & Err.Description, MsgBoxStyle.Critical)
+            End Try
         Else
             m_bContinua = True
         End If
@@ -1068,19 +1083,17 @@ Public Class GestCC
     End Sub
 
     ''' <summary>
-    ''' Removes the highlighted code from the display text and the joined string, then redisplays
-    ''' from m_StringaCa. Replace removes every occurrence, so a code present twice disappears
-    ''' completely.
+    ''' Removes the highlighted code, at its own position, from the joined string, then rebuilds
+    ''' the display text and the boxes from it. A code present twice loses only the highlighted
+    ''' copy.
     ''' </summary>
     Private Sub btnElimina_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnElimina.Click
-        Dim stringa As String
         Dim appo As String
         If m_index <> 99 Then
-            stringa = m_CA(m_index)
-            appo = txtStringaCA.Text.Replace(stringa, "")
-            txtStringaCA.Text = appo
+            ' Emptied so that ImpostaTxtCA rebuilds it below.
+            txtStringaCA.Text = ""
 
-            appo = m_StringaCa.Replace(stringa, "")
+            appo = m_StringaCa.Remove(m_index * 2, 2)
             m_StringaCa = appo
             If appo.Length > 0 Then
 
@@ -1100,7 +1113,9 @@ Public Class GestCC
                 InizializzaGBCC()
 
             End If
-            ImpostaTxtCA(m_StringaCa)
+            ' Both strings empty: ImpostaTxtCA rebuilds them from appo.
+            m_StringaCa = ""
+            ImpostaTxtCA(appo)
         End If
 
     End Sub

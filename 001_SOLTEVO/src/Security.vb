@@ -4,21 +4,24 @@ Imports System.Security.Cryptography
 Public Class Security
 
 	Public Function GeneraEMens(ByVal NameFileSrc As String, ByVal NameFileDest As String) As Boolean
+		Dim strmFileSrc As Stream
+		Dim strmFileDest As Stream
 		Try
 			Dim fs As New ZipClass
-			Dim strmFileSrc As Stream = File.OpenRead(NameFileSrc)
-			Dim strmFileDest As Stream = File.Create(NameFileDest)
+			strmFileSrc = File.OpenRead(NameFileSrc)
+			strmFileDest = File.Create(NameFileDest)
 
 			GeneraEMens = Me.GeneraEMens(NameFileSrc, strmFileSrc, strmFileDest)
 			strmFileDest.Flush()
-			strmFileDest.Close()
-			strmFileSrc.Close()
 			fs = Nothing
 		Catch
 			GeneraEMens = False
 			With Err()
 				.Raise(.Number, .Source, .Description, .HelpFile, .HelpContext)
 			End With
+		Finally
+			If strmFileDest IsNot Nothing Then strmFileDest.Close()
+			If strmFileSrc IsNot Nothing Then strmFileSrc.Close()
 		End Try
 	End Function
 	Public Function GeneraEMens(ByVal NameFileSrc As String, ByVal strmFileSrc As Stream, ByRef strmFileDest As Stream) As Boolean
@@ -80,18 +83,19 @@ Public Class Security
     End Function
 
     Public Function EMensCertificato(ByVal NameFileSrc As String) As Boolean
+        Dim strmFileSrc As Stream
         Try
             Dim zip_cls As New ZipClass
-            Dim strmFileSrc As Stream = File.OpenRead(NameFileSrc)
+            strmFileSrc = File.OpenRead(NameFileSrc)
 
             EMensCertificato = Me.EMensCertificato(strmFileSrc)
-
-            strmFileSrc.Close()
         Catch
             EMensCertificato = False
             With Err()
                 .Raise(.Number, .Source, .Description, .HelpFile, .HelpContext)
             End With
+        Finally
+            If strmFileSrc IsNot Nothing Then strmFileSrc.Close()
         End Try
     End Function
     Public Function EMensCertificato(ByVal strmFileSrc As Stream) As Boolean
@@ -131,12 +135,12 @@ Public Class Security
     End Function
 
     Public Function EMensXMLData(ByVal NameFileSrc As String, Optional ByVal NameDirDest As String = "") As Boolean
+        Dim fs_dst As Stream
+        Dim strmFileSrc As Stream
         Try
             Dim dim_buf As Integer, n_byte As Integer, byt_buf() As Byte
-            Dim fs_dst As Stream
             Dim strmFileDest As MemoryStream
             Dim strNameFileDest As String
-            Dim strmFileSrc As Stream
             Dim strNameFileSrc As String
             Dim zip_cls As New ZipClass
 
@@ -145,6 +149,8 @@ Public Class Security
             strmFileDest = New MemoryStream
 
             EMensXMLData = Me.EMensXMLData(strmFileSrc, strmFileDest, strNameFileSrc)
+            ' Nothing was extracted, so no output file is made.
+            If Not EMensXMLData Then Exit Try
             If NameDirDest = "" Then
                 strNameFileDest = AppDomain.CurrentDomain.BaseDirectory()
             Else
@@ -165,16 +171,16 @@ Public Class Security
             Loop
 
             fs_dst.Flush()
-            fs_dst.Close()
 
             strmFileDest.Close()
-
-            strmFileSrc.Close()
         Catch
             EMensXMLData = False
             With Err()
                 .Raise(.Number, .Source, .Description, .HelpFile, .HelpContext)
             End With
+        Finally
+            If fs_dst IsNot Nothing Then fs_dst.Close()
+            If strmFileSrc IsNot Nothing Then strmFileSrc.Close()
         End Try
 	End Function
 	Public Function EMensXMLData(ByVal strmFileSrc As Stream, ByRef strmFileDest As Stream, ByRef NameFile As String) As Boolean

@@ -7,17 +7,20 @@ Public Class SignClass
     
 
     Public Function ExecuteSign(ByVal NameFileSrc As String, ByVal NameFileSign As String) As Boolean
+        Dim fs_src As FileStream
+        Dim fs_sign As FileStream
         Try
-            Dim fs_src As FileStream = File.OpenRead(NameFileSrc)
-            Dim fs_sign As FileStream = File.Create(NameFileSign)
+            fs_src = File.OpenRead(NameFileSrc)
+            fs_sign = File.Create(NameFileSign)
             ExecuteSign = Me.ExecuteSign(fs_src, fs_sign)
-            fs_src.Close()
-            fs_sign.Close()
         Catch
             ExecuteSign = False
             With Err()
                 .Raise(.Number, .Source, .Description, .HelpFile, .HelpContext)
             End With
+        Finally
+            If fs_src IsNot Nothing Then fs_src.Close()
+            If fs_sign IsNot Nothing Then fs_sign.Close()
         End Try
     End Function
     Public Function ExecuteSign(ByVal strmFileSrc As Stream, ByRef strmFileSign As Stream) As Boolean
@@ -51,23 +54,21 @@ Public Class SignClass
     End Function
 
     Public Function VerifySign(ByVal NameFileSrc As String, ByVal NameFileSign As String) As Boolean
+        Dim fs_src As FileStream
+        Dim fs_sign As FileStream
         Try
-            Dim fs_src As FileStream
-            Dim fs_sign As FileStream
-
             fs_src = File.OpenRead(NameFileSrc)
             fs_sign = File.OpenRead(NameFileSign)
 
             VerifySign = Me.VerifySign(fs_src, fs_sign)
-
-            fs_sign.Close()
-            fs_src.Close()
-
         Catch
             VerifySign = False
             With Err()
                 .Raise(.Number, .Source, .Description, .HelpFile, .HelpContext)
             End With
+        Finally
+            If fs_sign IsNot Nothing Then fs_sign.Close()
+            If fs_src IsNot Nothing Then fs_src.Close()
         End Try
     End Function
     Public Function VerifySign(ByVal strmFileSrc As Stream, ByVal strmFileSign As Stream) As Boolean

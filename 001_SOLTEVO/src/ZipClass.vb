@@ -33,8 +33,9 @@ Public Class ZipClass
     Public Function ExecuteZip(ByVal NameFileSrc As String, ByVal NameFileZip As String) As Boolean
         ' File.Create truncates an archive that already exists under this name.
         Dim StreamFileZip As Stream = File.Create(NameFileZip)
-        Dim StreamFileSrc As FileStream = File.OpenRead(NameFileSrc)
+        Dim StreamFileSrc As FileStream
         Try
+            StreamFileSrc = File.OpenRead(NameFileSrc)
             ' The full NameFileSrc goes to the single-stream overload, which uses it unchanged
             ' as the entry name, so any folder part is stored in the archive.
             Return Me.ExecuteZip(NameFileSrc, StreamFileSrc, StreamFileZip)
@@ -45,8 +46,8 @@ Public Class ZipClass
             Err.Raise(Err.Number, Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
         Finally
             ' The stream overload has already closed this stream, so this second Close does
-            ' nothing more.
-            StreamFileSrc.Close()
+            ' nothing more; it stays Nothing when the source could not be opened.
+            If StreamFileSrc IsNot Nothing Then StreamFileSrc.Close()
             StreamFileZip.Close()
         End Try
     End Function
@@ -67,11 +68,11 @@ Public Class ZipClass
         ' n fills the slots in the same order as the names, so stream i pairs with name i,
         ' which the stream overload relies on.
         Dim n As Object = 0
-        For Each nf As String In NameFileSrc
-            StreamFileSrc(CType(n, Integer)) = File.OpenRead(nf)
-            n += 1
-        Next
         Try
+            For Each nf As String In NameFileSrc
+                StreamFileSrc(CType(n, Integer)) = File.OpenRead(nf)
+                n += 1
+            Next
             ' The FileStream array converts to Stream() by array covariance, so this calls the
             ' multi-stream overload.
             Return Me.ExecuteZip(NameFileSrc, StreamFileSrc, StreamFileZip)
@@ -80,8 +81,9 @@ Public Class ZipClass
             Err.Raise(Err.Number, Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
         Finally
             StreamFileZip.Close()
+            ' The slots after a source that could not be opened stay Nothing.
             For Each StreamFileSrc1 As FileStream In StreamFileSrc
-                StreamFileSrc1.Close()
+                If StreamFileSrc1 IsNot Nothing Then StreamFileSrc1.Close()
             Next
         End Try
     End Function
