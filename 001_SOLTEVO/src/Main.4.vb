@@ -214,9 +214,9 @@ Partial Public Class Main
         Dim NomeTemp As String
         SaveFileDialog1.CheckPathExists = True
         SaveFileDialog1.ValidateNames = True
-        ' A file of the same name in the chosen folder is replaced once the dialog's prompt is
-        ' confirmed.
-        SaveFileDialog1.OverwritePrompt = True
+        ' No prompt: the proposed folder always holds the file itself. A file of the same name in
+        ' another chosen folder is replaced by the copy below.
+        SaveFileDialog1.OverwritePrompt = False
         SaveFileDialog1.Title = "Salvataggio file EMens elaborato "
 
         SaveFileDialog1.InitialDirectory = System.IO.Path.GetDirectoryName(Nomefile)
