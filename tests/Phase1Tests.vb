@@ -106,19 +106,13 @@ Public Class Phase1Tests
         Directory.CreateDirectory(xslt)
         File.Copy(Path.Combine(Radice, "Pubblicazione", "XSLT", "EMens_TCTL.xslt"), Path.Combine(xslt, "EMens_TCTL.xslt"), True)
         Dim frm As New SOLTEVO.Main
-        Dim campo As Action(Of String, String) = Sub(nome, valore) GetType(SOLTEVO.Main).GetField(nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frm, valore)
-        campo("m_NomeFile", Path.Combine(Radice, "tests", "data", "EMensConCC.xml"))
-        campo("NomeFileTCTL", Path.Combine(dir, "EMensConCC_TCTL.xml"))
-        campo("NomefileLOG", Path.Combine(dir, "LogVal.xml"))
-        campo("NomefileXSD_Local", Path.Combine(dir, "EMens.xsd"))
-        Dim schemaOK As Reflection.MethodInfo = GetType(SOLTEVO.Main).GetMethod("SchemaOK", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        ' The program's message waits for a click: the timer closes it.
-        Dim attesa As New Timer With {.Interval = 500, .Enabled = True}
-        AddHandler attesa.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot frm).ToList().ForEach(Sub(f) f.Close())
-        Assert.False(schemaOK.Invoke(frm, Nothing))
-        campo("NomefileXSD_Local", Path.Combine(Radice, "Pubblicazione", "XSD", "EMens.xsd"))
-        Assert.True(schemaOK.Invoke(frm, Nothing))
-        attesa.Dispose()
+        Imposta(frm, "m_NomeFile", Path.Combine(Radice, "tests", "data", "EMensConCC.xml"))
+        Imposta(frm, "NomeFileTCTL", Path.Combine(dir, "EMensConCC_TCTL.xml"))
+        Imposta(frm, "NomefileLOG", Path.Combine(dir, "LogVal.xml"))
+        Imposta(frm, "NomefileXSD_Local", Path.Combine(dir, "EMens.xsd"))
+        Assert.False(Esegui(frm, "SchemaOK"))
+        Imposta(frm, "NomefileXSD_Local", Path.Combine(Radice, "Pubblicazione", "XSD", "EMens.xsd"))
+        Assert.True(Esegui(frm, "SchemaOK"))
         frm.Dispose()
     End Sub
 

@@ -89,15 +89,10 @@ Public Class Phase3Tests
     <Fact>
     Public Sub Fase3_ControlliNonEseguiti_FaseInRossoConEsciEContinua()
         Dim frm As New SOLTEVO.Main
-        Dim campo As Action(Of String, String) = Sub(nome, valore) GetType(SOLTEVO.Main).GetField(nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frm, valore)
-        campo("NomefileCC", Dati("pulito_CC.xml"))
-        campo("NomefileLOG", LogVal)
-        campo("NomefileXSL_Local", IO.Path.Combine(Base, "Controlli", "XSLT", "Manca.xslt"))
-        ' The program's message waits for a click: the timer closes it.
-        Dim attesa As New Timer With {.Interval = 500, .Enabled = True}
-        AddHandler attesa.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot frm).ToList().ForEach(Sub(f) f.Close())
-        GetType(SOLTEVO.Main).GetMethod("Elaborazione", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {"3"})
-        attesa.Dispose()
+        Imposta(frm, "NomefileCC", Dati("pulito_CC.xml"))
+        Imposta(frm, "NomefileLOG", LogVal)
+        Imposta(frm, "NomefileXSL_Local", IO.Path.Combine(Base, "Controlli", "XSLT", "Manca.xslt"))
+        Esegui(frm, "Elaborazione", "3")
         Assert.True(frm.Controls.Find("btnEsci", True)(0).Enabled)
         Assert.True(frm.Controls.Find("btnContinua", True)(0).Enabled)
         Assert.Equal(": presenti errori nel file.", frm.Controls.Find("lblControllo", True)(0).Text)

@@ -1090,9 +1090,6 @@ Public Class GestCC
     Private Sub btnElimina_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnElimina.Click
         Dim appo As String
         If m_index <> 99 Then
-            ' Emptied so that ImpostaTxtCA rebuilds it below.
-            txtStringaCA.Text = ""
-
             appo = m_StringaCa.Remove(m_index * 2, 2)
             m_StringaCa = appo
             If appo.Length > 0 Then
@@ -1113,7 +1110,8 @@ Public Class GestCC
                 InizializzaGBCC()
 
             End If
-            ' Both strings empty: ImpostaTxtCA rebuilds them from appo.
+            ' Both strings emptied: ImpostaTxtCA rebuilds them from appo.
+            txtStringaCA.Text = ""
             m_StringaCa = ""
             ImpostaTxtCA(appo)
         End If

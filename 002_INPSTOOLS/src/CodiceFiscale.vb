@@ -133,7 +133,9 @@ Public Class CodiceFiscale
         End If
 
         ' An impossible month or day would roll into another date: it gives CDateZero instead.
-        If Val(Mese()) < 1 OrElse Val(Giorno()) < 1 OrElse Val(Giorno()) > Date.DaysInMonth(CInt(sDate), CInt(Mese())) Then Return CDateZero
+        nMonth = Val(Mese())
+        nDay = Val(Giorno())
+        If nMonth < 1 OrElse nDay < 1 OrElse nDay > Date.DaysInMonth(CInt(sDate), nMonth) Then Return CDateZero
         Return DateSerial(CDbl(sDate), CDbl(Mese()), CDbl(Giorno()))
     End Function
     Public Overloads Function CorrispondeCognome(ByVal sCognome As String) As Boolean
