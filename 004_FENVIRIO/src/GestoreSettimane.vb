@@ -386,7 +386,7 @@ Public Class GestoreSettimane
         Dim DataAppoInizioMese As Date
         Dim DataAppoFineMese As Date
         Dim intGGDataAssunzione As Long
-        Dim intGGDataLicenziamento As Long
+        Dim IndiceAssLice As Long
         Dim SettimaneAssLice2(6) As Integer
         Dim SettimaneMeseInizioCessazione2(6) As Integer
         Dim SettimaneMeseFineCessazione2(6) As Integer
@@ -403,7 +403,7 @@ Public Class GestoreSettimane
             ' When Inizio is later than Fine, the hire follows the dismissal, and the counted
             ' weeks are month start to dismissal plus hire to month end.
             DataAppoFineMese = DateSerial(Anno, Mese + 1, 0)
-            intGGDataLicenziamento = 0
+            IndiceAssLice = 0
             '
             intAppo = DatePart(DateInterval.WeekOfYear, DataAppoInizioMese, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
             ' First stretch: from the week of the month's first day to the week of the dismissal
@@ -432,7 +432,7 @@ Public Class GestoreSettimane
             '
             J = 0
             ' Copies the first stretch and then the second, each up to its first zero, with
-            ' intGGDataLicenziamento as the write position. March 2005, dismissal 10, hire 20:
+            ' IndiceAssLice as the write position. March 2005, dismissal 10, hire 20:
             ' {10,11} and {13,14} give {10,11,13,14,0,0,0}, leaving week 12 out. A week shared by
             ' both stretches appears twice.
             Do While Not (Ultimo And Ultimo2)
@@ -441,18 +441,18 @@ Public Class GestoreSettimane
                         Ultimo = True
                         J = 0
                     Else
-                        SettimaneAssLice2(intGGDataLicenziamento) = SettimaneMeseFineCessazione2(J)
+                        SettimaneAssLice2(IndiceAssLice) = SettimaneMeseFineCessazione2(J)
                         J = J + 1
-                        intGGDataLicenziamento = intGGDataLicenziamento + 1
+                        IndiceAssLice = IndiceAssLice + 1
                     End If
                 ElseIf Not Ultimo2 Then
                     If SettimaneMeseInizioCessazione2(J) = 0 Then
                         Ultimo2 = True
                         J = 0
                     Else
-                        SettimaneAssLice2(intGGDataLicenziamento) = SettimaneMeseInizioCessazione2(J)
+                        SettimaneAssLice2(IndiceAssLice) = SettimaneMeseInizioCessazione2(J)
                         J = J + 1
-                        intGGDataLicenziamento = intGGDataLicenziamento + 1
+                        IndiceAssLice = IndiceAssLice + 1
                     End If
                 End If
             Loop
@@ -479,7 +479,7 @@ Public Class GestoreSettimane
     ''' zero padding.
     ''' </summary>
     Private Function SettimaneLavDom() As Array
-        Dim DataIniz As Date
+        Dim FineAnnoCommessa As Date
         '
         Dim intSetPre As Integer = 0
         Dim intSetAppo As Integer = 0
@@ -494,12 +494,12 @@ Public Class GestoreSettimane
         ' start year's tail and the report year's weeks listed separately and joined. Years lying
         ' between contribute no weeks.
         If AACommessa < Anno Then
-            DataIniz = DateSerial(AACommessa, 12, 31)
+            FineAnnoCommessa = DateSerial(AACommessa, 12, 31)
             Dim DataAppo As Date = DateSerial(Anno, 1, 1)
             'Calcolo il numero di Settimane WeekOfYear dalla data
             'Inizio Commessa fino al cambio Anno
             intSetPre = DatePart(DateInterval.WeekOfYear, Inizio, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
-            intSetAppo = DatePart(DateInterval.WeekOfYear, DataIniz, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
+            intSetAppo = DatePart(DateInterval.WeekOfYear, FineAnnoCommessa, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
             intAppo = intSetAppo - intSetPre
             For iAppo = 0 To intAppo
                 If intSetPre <= intSetAppo Then
