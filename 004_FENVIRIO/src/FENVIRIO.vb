@@ -289,11 +289,8 @@ Public Class FENVIRIO
 	End Function
 
 	Public Function AnnoMese(ByVal sAnnoMese As String) As String
-		Dim mese As String
-
 		' Removes the separator: "2004-03" becomes "200403". The length is not checked.
-		mese = Mid(sAnnoMese, 1, 4) & Mid(sAnnoMese, 6, 2)
-		Return mese
+		Return Mid(sAnnoMese, 1, 4) & Mid(sAnnoMese, 6, 2)
 	End Function
 
 	Public Function AnnoMesePrecedente(ByVal sAnnoMese As String) As String

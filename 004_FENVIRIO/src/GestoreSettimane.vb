@@ -221,7 +221,6 @@ Public Class GestoreSettimane
         Dim intMese2 As Integer
         Dim intSettimane As Integer = 0
         Dim intSettimaneTot As Long
-        Dim intSettimaneTot2 As Integer = 0
         '
         intAnno = CType(Mid(Dal, 1, 4), Integer)
         intMese = CType(Mid(Dal, 6, 2), Integer)
@@ -238,9 +237,7 @@ Public Class GestoreSettimane
         '
         intSettimaneTot = (DateDiff(DateInterval.WeekOfYear, Inizio, Fine, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1)
         '
-        intSettimaneTot2 = CType(intSettimaneTot, Integer)
-        '
-        Return intSettimaneTot2
+        Return intSettimaneTot
     End Function
     Public Function QuanteSettimaneMese( _
     ByVal AnnoMese As String) As Integer
