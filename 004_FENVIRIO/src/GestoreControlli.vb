@@ -28,10 +28,8 @@ Public Class GestoreControlli
     ''' </summary>
     Public Function Compatibile(ByVal Qual1 As String, ByVal Qual2 As String, ByVal TipoContribuzione As String) As Boolean
         Dim bRes As Boolean = False
-        Dim bTC1 As Boolean
         Dim strRes As String = ""
 
-        bTC1 = False
         bCercaPT = False
 
         ' An empty or "00" contribution type is accepted at once, without reading any table.

@@ -45,7 +45,6 @@ Public Class GestoreSettimane
     Public Function SettimanaMese( _
     ByVal IdSettimana As Integer, _
     ByVal AnnoMese As String) As Boolean
-        Dim DataAppo As Date = Nothing
         '
         Settimana = IdSettimana
         ' AnnoMese is read by position: characters 1-4 give the year and 6-7 the month, so
@@ -69,14 +68,8 @@ Public Class GestoreSettimane
         ByVal AnnoMese As String, _
         ByVal sAssunzione As Integer) As Boolean
         '
-        Dim DataAppo As Date = Nothing
-        Dim intGGAssunzione As Integer = 0
-        Dim intGGLicenziamento As Integer = 0
-        '
         bAssunto = False
         bLicenziato = False
-        intGGAssunzione = sAssunzione
-        intGGLicenziamento = 0
         '
         Anno = CType(Mid(AnnoMese, 1, 4), Integer)
         Mese = CType(Mid(AnnoMese, 6, 2), Integer)
@@ -103,15 +96,10 @@ Public Class GestoreSettimane
         ByVal AnnoMese As String, _
         ByVal sLicenziamento As Integer) As Boolean
         '
-        Dim DataAppo As Date = Nothing
-        Dim intGGAssunzione As Integer = 0
-        Dim intGGLicenziamento As Integer = 0
         Dim intEndGiorno As Integer = 0
         '
         bAssunto = False
         bLicenziato = False
-        intGGAssunzione = 0
-        intGGLicenziamento = sLicenziamento
         '
         Anno = CType(Mid(AnnoMese, 1, 4), Integer)
         Mese = CType(Mid(AnnoMese, 6, 2), Integer)
@@ -140,14 +128,8 @@ Public Class GestoreSettimane
         ByVal sAssunzione As Integer, _
         ByVal sLicenziamento As Integer) As Boolean
         '
-        Dim DataAppo As Date = Nothing
-        Dim intGGAssunzione As Integer = 0
-        Dim intGGLicenziamento As Integer = 0
-        '
         bAssunto = False
         bLicenziato = False
-        intGGAssunzione = sAssunzione
-        intGGLicenziamento = sLicenziamento
         '
         Settimana = idSettimana
         Anno = CType(Mid(AnnoMese, 1, 4), Integer)
@@ -189,7 +171,6 @@ Public Class GestoreSettimane
         Dim intMese As Integer = 0
         Dim intGiorno2 As Integer
         Dim intMese2 As Integer
-        Dim intGiorni As Integer = 0
         Dim intGiorniTot As Integer
         '
         intAnno = CType(Mid(Dal, 1, 4), Integer)
@@ -219,7 +200,6 @@ Public Class GestoreSettimane
         Dim intMese As Integer = 0
         Dim intGiorno2 As Integer
         Dim intMese2 As Integer
-        Dim intSettimane As Integer = 0
         Dim intSettimaneTot As Long
         '
         intAnno = CType(Mid(Dal, 1, 4), Integer)
@@ -242,13 +222,6 @@ Public Class GestoreSettimane
     Public Function QuanteSettimaneMese( _
     ByVal AnnoMese As String) As Integer
         '
-        Dim intAnno As Integer = 0
-        Dim intAnno2 As Integer
-        Dim intGiorno As Integer
-        Dim intMese As Integer = 0
-        Dim intGiorno2 As Integer
-        Dim intMese2 As Integer
-        Dim intSettimane As Integer = 0
         Dim intSettimaneTot As Long
         '
         Anno = CType(Mid(AnnoMese, 1, 4), Integer)
@@ -267,8 +240,6 @@ Public Class GestoreSettimane
         ByVal IdSettimana As Integer, _
         ByVal InizioCommessa As String, _
         ByVal AnnoMese As String) As Boolean
-        '
-        Dim DataAppo As Date = Nothing
         '
         Settimana = IdSettimana
         Anno = CType(Mid(AnnoMese, 1, 4), Integer)
@@ -296,7 +267,6 @@ Public Class GestoreSettimane
     ''' </summary>
     Private Function SettimanaValida() As Boolean
         Dim I As Integer = 0
-        Dim bValida As Boolean = False
         Dim Settimane() As Integer
         '
         SettimanaValida = False
@@ -319,9 +289,6 @@ Public Class GestoreSettimane
     ''' SettimanaLavDomicilio is set.
     ''' </summary>
     Private Function ConfiguraSettimane() As Array
-        Dim Valore As Integer = 0
-        Dim Valore2 As Integer = 0
-        Dim SettimaneMese2() As Integer
         '
         If SettimanaDenuncia = True Then
             If bAssunto = True And bLicenziato = True Then
@@ -382,7 +349,6 @@ Public Class GestoreSettimane
         '
         Dim DataAppoInizioMese As Date
         Dim DataAppoFineMese As Date
-        Dim intGGDataAssunzione As Long
         Dim IndiceAssLice As Long
         Dim SettimaneAssLice2(6) As Integer
         Dim SettimaneMeseInizioCessazione2(6) As Integer
