@@ -134,7 +134,6 @@ Public Class Validatore
     ''' and writes one Errore element tagged with the current identifiers.
     ''' </summary>
     Public Sub ValidationCallBack(ByVal sender As Object, ByVal args As Xml.Schema.ValidationEventArgs)
-        Dim pos As Integer, laststringpos As Integer, posSlash As Integer
         Dim riga As Integer, colonna As Integer, pospunto As Integer
         ' Warnings, such as an element the schema leaves free, are not faults.
         If args.Severity = Xml.Schema.XmlSeverityType.Warning Then Exit Sub
@@ -195,8 +194,7 @@ Public Class Validatore
     Private Function Validazione() As Boolean
 
         Dim vr As Xml.XmlValidatingReader = Nothing, DataInizioElab As Date, ex As Exception
-        Dim i As Boolean, presentierrori As Boolean, procchiusa As Boolean, errnome As String
-        Dim msgerr As String
+        Dim i As Boolean
         Dim att As String
 
         Try
