@@ -194,7 +194,6 @@ Public Class Validatore
     Private Function Validazione() As Boolean
 
         Dim vr As Xml.XmlValidatingReader = Nothing, DataInizioElab As Date, ex As Exception
-        Dim i As Boolean
         Dim att As String
 
         Try
@@ -269,16 +268,15 @@ Public Class Validatore
                 ' A text node's value goes to the first field whose flag is on, checked in this
                 ' order. For example, with only swMatricola on, the text becomes Matricola.
                 Case ""
-                    i = True
-                    If i = swAnnoMese Then
+                    If swAnnoMese Then
                         AnnoMese = vr.Value
-                    ElseIf i = swCFAzienda Then
+                    ElseIf swCFAzienda Then
                         CFAzienda = vr.Value
-                    ElseIf i = swMatricola Then
+                    ElseIf swMatricola Then
                         Matricola = vr.Value
-                    ElseIf i = swCFLavoratore Then
+                    ElseIf swCFLavoratore Then
                         CFLavoratore = vr.Value
-                    ElseIf i = swCFCollaboratore Then
+                    ElseIf swCFCollaboratore Then
                         CFCollaboratore = vr.Value
                     End If
                 End Select
