@@ -194,7 +194,6 @@ Public Class Validatore
     Private Function Validazione() As Boolean
 
         Dim vr As Xml.XmlValidatingReader = Nothing, DataInizioElab As Date, ex As Exception
-        Dim att As String
 
         Try
             vr = New Xml.XmlValidatingReader(txtreader)
@@ -231,8 +230,7 @@ Public Class Validatore
                 Else
                     ValoreErrato = ""
                 End If
-                att = vr.Name
-                Select Case att
+                Select Case vr.Name
                 ' Both the start and the end tag of a container clear the identifiers below its
                 ' level. Azienda clears all of them. ListaDenunceIndividuali and
                 ' ListaCollaboratori keep the company and period. DenunciaIndividuale and
