@@ -156,8 +156,8 @@ Public Class Validatore
         ' The message is cut just after the period before ". Error" (or ".  Error"), which drops
         ' the location text: "Invalid value. Error at ..." becomes "Invalid value.". With neither
         ' marker, pospunto is the last index and the whole message is kept.
-        pospunto = msgerr.Substring(0, msgerr.Length).IndexOf(". Error")
-        If pospunto = -1 Then pospunto = msgerr.Substring(0, msgerr.Length).IndexOf(".  Error")
+        pospunto = msgerr.IndexOf(". Error")
+        If pospunto = -1 Then pospunto = msgerr.IndexOf(".  Error")
         If pospunto = -1 Then pospunto = msgerr.Length - 1
         msgerr = msgerr.Substring(0, pospunto + 1)
         '' gestione nuova xsd
