@@ -97,9 +97,8 @@ Public Class Transform
             ' CaricaDocumento turns off external resolution for the input data and closes this
             ' reader.
             xmlDoc = CaricaDocumento(New Xml.XmlTextReader(xmlFileName))
-            Dim nullResolver As Xml.XmlUrlResolver = New Xml.XmlUrlResolver()
             ' The resolver passed here serves document() calls made by the stylesheet.
-            xslt.Transform(xmlDoc, xslargument, writer, nullResolver)
+            xslt.Transform(xmlDoc, xslargument, writer, New Xml.XmlUrlResolver())
             ' Flush only: the writer stays open and belongs to the caller.
             writer.Flush()
             TransformXML = True
@@ -172,8 +171,7 @@ Public Class Transform
             ' CaricaDocumento closes this reader, which also closes the stream, so the stream
             ' cannot be reused after the call.
             xmlDoc = CaricaDocumento(New Xml.XmlTextReader(streamfile))
-            Dim nullResolver As Xml.XmlUrlResolver = New Xml.XmlUrlResolver()
-            xslt.Transform(xmlDoc, xslargument, writer, nullResolver)
+            xslt.Transform(xmlDoc, xslargument, writer, New Xml.XmlUrlResolver())
             writer.Flush()
             TransformXML = True
             ''lancia evento di fine trasformazione
@@ -240,8 +238,7 @@ Public Class Transform
 
             xslt.Load(xslFileName, New Xml.XmlUrlResolver())
             xmlDoc = CaricaDocumento(New Xml.XmlTextReader(xmlFileName))
-            Dim nullResolver As Xml.XmlUrlResolver = New Xml.XmlUrlResolver()
-            xslt.Transform(xmlDoc, xslargument, writer, nullResolver)
+            xslt.Transform(xmlDoc, xslargument, writer, New Xml.XmlUrlResolver())
             writer.Flush()
             TransformXML = True
 
@@ -310,8 +307,7 @@ Public Class Transform
             xslt.Load(xslFileName, New Xml.XmlUrlResolver())
             ' Closing this reader inside CaricaDocumento closes the stream too.
             xmlDoc = CaricaDocumento(New Xml.XmlTextReader(streamfile))
-            Dim nullResolver As Xml.XmlUrlResolver = New Xml.XmlUrlResolver()
-            xslt.Transform(xmlDoc, xslargument, writer, nullResolver)
+            xslt.Transform(xmlDoc, xslargument, writer, New Xml.XmlUrlResolver())
             writer.Flush()
             TransformXML = True
             ''lancia evento di fine trasformazione
