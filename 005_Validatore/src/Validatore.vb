@@ -134,7 +134,6 @@ Public Class Validatore
     ''' and writes one Errore element tagged with the current identifiers.
     ''' </summary>
     Public Sub ValidationCallBack(ByVal sender As Object, ByVal args As Xml.Schema.ValidationEventArgs)
-        Dim pos As Integer, laststringpos As Integer, posSlash As Integer
         Dim riga As Integer, colonna As Integer, pospunto As Integer
         ' Warnings, such as an element the schema leaves free, are not faults.
         If args.Severity = Xml.Schema.XmlSeverityType.Warning Then Exit Sub
@@ -157,8 +156,8 @@ Public Class Validatore
         ' The message is cut just after the period before ". Error" (or ".  Error"), which drops
         ' the location text: "Invalid value. Error at ..." becomes "Invalid value.". With neither
         ' marker, pospunto is the last index and the whole message is kept.
-        pospunto = msgerr.Substring(0, msgerr.Length).IndexOf(". Error")
-        If pospunto = -1 Then pospunto = msgerr.Substring(0, msgerr.Length).IndexOf(".  Error")
+        pospunto = msgerr.IndexOf(". Error")
+        If pospunto = -1 Then pospunto = msgerr.IndexOf(".  Error")
         If pospunto = -1 Then pospunto = msgerr.Length - 1
         msgerr = msgerr.Substring(0, pospunto + 1)
         '' gestione nuova xsd
@@ -195,9 +194,6 @@ Public Class Validatore
     Private Function Validazione() As Boolean
 
         Dim vr As Xml.XmlValidatingReader = Nothing, DataInizioElab As Date, ex As Exception
-        Dim i As Boolean, presentierrori As Boolean, procchiusa As Boolean, errnome As String
-        Dim msgerr As String
-        Dim att As String
 
         Try
             vr = New Xml.XmlValidatingReader(txtreader)
@@ -234,8 +230,7 @@ Public Class Validatore
                 Else
                     ValoreErrato = ""
                 End If
-                att = vr.Name
-                Select Case att
+                Select Case vr.Name
                 ' Both the start and the end tag of a container clear the identifiers below its
                 ' level. Azienda clears all of them. ListaDenunceIndividuali and
                 ' ListaCollaboratori keep the company and period. DenunciaIndividuale and
@@ -271,16 +266,15 @@ Public Class Validatore
                 ' A text node's value goes to the first field whose flag is on, checked in this
                 ' order. For example, with only swMatricola on, the text becomes Matricola.
                 Case ""
-                    i = True
-                    If i = swAnnoMese Then
+                    If swAnnoMese Then
                         AnnoMese = vr.Value
-                    ElseIf i = swCFAzienda Then
+                    ElseIf swCFAzienda Then
                         CFAzienda = vr.Value
-                    ElseIf i = swMatricola Then
+                    ElseIf swMatricola Then
                         Matricola = vr.Value
-                    ElseIf i = swCFLavoratore Then
+                    ElseIf swCFLavoratore Then
                         CFLavoratore = vr.Value
-                    ElseIf i = swCFCollaboratore Then
+                    ElseIf swCFCollaboratore Then
                         CFCollaboratore = vr.Value
                     End If
                 End Select
