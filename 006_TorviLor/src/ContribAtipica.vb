@@ -88,14 +88,14 @@ Public Class ContribAtipica
 				' written unchanged, not reformatted.
 				If IsDate(m_Dal) = True Then
 					objFigliXMLnode = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Dal", ""), Nothing)
-					Call objFigliXMLnode.InsertBefore(xmldoc.CreateTextNode(CStr(m_Dal)), Nothing)
+					Call objFigliXMLnode.InsertBefore(xmldoc.CreateTextNode(m_Dal), Nothing)
 					objFigliXMLnode = Nothing
 				End If
 				' The same date test as Dal, applied on its own: either bound can be written
 				' without the other.
 				If IsDate(m_Al) = True Then
 					objFigliXMLnode = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Al", ""), Nothing)
-					Call objFigliXMLnode.InsertBefore(xmldoc.CreateTextNode(CStr(m_Al)), Nothing)
+					Call objFigliXMLnode.InsertBefore(xmldoc.CreateTextNode(m_Al), Nothing)
 					objFigliXMLnode = Nothing
 				End If
 				' Zero weeks is treated as absent and written as nothing.

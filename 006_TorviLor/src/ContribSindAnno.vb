@@ -99,12 +99,12 @@ Public Class ContribSindAnno
 				' not a date.
 				If m_Dal <> "" Then
 					objFigliXMLnode = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Dal", ""), Nothing)
-					Call objFigliXMLnode.InsertBefore(xmldoc.CreateTextNode(CStr(m_Dal)), Nothing)
+					Call objFigliXMLnode.InsertBefore(xmldoc.CreateTextNode(m_Dal), Nothing)
 					objFigliXMLnode = Nothing
 				End If
 				If m_Al <> "" Then
 					objFigliXMLnode = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Al", ""), Nothing)
-					Call objFigliXMLnode.InsertBefore(xmldoc.CreateTextNode(CStr(m_Al)), Nothing)
+					Call objFigliXMLnode.InsertBefore(xmldoc.CreateTextNode(m_Al), Nothing)
 					objFigliXMLnode = Nothing
 				End If
 			End With

@@ -68,7 +68,7 @@ Public Class ContribSindAnnoFS
 					' its value is set by inserting a text node. An Anno of 0 leaves no attribute
 					' at all.
 					nodoAttributo = .Attributes.Append(CType(xmldoc.CreateNode(XmlNodeType.Attribute, "Anno", ""), XmlAttribute))
-					Call nodoAttributo.InsertBefore(xmldoc.CreateTextNode(CInt(m_Anno)), Nothing)
+					Call nodoAttributo.InsertBefore(xmldoc.CreateTextNode(m_Anno), Nothing)
 					nodoAttributo = Nothing
 				End If
 				
@@ -76,13 +76,13 @@ Public Class ContribSindAnnoFS
 				' The constructor finds children by name, so either order reads back the same.
 				If Not m_Tredicesima = 0 Then
 					nodoElemento = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Tredicesima", ""), Nothing)
-					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(CInt(m_Tredicesima)), Nothing)
+					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(m_Tredicesima), Nothing)
 					nodoElemento = Nothing
 				End If
 				
 				If Not m_Retribuzione177 = 0 Then
 					nodoElemento = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Retribuzione177", ""), Nothing)
-					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(CInt(m_Retribuzione177)), Nothing)
+					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(m_Retribuzione177), Nothing)
 					nodoElemento = Nothing
 				End If
 			End With

@@ -70,7 +70,7 @@ Public Class DifferenzeAccreditoCIG
 					
 				If Not m_DiffAccreditoCIG = 0 Then
 					nodoElemento = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "DiffAccreditoCIG", ""), Nothing)
-					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(CInt(m_DiffAccreditoCIG)), Nothing)
+					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(m_DiffAccreditoCIG), Nothing)
 					nodoElemento = Nothing
 				End If
 

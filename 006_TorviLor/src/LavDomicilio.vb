@@ -95,7 +95,7 @@ Public Class LavDomicilio
 			With objXMLnode
 				If m_InizioCommessa <> "" Then
 					objFigliXMLnode = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "InizioCommessa", ""), Nothing)
-					Call objFigliXMLnode.InsertBefore(xmldoc.CreateTextNode(CStr(m_InizioCommessa)), Nothing)
+					Call objFigliXMLnode.InsertBefore(xmldoc.CreateTextNode(m_InizioCommessa), Nothing)
 					objFigliXMLnode = Nothing
 				End If
 				If m_Imponibile <> 0 Then

@@ -645,7 +645,7 @@ Public Class Azienda
     Public ReadOnly Property ListaDenunceIndividuali(ByVal index As Integer) As ListaDenunceIndividuali
         Get
             If m_ListeDenunceIndividuali Is Nothing Then Return Nothing
-            If CInt(index) <= m_ListeDenunceIndividuali.Count - 1 And CInt(index) >= 0 Then
+            If index <= m_ListeDenunceIndividuali.Count - 1 And index >= 0 Then
                 Return m_ListeDenunceIndividuali.Item(index)
             Else
                 Return Nothing

@@ -65,7 +65,7 @@ Public Class Partita
 					' InsertBefore with Nothing as the reference node appends at the end, so
 					' children come out in the order of these blocks.
 					objFigliXMLnode = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "TipoContribuzioneEstero", ""), Nothing)
-					Call objFigliXMLnode.InsertBefore(xmldoc.CreateTextNode(CStr(m_TipoContribuzioneEstero)), Nothing)
+					Call objFigliXMLnode.InsertBefore(xmldoc.CreateTextNode(m_TipoContribuzioneEstero), Nothing)
 					objFigliXMLnode = Nothing
 				End If
 				If m_Imponibile <> 0 Then

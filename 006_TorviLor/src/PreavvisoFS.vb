@@ -107,37 +107,37 @@ Public Class PreavvisoFS
 					nodoElemento = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Retribuzione177", ""), Nothing)
 					' The integer is converted implicitly to its decimal text, so 1500 becomes
 					' "1500".
-					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(CInt(m_Retribuzione177)), Nothing)
+					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(m_Retribuzione177), Nothing)
 					nodoElemento = Nothing
 				End If
 
 				If Not m_GiorniRetribuitiFS = 0 Then
 					nodoElemento = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "GiorniRetribuitiFS", ""), Nothing)
-					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(CInt(m_GiorniRetribuitiFS)), Nothing)
+					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(m_GiorniRetribuitiFS), Nothing)
 					nodoElemento = Nothing
 				End If
 
 				If m_GiorniUtili > 0 Then
 					nodoElemento = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "GiorniUtili", ""), Nothing)
-					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(CInt(m_GiorniUtili)), Nothing)
+					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(m_GiorniUtili), Nothing)
 					nodoElemento = Nothing
 				End If
 
 				If m_Tredicesima > 0 Then
 					nodoElemento = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Tredicesima", ""), Nothing)
-					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(CInt(m_Tredicesima)), Nothing)
+					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(m_Tredicesima), Nothing)
 					nodoElemento = Nothing
 				End If
 				
 				If m_CompetenzeAccessorie > 0 Then
 					nodoElemento = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "CompetenzeAccessorie", ""), Nothing)
-					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(CInt(m_CompetenzeAccessorie)), Nothing)
+					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(m_CompetenzeAccessorie), Nothing)
 					nodoElemento = Nothing
 				End If
 				
 				If Not m_IndennitaIntegrSpec = 0 Then
 					nodoElemento = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "IndennitaIntegrSpec", ""), Nothing)
-					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(CInt(m_IndennitaIntegrSpec)), Nothing)
+					Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(m_IndennitaIntegrSpec), Nothing)
 					nodoElemento = Nothing
 				End If
 			End With

@@ -80,13 +80,13 @@ Public Class SettimanaCIG
 				If Not m_TipoCoperturaCIG = 0 Then
 					If Not m_IdSettimanaCIG = 0 Then
 						nodoElemento = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "IdSettimanaCIG", ""), Nothing)
-						Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(CInt(m_IdSettimanaCIG)), Nothing)
+						Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(m_IdSettimanaCIG), Nothing)
 						nodoElemento = Nothing
 					End If
 					
 					If Not m_TipoCoperturaCIG = 0 Then
 						nodoElemento = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "TipoCoperturaCIG", ""), Nothing)
-						Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(CInt(m_TipoCoperturaCIG)), Nothing)
+						Call nodoElemento.InsertBefore(xmldoc.CreateTextNode(m_TipoCoperturaCIG), Nothing)
 						nodoElemento = Nothing
 					End If
 					
