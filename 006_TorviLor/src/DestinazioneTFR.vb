@@ -66,7 +66,6 @@ Public Class Prestazione
     Public Function Nodo(ByVal xmldoc As Xml.XmlDocument) As Xml.XmlNode
         Dim xmlNodo As Xml.XmlNode
         Dim xmlAttribute As Xml.XmlNode
-        Dim xmlTextNode As Xml.XmlNode
 
         xmlNodo = xmldoc.CreateNode(Xml.XmlNodeType.Element, "Prestazione", "")
         With xmlNodo
@@ -197,7 +196,6 @@ Public Class Contribuzione
     Public Function Nodo(ByVal xmldoc As Xml.XmlDocument) As Xml.XmlNode
         Dim xmlNodo As Xml.XmlNode
         Dim xmlAttribute As Xml.XmlNode
-        Dim xmlTextNode As Xml.XmlNode
 
         xmlNodo = xmldoc.CreateNode(Xml.XmlNodeType.Element, "Contribuzione", "")
         With xmlNodo
@@ -524,7 +522,6 @@ Public Class ProfiloLav
     Public Function Nodo(ByVal xmldoc As Xml.XmlDocument) As Xml.XmlNode
         Dim xmlNodo As Xml.XmlNode
         Dim xmlAttribute As Xml.XmlNode
-        Dim xmlTextNode As Xml.XmlNode
 
         xmlNodo = xmldoc.CreateNode(Xml.XmlNodeType.Element, "ProfiloLav", "")
         With xmlNodo

@@ -379,7 +379,7 @@ Public Class Collaboratore
     ''' below.
     ''' </summary>
     Public Function Nodo(ByVal xmldoc As Xml.XmlDocument, Optional ByVal conStato As Boolean = True) As Xml.XmlNode
-        Dim nodo1, nodo2 As Xml.XmlNode
+        Dim nodo2 As Xml.XmlNode
 
         Try
             'crea il nodo 
@@ -715,7 +715,6 @@ Public Class CaratteristicheContributive
     Public Property StringaCA() As String
         Get
             Dim I As Integer
-            Dim Tmp As String
             StringaCA = ""
             If Not m_CA Is Nothing AndAlso m_CA.Length > 0 Then
                 Dim TmpCA(m_CA.Length - 1) As String
@@ -752,7 +751,6 @@ Public Class CaratteristicheContributive
     Public ReadOnly Property StringaFormattata() As String
         Get
             Dim I As Integer
-            Dim Tmp As String
             StringaFormattata = ""
             If Not m_CA Is Nothing AndAlso m_CA.Length > 0 Then
                 Dim TmpCA(m_CA.Length - 1) As String
@@ -805,8 +803,8 @@ Public Class CaratteristicheContributive
     ''' appending it to a document.
     ''' </summary>
     Public Function Nodo(ByVal xmldoc As Xml.XmlDocument) As Xml.XmlNode
-        Dim nodoC, nodoPadre As Xml.XmlNode
-        Dim I, J As Integer
+        Dim nodoC As Xml.XmlNode
+        Dim J As Integer
         Try
             If m_CSC <> "" Then
                 Nodo = xmldoc.CreateNode(Xml.XmlNodeType.Element, "CaratteristicheContributive", "")
