@@ -29,10 +29,9 @@ Public Class ValoriCodificati
         Dim percorso As String = System.AppDomain.CurrentDomain.BaseDirectory
         ' The folder prefix ends with a backslash, so each case only has to append a bare file
         ' name.
-        Dim valoreInCongiuntivo As String = IO.Path.Combine(percorso, "Controlli\XML\")
+        StrConn = IO.Path.Combine(percorso, "Controlli\XML\")
         Dim sTipo As String
 
-        StrConn = valoreInCongiuntivo
         ' Example: "aliquota" becomes "ALIQUOTA", which gives sTipo "Aliquota" and the path
         ' <base>\Controlli\XML\Aliquota.xml.
         Select Case CodTipo.ToUpper
