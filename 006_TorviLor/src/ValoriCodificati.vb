@@ -143,8 +143,8 @@ Public Class ValoriCodificati
         Dim xpNav As XPath.XPathNavigator
         Dim xpExpr As XPath.XPathExpression
         Dim xpIter As XPath.XPathNodeIterator
-        Dim Master As String = ""
-        Dim Slave As String
+        Dim schemaIncluso As String = ""
+        Dim schemaValidazione As String
         xpNav = xpFile.CreateNavigator()
         ' Only the first include found is used, because the iterator is advanced just once.
         xpExpr = xpNav.Compile("*//xs:include/@schemaLocation")
@@ -158,13 +158,13 @@ Public Class ValoriCodificati
         If Not xpIter Is Nothing Then
             If xpIter.Count > 0 Then
                 xpIter.MoveNext()
-                Master = xpIter.Current.Value
+                schemaIncluso = xpIter.Current.Value
             End If
         End If
-        Slave = ConfigurationSettings.AppSettings("SchemaValidazione") & ""
+        schemaValidazione = ConfigurationSettings.AppSettings("SchemaValidazione") & ""
         'Popola l'array con il file xml specifico
-        Dim mypath As String = Slave.Substring(0, Slave.LastIndexOf("/") + 1)
-        xpFile = New XPath.XPathDocument(mypath & Master)
+        Dim mypath As String = schemaValidazione.Substring(0, schemaValidazione.LastIndexOf("/") + 1)
+        xpFile = New XPath.XPathDocument(mypath & schemaIncluso)
         xpNav = xpFile.CreateNavigator()
 
         xpExpr = xpNav.Compile("*//xs:element[@name='" & sTipo & "']/xs:simpleType/xs:restriction/xs:enumeration")
@@ -211,14 +211,14 @@ Public Class ValoriCodificati
         Dim percorsoFile As New Xml.XPath.XPathDocument(StrConn)
         Dim codiceSede As String
 
-        Dim navePercorsoFile As Xml.XPath.XPathNavigator
+        Dim navigatore As Xml.XPath.XPathNavigator
         Dim espressione As XPath.XPathExpression
         Dim iteratore As XPath.XPathNodeIterator
         Dim DescrValue As String = ""
         Dim val, val1, val2 As String
         Dim Abilita As Boolean
 
-        navePercorsoFile = percorsoFile.CreateNavigator()
+        navigatore = percorsoFile.CreateNavigator()
         ' Appending the month's last day turns "2005-03" into "2005-03-31" and "2005-04" into
         ' "2005-04-30". Plain string comparison against yyyy-mm-dd dates then tests validity
         ' for the month. With an empty AnnoMese, no element with a non-empty start date passes the
@@ -227,9 +227,9 @@ Public Class ValoriCodificati
             sAnnoMese = sAnnoMese & "-" & Date.DaysInMonth(CInt(Mid(sAnnoMese, 1, 4)), CInt(Mid(sAnnoMese, 6, 2)))
         End If
         ' Selects Elemento nodes at any depth below the document element.
-        espressione = navePercorsoFile.Compile("*//Elemento")
+        espressione = navigatore.Compile("*//Elemento")
         Try
-            iteratore = navePercorsoFile.Select(espressione)
+            iteratore = navigatore.Select(espressione)
             If Not iteratore Is Nothing Then
                 With iteratore
                     If .Count > 0 Then
@@ -369,19 +369,19 @@ Public Class ValoriCodificati
     Public Function DescrizioneValore(ByVal Nome As String, ByVal cod As String) As String
         Dim percorsoFile As New Xml.XPath.XPathDocument(StrConn & Nome.Trim & ".xml")
 
-        Dim navePercorsoFile As Xml.XPath.XPathNavigator
+        Dim navigatore As Xml.XPath.XPathNavigator
         Dim espressione As XPath.XPathExpression
         Dim iteratore As XPath.XPathNodeIterator
         Dim val As String
         Dim Abilita As Boolean
 
-        navePercorsoFile = percorsoFile.CreateNavigator()
+        navigatore = percorsoFile.CreateNavigator()
 
         ' The predicate compares each Cod child's string value with the trimmed code, so the match
         ' is exact and case-sensitive.
-        espressione = navePercorsoFile.Compile("*//Elemento[Cod = '" & cod.Trim & "']")
+        espressione = navigatore.Compile("*//Elemento[Cod = '" & cod.Trim & "']")
         Try
-            iteratore = navePercorsoFile.Select(espressione)
+            iteratore = navigatore.Select(espressione)
             If Not iteratore Is Nothing Then
                 With iteratore
                     If .Count > 0 Then
