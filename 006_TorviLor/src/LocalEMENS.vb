@@ -103,27 +103,27 @@ Public Class LocalEMENS
     ''' </summary>
     Public Function EliminaAziendaMadreVuota(ByVal chiave As Array) As Boolean
         Dim esito As Boolean = True
-        Dim DenunciadaEliminare As String = chiave(0).ToString
+        Dim CFAziendaDaEliminare As String = chiave(0).ToString
         Dim AnnoMeseDaEliminare As String = chiave(1).ToString
         Dim myAziende As Azienda
 
-        ' Despite their names, these two flags become True when the matching list has entries; the
+        ' These two flags become True when the matching list has entries; the
         ' employer is removed only when both stay False.
-        Dim DenunceIndividualivuote As Boolean
-        Dim CollaboratoriVuoti As Boolean
+        Dim DenunceIndividualiPresenti As Boolean
+        Dim CollaboratoriPresenti As Boolean
         Try
             For Each myAziende In m_ListaAziende
-                If myAziende.CFAzienda = DenunciadaEliminare And myAziende.AnnoMeseDenuncia = AnnoMeseDaEliminare Then
-                    DenunceIndividualivuote = False
-                    CollaboratoriVuoti = False
+                If myAziende.CFAzienda = CFAziendaDaEliminare And myAziende.AnnoMeseDenuncia = AnnoMeseDaEliminare Then
+                    DenunceIndividualiPresenti = False
+                    CollaboratoriPresenti = False
                     If Not myAziende.ListeDenunceIndividuali Is Nothing Then
                         If myAziende.ListeDenunceIndividuali.Count > 0 Then
-                            DenunceIndividualivuote = True
+                            DenunceIndividualiPresenti = True
                         End If
                         If myAziende.ListeCollaboratori.Count > 0 Then
-                            CollaboratoriVuoti = True
+                            CollaboratoriPresenti = True
                         End If
-                        If Not CollaboratoriVuoti And Not DenunceIndividualivuote Then
+                        If Not CollaboratoriPresenti And Not DenunceIndividualiPresenti Then
                             ' Leaving the loop right after Remove is required: the next step of an
                             ' ArrayList enumerator after the list has changed throws
                             ' InvalidOperationException.
