@@ -63,28 +63,28 @@ Public Class DispIntermittenti
     Public Function Nodo(ByVal xmldoc As XmlDocument) As XmlNode
         Try
             Dim root As XmlNode
-            Dim right1, right2, right3 As XmlNode
+            Dim nodoImportoDisp, nodoNumSettimaneDisp, nodoSettimaneUtiliDisp As XmlNode
             root = xmldoc.CreateNode(XmlNodeType.Element, "DispIntermittenti", "")
             With root
                 ' Example: ImportoDisp 150, NumSettimaneDisp 0 and SettimaneUtiliDisp 3 give
                 ' <DispIntermittenti><ImportoDisp>150</ImportoDisp><SettimaneUtiliDisp>3</SettimaneUtiliDisp></DispIntermittenti>,
                 ' with the zero count left out.
                 If m_ImportoDisp <> Nothing Then
-                    right1 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "ImportoDisp", ""), Nothing)
+                    nodoImportoDisp = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "ImportoDisp", ""), Nothing)
                     ' CreateTextNode takes a string, so the Int32 is implicitly converted to its
                     ' decimal text.
-                    right1.InsertBefore(xmldoc.CreateTextNode(m_ImportoDisp), Nothing)
-                    right1 = Nothing
+                    nodoImportoDisp.InsertBefore(xmldoc.CreateTextNode(m_ImportoDisp), Nothing)
+                    nodoImportoDisp = Nothing
                 End If
                 If m_NumSettimaneDisp <> Nothing Then
-                    right2 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "NumSettimaneDisp", ""), Nothing)
-                    right2.InsertBefore(xmldoc.CreateTextNode(m_NumSettimaneDisp), Nothing)
-                    right2 = Nothing
+                    nodoNumSettimaneDisp = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "NumSettimaneDisp", ""), Nothing)
+                    nodoNumSettimaneDisp.InsertBefore(xmldoc.CreateTextNode(m_NumSettimaneDisp), Nothing)
+                    nodoNumSettimaneDisp = Nothing
                 End If
                 If m_SettimaneUtiliDisp <> Nothing Then
-                    right3 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "SettimaneUtiliDisp", ""), Nothing)
-                    right3.InsertBefore(xmldoc.CreateTextNode(m_SettimaneUtiliDisp), Nothing)
-                    right3 = Nothing
+                    nodoSettimaneUtiliDisp = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "SettimaneUtiliDisp", ""), Nothing)
+                    nodoSettimaneUtiliDisp.InsertBefore(xmldoc.CreateTextNode(m_SettimaneUtiliDisp), Nothing)
+                    nodoSettimaneUtiliDisp = Nothing
                 End If
 
             End With

@@ -84,51 +84,50 @@ Public Class Figurativi
     ''' <summary>
     ''' Produces a Figurativi element created through xmldoc but not appended to it, so the caller
     ''' attaches it. Each InsertBefore with a Nothing reference appends at the end, so children come
-    ''' in statement order. The right1 to right6 numbering runs the other way and has no effect on
-    ''' that order.
+    ''' in statement order.
     ''' </summary>
     Public Function Nodo(ByVal xmldoc As XmlDocument) As XmlNode
         Try
             Dim root As XmlNode
-            Dim right1, right2, right3, right4, right5, right6 As XmlNode
+            Dim nodoRetribuzione177, nodoGiorniRetribuitiFS, nodoGiorniUtili, nodoTredicesima, nodoCompetenzeAccessorie, nodoIndennitaIntegrSpec As XmlNode
             root = xmldoc.CreateNode(XmlNodeType.Element, "Figurativi", "")
             With root
                 ' Every test here compares with 0, so negative values are written and zeros are
                 ' dropped. For example, GiorniUtili 22 with Tredicesima 0 produces a GiorniUtili
                 ' child but no Tredicesima child.
                 If m_Retribuzione177 <> Nothing Then
-                    right6 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Retribuzione177", ""), Nothing)
-                    right6.InsertBefore(xmldoc.CreateTextNode(m_Retribuzione177), Nothing)
-                    right6 = Nothing
+                    nodoRetribuzione177 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Retribuzione177", ""), Nothing)
+                    nodoRetribuzione177.InsertBefore(xmldoc.CreateTextNode(m_Retribuzione177), Nothing)
+                    nodoRetribuzione177 = Nothing
                 End If
                 ' With all six values at 0 the result is an empty <Figurativi/> element.
                 If m_GiorniRetribuitiFS <> Nothing Then
-                    right5 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "GiorniRetribuitiFS", ""), Nothing)
-                    right5.InsertBefore(xmldoc.CreateTextNode(m_GiorniRetribuitiFS), Nothing)
-                    right5 = Nothing
+                    nodoGiorniRetribuitiFS = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "GiorniRetribuitiFS", ""), Nothing)
+                    nodoGiorniRetribuitiFS.InsertBefore(xmldoc.CreateTextNode(m_GiorniRetribuitiFS), Nothing)
+                    nodoGiorniRetribuitiFS = Nothing
                 End If
                 If m_GiorniUtili <> Nothing Then
-                    right4 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "GiorniUtili", ""), Nothing)
-                    right4.InsertBefore(xmldoc.CreateTextNode(m_GiorniUtili), Nothing)
-                    right4 = Nothing
+                    nodoGiorniUtili = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "GiorniUtili", ""), Nothing)
+                    nodoGiorniUtili.InsertBefore(xmldoc.CreateTextNode(m_GiorniUtili), Nothing)
+                    nodoGiorniUtili = Nothing
                 End If
                 If m_Tredicesima <> Nothing Then
-                    right3 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Tredicesima", ""), Nothing)
-                    right3.InsertBefore(xmldoc.CreateTextNode(m_Tredicesima), Nothing)
-                    right3 = Nothing
+                    nodoTredicesima = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Tredicesima", ""), Nothing)
+                    nodoTredicesima.InsertBefore(xmldoc.CreateTextNode(m_Tredicesima), Nothing)
+                    nodoTredicesima = Nothing
                 End If
                 If m_CompetenzeAccessorie <> Nothing Then
-                    right2 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "CompetenzeAccessorie", ""), Nothing)
-                    right2.InsertBefore(xmldoc.CreateTextNode(m_CompetenzeAccessorie), Nothing)
-                    right2 = Nothing
+                    nodoCompetenzeAccessorie = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "CompetenzeAccessorie", ""), Nothing)
+                    nodoCompetenzeAccessorie.InsertBefore(xmldoc.CreateTextNode(m_CompetenzeAccessorie), Nothing)
+                    nodoCompetenzeAccessorie = Nothing
                 End If
                 ' IndennitaIntegrSpec is skipped here when it is 0, unlike
                 ' RetribuzioneUltimoGiorno.Nodo, which always writes it.
                 If m_IndennitaIntegrSpec <> Nothing Then
-                    right1 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "IndennitaIntegrSpec", ""), Nothing)
+                    nodoIndennitaIntegrSpec = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "IndennitaIntegrSpec", ""), Nothing)
                     ' The Int32 is converted implicitly to its decimal text for CreateTextNode.
-                    right1.InsertBefore(xmldoc.CreateTextNode(m_IndennitaIntegrSpec), Nothing)
-                    right1 = Nothing
+                    nodoIndennitaIntegrSpec.InsertBefore(xmldoc.CreateTextNode(m_IndennitaIntegrSpec), Nothing)
+                    nodoIndennitaIntegrSpec = Nothing
                 End If
 
             End With

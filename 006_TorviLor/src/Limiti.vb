@@ -54,19 +54,19 @@ Public Class Limiti
     Public Function Nodo(ByVal xmldoc As XmlDocument) As XmlNode
         Try
             Dim root As XmlNode
-            Dim right1, right2 As XmlNode
+            Dim nodoLimiteEta, nodoLimiteServizio As XmlNode
             root = xmldoc.CreateNode(XmlNodeType.Element, "Limiti", "")
             With root
                 ' On an Int32, <> Nothing means <> 0, so negative limits are still written.
                 If m_LimiteEta <> Nothing Then
-                    right1 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "LimiteEta", ""), Nothing)
-                    right1.InsertBefore(xmldoc.CreateTextNode(m_LimiteEta), Nothing)
-                    right1 = Nothing
+                    nodoLimiteEta = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "LimiteEta", ""), Nothing)
+                    nodoLimiteEta.InsertBefore(xmldoc.CreateTextNode(m_LimiteEta), Nothing)
+                    nodoLimiteEta = Nothing
                 End If
                 If m_LimiteServizio <> Nothing Then
-                    right2 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "LimiteServizio", ""), Nothing)
-                    right2.InsertBefore(xmldoc.CreateTextNode(m_LimiteServizio), Nothing)
-                    right2 = Nothing
+                    nodoLimiteServizio = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "LimiteServizio", ""), Nothing)
+                    nodoLimiteServizio.InsertBefore(xmldoc.CreateTextNode(m_LimiteServizio), Nothing)
+                    nodoLimiteServizio = Nothing
                 End If
 
             End With

@@ -47,22 +47,22 @@ Public Class Maggiorazione
     Public Function Nodo(ByVal xmldoc As XmlDocument) As XmlNode
         Try
             Dim root As XmlNode
-            Dim right1, right2 As XmlNode
+            Dim nodoTipo, nodoGiorni As XmlNode
             root = xmldoc.CreateNode(XmlNodeType.Element, "Maggiorazione", "")
             With root
                 ' VB string comparison treats Nothing as equal to "", so a Tipo set to Nothing
                 ' through the property is skipped just like an empty one.
                 If m_Tipo <> "" Then
-                    right1 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Tipo", ""), Nothing)
-                    right1.InsertBefore(xmldoc.CreateTextNode(m_Tipo), Nothing)
-                    right1 = Nothing
+                    nodoTipo = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Tipo", ""), Nothing)
+                    nodoTipo.InsertBefore(xmldoc.CreateTextNode(m_Tipo), Nothing)
+                    nodoTipo = Nothing
                 End If
                 ' A Giorni of 0 is left out. For example, an empty Tipo with Giorni 0 serializes
                 ' as an empty <Maggiorazione/> element.
                 If m_Giorni <> Nothing Then
-                    right2 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Giorni", ""), Nothing)
-                    right2.InsertBefore(xmldoc.CreateTextNode(m_Giorni), Nothing)
-                    right2 = Nothing
+                    nodoGiorni = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Giorni", ""), Nothing)
+                    nodoGiorni.InsertBefore(xmldoc.CreateTextNode(m_Giorni), Nothing)
+                    nodoGiorni = Nothing
                 End If
 
             End With

@@ -74,34 +74,34 @@ Public Class RetribuzioneUltimoGiorno
     Public Function Nodo(ByVal xmldoc As XmlDocument) As XmlNode
         Try
             Dim root As XmlNode
-            Dim right1, right2, right3, right4 As XmlNode
+            Dim nodoRetribuzione177, nodoIndennitaIntegrSpec, nodoVentiquattresimi, nodoBenefici336 As XmlNode
             root = xmldoc.CreateNode(XmlNodeType.Element, "RetribuzioneUltimoGiorno", "")
             With root
                 ' Comparing an Int32 with Nothing compares it with 0, so any nonzero value is
                 ' written, negative ones included. For example, -5 gives
                 ' <Retribuzione177>-5</Retribuzione177>.
                 If m_Retribuzione177 <> Nothing Then
-                    right4 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Retribuzione177", ""), Nothing)
-                    right4.InsertBefore(xmldoc.CreateTextNode(m_Retribuzione177), Nothing)
-                    right4 = Nothing
+                    nodoRetribuzione177 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Retribuzione177", ""), Nothing)
+                    nodoRetribuzione177.InsertBefore(xmldoc.CreateTextNode(m_Retribuzione177), Nothing)
+                    nodoRetribuzione177 = Nothing
                 End If
                 ' IndennitaIntegrSpec is written with no condition, even when it is 0, so the
                 ' output always contains at least this child.
-                right3 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "IndennitaIntegrSpec", ""), Nothing)
-                right3.InsertBefore(xmldoc.CreateTextNode(m_IndennitaIntegrSpec), Nothing)
-                right3 = Nothing
+                nodoIndennitaIntegrSpec = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "IndennitaIntegrSpec", ""), Nothing)
+                nodoIndennitaIntegrSpec.InsertBefore(xmldoc.CreateTextNode(m_IndennitaIntegrSpec), Nothing)
+                nodoIndennitaIntegrSpec = Nothing
                 ' These two tests use > 0 rather than <> Nothing, so both zero and negative values
                 ' are left out. For example, Ventiquattresimi = -2 produces no element.
                 If m_Ventiquattresimi > 0 Then
-                    right2 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Ventiquattresimi", ""), Nothing)
-                    right2.InsertBefore(xmldoc.CreateTextNode(m_Ventiquattresimi), Nothing)
-                    right2 = Nothing
+                    nodoVentiquattresimi = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Ventiquattresimi", ""), Nothing)
+                    nodoVentiquattresimi.InsertBefore(xmldoc.CreateTextNode(m_Ventiquattresimi), Nothing)
+                    nodoVentiquattresimi = Nothing
                 End If
 
                 If m_Benefici336 > 0 Then
-                    right1 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Benefici336", ""), Nothing)
-                    right1.InsertBefore(xmldoc.CreateTextNode(m_Benefici336), Nothing)
-                    right1 = Nothing
+                    nodoBenefici336 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "Benefici336", ""), Nothing)
+                    nodoBenefici336.InsertBefore(xmldoc.CreateTextNode(m_Benefici336), Nothing)
+                    nodoBenefici336 = Nothing
                 End If
             End With
 
