@@ -114,7 +114,7 @@ Public Class Agevolazione
 	''' </summary>
 	Public Function Nodo(ByVal xmldoc As XmlDocument) As XmlNode
 		Dim nodoAgev As XmlNode
-		Dim NodoPadre As XmlNode
+		Dim nodoImpAgevolazione As XmlNode
         Dim Nodo1 As XmlNode
 		Try
 			nodoAgev = xmldoc.CreateNode(XmlNodeType.Element, "Agevolazione", "")
@@ -125,9 +125,9 @@ Public Class Agevolazione
 					' InsertBefore with Nothing as the reference node appends at the end, so the
 					' children come out as ImpAgevolazione then TipoAgevolazione, following the
 					' order of these blocks.
-					NodoPadre = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "ImpAgevolazione", ""), Nothing)
-					NodoPadre.InsertBefore(xmldoc.CreateTextNode(CStr(m_ImpAgevolazione)), Nothing)
-					NodoPadre = Nothing
+					nodoImpAgevolazione = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "ImpAgevolazione", ""), Nothing)
+					nodoImpAgevolazione.InsertBefore(xmldoc.CreateTextNode(CStr(m_ImpAgevolazione)), Nothing)
+					nodoImpAgevolazione = Nothing
 				End If
 				If m_TipoAgevolazione <> "" Then
 					Nodo1 = .InsertBefore(xmldoc.CreateNode(XmlNodeType.Element, "TipoAgevolazione", ""), Nothing)

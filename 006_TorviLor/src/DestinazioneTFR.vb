@@ -338,7 +338,7 @@ Public Class DestinazioneTFR
     Public Function Nodo(ByVal xmldoc As Xml.XmlDocument) As Xml.XmlNode
         Dim xmlNodo As Xml.XmlNode
         Dim xmlAttribute As Xml.XmlNode
-        Dim xmlTextNode As Xml.XmlNode
+        Dim xmlParte As Xml.XmlNode
 
         xmlNodo = xmldoc.CreateNode(Xml.XmlNodeType.Element, "DestinazioneTFR", "")
         With xmlNodo
@@ -372,16 +372,16 @@ Public Class DestinazioneTFR
             ' element. The overall output order is: attribute, TipoScelta, DataScelta, ProfiloLav,
             ' SceltaDest.
             If Not m_ProfiloLav Is Nothing Then
-                xmlTextNode = m_ProfiloLav.Nodo(xmldoc)
-                If xmlTextNode.ChildNodes.Count > 0 Then
-                    .AppendChild(xmlTextNode)
+                xmlParte = m_ProfiloLav.Nodo(xmldoc)
+                If xmlParte.ChildNodes.Count > 0 Then
+                    .AppendChild(xmlParte)
                 End If
             End If
 
             If Not m_SceltaDest Is Nothing Then
-                xmlTextNode = m_SceltaDest.Nodo(xmldoc)
-                If xmlTextNode.ChildNodes.Count > 0 Then
-                    .AppendChild(xmlTextNode)
+                xmlParte = m_SceltaDest.Nodo(xmldoc)
+                If xmlParte.ChildNodes.Count > 0 Then
+                    .AppendChild(xmlParte)
                 End If
             End If
 
@@ -615,21 +615,21 @@ Public Class SceltaDest
     ''' </summary>
     Public Function Nodo(ByVal xmldoc As Xml.XmlDocument) As Xml.XmlNode
         Dim xmlNodo As Xml.XmlNode
-        Dim xmlTextNode As Xml.XmlNode
+        Dim xmlParte As Xml.XmlNode
 
         xmlNodo = xmldoc.CreateNode(Xml.XmlNodeType.Element, "SceltaDest", "")
         With xmlNodo
             If Not m_SceltaTFR Is Nothing Then
-                xmlTextNode = m_SceltaTFR.Nodo(xmldoc)
-                If xmlTextNode.ChildNodes.Count > 0 Then
-                    .AppendChild(xmlTextNode)
+                xmlParte = m_SceltaTFR.Nodo(xmldoc)
+                If xmlParte.ChildNodes.Count > 0 Then
+                    .AppendChild(xmlParte)
                 End If
             End If
 
             If Not m_SceltaPrevCompl Is Nothing Then
-                xmlTextNode = m_SceltaPrevCompl.Nodo(xmldoc)
-                If xmlTextNode.ChildNodes.Count > 0 Then
-                    .AppendChild(xmlTextNode)
+                xmlParte = m_SceltaPrevCompl.Nodo(xmldoc)
+                If xmlParte.ChildNodes.Count > 0 Then
+                    .AppendChild(xmlParte)
                 End If
             End If
 

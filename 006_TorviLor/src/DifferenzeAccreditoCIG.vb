@@ -55,10 +55,10 @@ Public Class DifferenzeAccreditoCIG
 	''' </summary>
 	Public Function Nodo(ByVal xmldoc As XmlDocument) As XmlNode
 		Try
-			Dim NodoSettimanaCIG As XmlNode
-			NodoSettimanaCIG = xmldoc.CreateNode(XmlNodeType.Element, _
+			Dim NodoDifferenzeAccreditoCIG As XmlNode
+			NodoDifferenzeAccreditoCIG = xmldoc.CreateNode(XmlNodeType.Element, _
 				"DifferenzeAccreditoCIG", "")
-			With NodoSettimanaCIG
+			With NodoDifferenzeAccreditoCIG
 				Dim nodoElemento As XmlNode
 				' The reader turns a missing code into an empty string and this check skips it, so
 				' a missing code stays missing after a read and write.
@@ -75,7 +75,7 @@ Public Class DifferenzeAccreditoCIG
 				End If
 
 			End With
-			Return NodoSettimanaCIG
+			Return NodoDifferenzeAccreditoCIG
 		Catch e As Exception
 			Err.Raise(Err.Number, _
 				"DifferenzeAccreditoCIG: Nodo-->" & Err.Source, _

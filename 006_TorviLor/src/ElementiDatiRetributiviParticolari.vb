@@ -789,7 +789,7 @@ Public Class Estero
 
         Dim mioNodo As XmlNode
         Dim mienumerator As IEnumerator
-        Dim mioArch As Partita
+        Dim miaPartita As Partita
         Dim myEx As Exception
 
         Try
@@ -803,12 +803,12 @@ Public Class Estero
                         ' The list is untyped, so anything added through the inherited Add
                         ' that is not a Partita fails this cast. That error is re-raised as an
                         ' Estero Nodo failure.
-                        mioArch = CType(mienumerator.Current, Partita)
+                        miaPartita = CType(mienumerator.Current, Partita)
 
                         ' Appends whatever the entry returns. The entries are expected to
                         ' build their nodes in the same document, because AppendChild rejects
                         ' a node from another document.
-                        mioNodo.AppendChild(mioArch.Nodo(xmldoc))
+                        mioNodo.AppendChild(miaPartita.Nodo(xmldoc))
                     End While
                 End If
             End With
