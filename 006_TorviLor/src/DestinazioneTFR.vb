@@ -65,7 +65,7 @@ Public Class Prestazione
     ''' </summary>
     Public Function Nodo(ByVal xmldoc As Xml.XmlDocument) As Xml.XmlNode
         Dim xmlNodo As Xml.XmlNode
-        Dim xmlAttribute As Xml.XmlNode
+        Dim xmlSubNode As Xml.XmlNode
 
         xmlNodo = xmldoc.CreateNode(Xml.XmlNodeType.Element, "Prestazione", "")
         With xmlNodo
@@ -78,24 +78,24 @@ Public Class Prestazione
                 ' ImportoAnticipazione, RecuperoContribuzione, ImpostaSostitutiva), whatever their
                 ' order in the source XML. For example, setting only ImpostaSostitutiva = "12.50"
                 ' gives <Prestazione><ImpostaSostitutiva>12.50</ImpostaSostitutiva></Prestazione>.
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "ImportoLiquidazione", ""), Nothing)
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_ImportoLiquidazione), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "ImportoLiquidazione", ""), Nothing)
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_ImportoLiquidazione), Nothing)
+                xmlSubNode = Nothing
             End If
             If m_ImportoAnticipazione <> "" Then
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "ImportoAnticipazione", ""), Nothing)
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_ImportoAnticipazione), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "ImportoAnticipazione", ""), Nothing)
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_ImportoAnticipazione), Nothing)
+                xmlSubNode = Nothing
             End If
             If m_RecuperoContribuzione <> "" Then
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "RecuperoContribuzione", ""), Nothing)
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_RecuperoContribuzione), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "RecuperoContribuzione", ""), Nothing)
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_RecuperoContribuzione), Nothing)
+                xmlSubNode = Nothing
             End If
             If m_ImpostaSostitutiva <> "" Then
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "ImpostaSostitutiva", ""), Nothing)
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_ImpostaSostitutiva), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "ImpostaSostitutiva", ""), Nothing)
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_ImpostaSostitutiva), Nothing)
+                xmlSubNode = Nothing
             End If
         End With
         Return xmlNodo
@@ -195,7 +195,7 @@ Public Class Contribuzione
     ''' </summary>
     Public Function Nodo(ByVal xmldoc As Xml.XmlDocument) As Xml.XmlNode
         Dim xmlNodo As Xml.XmlNode
-        Dim xmlAttribute As Xml.XmlNode
+        Dim xmlSubNode As Xml.XmlNode
 
         xmlNodo = xmldoc.CreateNode(Xml.XmlNodeType.Element, "Contribuzione", "")
         With xmlNodo
@@ -203,19 +203,19 @@ Public Class Contribuzione
             ' With ImportoCorrente = "" and Rivalutazione = "3", the result holds a single
             ' Rivalutazione child.
             If m_ImportoCorrente <> "" Then
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "ImportoCorrente", ""), Nothing)
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_ImportoCorrente), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "ImportoCorrente", ""), Nothing)
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_ImportoCorrente), Nothing)
+                xmlSubNode = Nothing
             End If
             If m_ImportoPregresso <> "" Then
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "ImportoPregresso", ""), Nothing)
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_ImportoPregresso), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "ImportoPregresso", ""), Nothing)
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_ImportoPregresso), Nothing)
+                xmlSubNode = Nothing
             End If
             If m_Rivalutazione <> "" Then
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "Rivalutazione", ""), Nothing)
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_Rivalutazione), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "Rivalutazione", ""), Nothing)
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_Rivalutazione), Nothing)
+                xmlSubNode = Nothing
             End If
         End With
         Return xmlNodo
@@ -337,7 +337,7 @@ Public Class DestinazioneTFR
     End Sub
     Public Function Nodo(ByVal xmldoc As Xml.XmlDocument) As Xml.XmlNode
         Dim xmlNodo As Xml.XmlNode
-        Dim xmlAttribute As Xml.XmlNode
+        Dim xmlSubNode As Xml.XmlNode
         Dim xmlParte As Xml.XmlNode
 
         xmlNodo = xmldoc.CreateNode(Xml.XmlNodeType.Element, "DestinazioneTFR", "")
@@ -348,23 +348,23 @@ Public Class DestinazioneTFR
                 ' A text node inserted into an attribute becomes its value, giving Elimina="S" on
                 ' the DestinazioneTFR element. The attribute is added before any child element is
                 ' created.
-                xmlAttribute = .Attributes.Append(xmldoc.CreateNode(Xml.XmlNodeType.Attribute, "Elimina", ""))
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_NodoEliminazione), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .Attributes.Append(xmldoc.CreateNode(Xml.XmlNodeType.Attribute, "Elimina", ""))
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_NodoEliminazione), Nothing)
+                xmlSubNode = Nothing
             End If
 
             ' Trim is used, so a value made only of spaces is left out. Assigning Nothing through
             ' a property makes Trim throw here.
             If m_TipoScelta.Trim <> "" Then
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "TipoScelta", ""), Nothing)
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_TipoScelta), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "TipoScelta", ""), Nothing)
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_TipoScelta), Nothing)
+                xmlSubNode = Nothing
             End If
 
             If m_DataScelta.Trim <> "" Then
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "DataScelta", ""), Nothing)
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_DataScelta), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "DataScelta", ""), Nothing)
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_DataScelta), Nothing)
+                xmlSubNode = Nothing
             End If
 
             ' The nested part is serialized first and appended only if it produced at least one
@@ -521,22 +521,22 @@ Public Class ProfiloLav
     ''' </summary>
     Public Function Nodo(ByVal xmldoc As Xml.XmlDocument) As Xml.XmlNode
         Dim xmlNodo As Xml.XmlNode
-        Dim xmlAttribute As Xml.XmlNode
+        Dim xmlSubNode As Xml.XmlNode
 
         xmlNodo = xmldoc.CreateNode(Xml.XmlNodeType.Element, "ProfiloLav", "")
         With xmlNodo
             ' Trim keeps blank values out; children are appended in the order IscrizPrevObbl,
             ' IscrizPrevCompl.
             If m_IscrizPrevObbl.Trim <> "" Then
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "IscrizPrevObbl", ""), Nothing)
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_IscrizPrevObbl), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "IscrizPrevObbl", ""), Nothing)
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_IscrizPrevObbl), Nothing)
+                xmlSubNode = Nothing
             End If
 
             If m_IscrizPrevCompl.Trim <> "" Then
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "IscrizPrevCompl", ""), Nothing)
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_IscrizPrevCompl), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "IscrizPrevCompl", ""), Nothing)
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_IscrizPrevCompl), Nothing)
+                xmlSubNode = Nothing
             End If
 
         End With
@@ -729,14 +729,14 @@ Public Class SceltaTFR
     ''' </summary>
     Public Function Nodo(ByVal xmldoc As Xml.XmlDocument) As Xml.XmlNode
         Dim xmlNodo As Xml.XmlNode
-        Dim xmlAttribute As Xml.XmlNode
+        Dim xmlSubNode As Xml.XmlNode
 
         xmlNodo = xmldoc.CreateNode(Xml.XmlNodeType.Element, "SceltaTFR", "")
         With xmlNodo
             If m_FondoTesoreria.Trim <> "" Then
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "FondoTesoreria", ""), Nothing)
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_FondoTesoreria), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "FondoTesoreria", ""), Nothing)
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_FondoTesoreria), Nothing)
+                xmlSubNode = Nothing
             End If
         End With
         Return xmlNodo
@@ -816,34 +816,34 @@ Public Class SceltaPrevCompl
     End Sub
     Public Function Nodo(ByVal xmldoc As Xml.XmlDocument) As Xml.XmlNode
         Dim xmlNodo As Xml.XmlNode
-        Dim xmlAttribute As Xml.XmlNode
+        Dim xmlSubNode As Xml.XmlNode
 
         xmlNodo = xmldoc.CreateNode(Xml.XmlNodeType.Element, "SceltaPrevCompl", "")
         With xmlNodo
             If m_DataAdesione.Trim <> "" Then
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "DataAdesione", ""), Nothing)
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_DataAdesione), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "DataAdesione", ""), Nothing)
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_DataAdesione), Nothing)
+                xmlSubNode = Nothing
             End If
             If m_FormaPrevCompl.Trim <> "" Then
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "FormaPrevCompl", ""), Nothing)
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_FormaPrevCompl), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "FormaPrevCompl", ""), Nothing)
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_FormaPrevCompl), Nothing)
+                xmlSubNode = Nothing
             End If
             If m_TipoQuotaPrevCompl.Trim <> "" Then
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "TipoQuotaPrevCompl", ""), Nothing)
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(m_TipoQuotaPrevCompl), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "TipoQuotaPrevCompl", ""), Nothing)
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(m_TipoQuotaPrevCompl), Nothing)
+                xmlSubNode = Nothing
             End If
             ' The measure is not tested itself: it is written whenever any of the three strings is
             ' non-blank, even when it is 0, and never otherwise. For example, FormaPrevCompl = "X"
             ' with a measure of 0 gives <FormaPrevCompl>X</FormaPrevCompl> followed by
             ' <MisuraPercPrevCompl>0</MisuraPercPrevCompl>, always as the last child.
             If m_DataAdesione.Trim <> "" Or m_FormaPrevCompl.Trim <> "" Or m_TipoQuotaPrevCompl.Trim <> "" Then
-                xmlAttribute = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "MisuraPercPrevCompl", ""), Nothing)
+                xmlSubNode = .InsertBefore(xmldoc.CreateNode(Xml.XmlNodeType.Element, "MisuraPercPrevCompl", ""), Nothing)
                 ' The Double is written as an XML number, so 0 is written as "0" and 2.5 as "2.5".
-                xmlAttribute.InsertBefore(xmldoc.CreateTextNode(Xml.XmlConvert.ToString(m_MisuraPercPrevCompl)), Nothing)
-                xmlAttribute = Nothing
+                xmlSubNode.InsertBefore(xmldoc.CreateTextNode(Xml.XmlConvert.ToString(m_MisuraPercPrevCompl)), Nothing)
+                xmlSubNode = Nothing
             End If
         End With
         Return xmlNodo

@@ -38,17 +38,17 @@ Public Class ListaCollaboratori
     ''' </summary>
     Public Sub New(ByVal nodoXml As Xml.XmlNode)
         Dim xmlNodi As Xml.XmlNodeList
-        Dim nodoPiuProfondo As Xml.XmlNode
+        Dim nodoFiglio As Xml.XmlNode
 
         Try
             With nodoXml
                 'stato record
-                nodoPiuProfondo = .SelectSingleNode("@Stato")
+                nodoFiglio = .SelectSingleNode("@Stato")
                 ' A missing Stato attribute, for example on XML written by Nodo with conStato
                 ' False, means 0. A non-numeric value makes CInt throw, and the Catch below
                 ' re-raises it.
-                If Not nodoPiuProfondo Is Nothing Then
-                    m_Stato = CInt(nodoPiuProfondo.InnerText)
+                If Not nodoFiglio Is Nothing Then
+                    m_Stato = CInt(nodoFiglio.InnerText)
                 Else
                     m_Stato = 0
                 End If
@@ -259,85 +259,85 @@ Public Class Collaboratore
     ''' </summary>
     Public Sub New(ByVal nodoXml As Xml.XmlNode)
         Dim xmlNodi As Xml.XmlNodeList
-        Dim nodoPiuProfondo As Xml.XmlNode
+        Dim nodoFiglio As Xml.XmlNode
 
         Try
             With nodoXml
                 'stato record
-                nodoPiuProfondo = .SelectSingleNode("@Stato")
-                If Not nodoPiuProfondo Is Nothing Then
-                    m_Stato = CInt(nodoPiuProfondo.InnerText)
+                nodoFiglio = .SelectSingleNode("@Stato")
+                If Not nodoFiglio Is Nothing Then
+                    m_Stato = CInt(nodoFiglio.InnerText)
                 Else
                     m_Stato = 0
                 End If
 
-                nodoPiuProfondo = .SelectSingleNode("CFCollaboratore")
-                If Not nodoPiuProfondo Is Nothing Then
-                    m_CFCollaboratore = nodoPiuProfondo.InnerText
+                nodoFiglio = .SelectSingleNode("CFCollaboratore")
+                If Not nodoFiglio Is Nothing Then
+                    m_CFCollaboratore = nodoFiglio.InnerText
                 Else
                     m_CFCollaboratore = ""
                 End If
 
-                nodoPiuProfondo = .SelectSingleNode("Cognome")
-                If Not nodoPiuProfondo Is Nothing Then
-                    m_Cognome = nodoPiuProfondo.InnerText
+                nodoFiglio = .SelectSingleNode("Cognome")
+                If Not nodoFiglio Is Nothing Then
+                    m_Cognome = nodoFiglio.InnerText
                 Else
                     m_Cognome = ""
                 End If
-                nodoPiuProfondo = .SelectSingleNode("Nome")
-                If Not nodoPiuProfondo Is Nothing Then
-                    m_Nome = nodoPiuProfondo.InnerText
+                nodoFiglio = .SelectSingleNode("Nome")
+                If Not nodoFiglio Is Nothing Then
+                    m_Nome = nodoFiglio.InnerText
                 Else
                     m_Nome = ""
                 End If
-                nodoPiuProfondo = .SelectSingleNode("CodiceComune")
-                If Not nodoPiuProfondo Is Nothing Then
-                    m_CodiceComune = nodoPiuProfondo.InnerText
+                nodoFiglio = .SelectSingleNode("CodiceComune")
+                If Not nodoFiglio Is Nothing Then
+                    m_CodiceComune = nodoFiglio.InnerText
                 Else
                     m_CodiceComune = ""
                 End If
 
-                nodoPiuProfondo = .SelectSingleNode("TipoRapporto")
-                If Not nodoPiuProfondo Is Nothing Then
-                    m_TipoRapporto = nodoPiuProfondo.InnerText
+                nodoFiglio = .SelectSingleNode("TipoRapporto")
+                If Not nodoFiglio Is Nothing Then
+                    m_TipoRapporto = nodoFiglio.InnerText
                 Else
                     m_TipoRapporto = ""
                 End If
-                nodoPiuProfondo = .SelectSingleNode("CodiceAttivita")
-                If Not nodoPiuProfondo Is Nothing Then
-                    m_CodiceAttivita = nodoPiuProfondo.InnerText
+                nodoFiglio = .SelectSingleNode("CodiceAttivita")
+                If Not nodoFiglio Is Nothing Then
+                    m_CodiceAttivita = nodoFiglio.InnerText
                 Else
                     m_CodiceAttivita = ""
                 End If
-                nodoPiuProfondo = .SelectSingleNode("Imponibile")
-                If Not nodoPiuProfondo Is Nothing Then
+                nodoFiglio = .SelectSingleNode("Imponibile")
+                If Not nodoFiglio Is Nothing Then
                     ' CInt throws on text that is not numeric, including an empty element. The
                     ' Catch at the end re-raises the error with this constructor named.
-                    m_Imponibile = CInt(nodoPiuProfondo.InnerText)
+                    m_Imponibile = CInt(nodoFiglio.InnerText)
                 Else
                     m_Imponibile = 0
                 End If
-                nodoPiuProfondo = .SelectSingleNode("Aliquota")
-                If Not nodoPiuProfondo Is Nothing Then
-                    m_Aliquota = CInt(nodoPiuProfondo.InnerText)
+                nodoFiglio = .SelectSingleNode("Aliquota")
+                If Not nodoFiglio Is Nothing Then
+                    m_Aliquota = CInt(nodoFiglio.InnerText)
                 Else
                     m_Aliquota = 0
                 End If
-                nodoPiuProfondo = .SelectSingleNode("AltraAss")
-                If Not nodoPiuProfondo Is Nothing Then
-                    m_AltraAss = nodoPiuProfondo.InnerText
+                nodoFiglio = .SelectSingleNode("AltraAss")
+                If Not nodoFiglio Is Nothing Then
+                    m_AltraAss = nodoFiglio.InnerText
                 Else
                     m_AltraAss = ""
                 End If
-                nodoPiuProfondo = .SelectSingleNode("Dal")
-                If Not nodoPiuProfondo Is Nothing Then
-                    m_Dal = nodoPiuProfondo.InnerText
+                nodoFiglio = .SelectSingleNode("Dal")
+                If Not nodoFiglio Is Nothing Then
+                    m_Dal = nodoFiglio.InnerText
                 Else
                     m_Dal = ""
                 End If
-                nodoPiuProfondo = .SelectSingleNode("Al")
-                If Not nodoPiuProfondo Is Nothing Then
-                    m_Al = nodoPiuProfondo.InnerText
+                nodoFiglio = .SelectSingleNode("Al")
+                If Not nodoFiglio Is Nothing Then
+                    m_Al = nodoFiglio.InnerText
                 Else
                     m_Al = ""
                 End If
@@ -352,15 +352,15 @@ Public Class Collaboratore
                     m_RaccAgevolazioni.Add(New Agevolazione(nodo))
                 Next
 
-                nodoPiuProfondo = .SelectSingleNode("CodCalamita")
-                If Not nodoPiuProfondo Is Nothing Then
-                    m_CodCalamita = nodoPiuProfondo.InnerText
+                nodoFiglio = .SelectSingleNode("CodCalamita")
+                If Not nodoFiglio Is Nothing Then
+                    m_CodCalamita = nodoFiglio.InnerText
                 Else
                     m_CodCalamita = ""
                 End If
-                nodoPiuProfondo = .SelectSingleNode("CodCertificazione")
-                If Not nodoPiuProfondo Is Nothing Then
-                    m_CodCertificazione = nodoPiuProfondo.InnerText
+                nodoFiglio = .SelectSingleNode("CodCertificazione")
+                If Not nodoFiglio Is Nothing Then
+                    m_CodCertificazione = nodoFiglio.InnerText
                 Else
                     m_CodCertificazione = ""
                 End If
@@ -773,12 +773,12 @@ Public Class CaratteristicheContributive
     Public Sub New(ByVal nodoXml As Xml.XmlNode)
         Dim I As Integer
         Dim xmlNodi As Xml.XmlNodeList
-        Dim nodoPiuProfondo As Xml.XmlNode
+        Dim nodoFiglio As Xml.XmlNode
         Try
             With nodoXml
-                nodoPiuProfondo = .SelectSingleNode("CSC")
-                If Not nodoPiuProfondo Is Nothing Then
-                    m_CSC = nodoPiuProfondo.InnerText
+                nodoFiglio = .SelectSingleNode("CSC")
+                If Not nodoFiglio Is Nothing Then
+                    m_CSC = nodoFiglio.InnerText
                 Else
                     m_CSC = ""
                 End If

@@ -37,19 +37,19 @@ Public Class ListaDenunceIndividuali
         ' Any failure in parsing lands in the Catch, such as a non-numeric Stato making CInt
         ' throw.
         Try
-            Dim xAttribute As XmlNode
+            Dim xNodo As XmlNode
             With nodoXml
-                xAttribute = .SelectSingleNode("@Stato")
-                If Not xAttribute Is Nothing Then
-                    m_Stato = CInt(xAttribute.InnerText)
+                xNodo = .SelectSingleNode("@Stato")
+                If Not xNodo Is Nothing Then
+                    m_Stato = CInt(xNodo.InnerText)
                 Else
                     m_Stato = 0
                 End If
                 ' Matricola is required: if the element is absent, SelectSingleNode returns
                 ' Nothing and reading InnerText throws.
                 m_Matricola = .SelectSingleNode("Matricola").InnerText
-                xAttribute = .SelectSingleNode("CaratteristicheContributive")
-                If Not xAttribute Is Nothing Then m_CaratteristicheContributive = New CaratteristicheContributive(xAttribute)
+                xNodo = .SelectSingleNode("CaratteristicheContributive")
+                If Not xNodo Is Nothing Then m_CaratteristicheContributive = New CaratteristicheContributive(xNodo)
                 Dim xNodes As XmlNodeList = .SelectNodes("DenunciaIndividuale")
                 If Not xNodes Is Nothing Then
                     ' Counted at load time, so three DenunciaIndividuale children give

@@ -212,50 +212,50 @@ Public Class DatiMittente
     Public Sub New(ByVal nodoXml As XmlNode)
         Try
             With nodoXml
-                Dim attributo As XmlNode
+                Dim nodoFiglio As XmlNode
 
                 ' CInt throws on non-numeric text such as "A", and that error is re-raised below.
-                attributo = .SelectSingleNode("@Stato")
-                If Not attributo Is Nothing Then
-                    m_Stato = CInt(attributo.InnerText)
+                nodoFiglio = .SelectSingleNode("@Stato")
+                If Not nodoFiglio Is Nothing Then
+                    m_Stato = CInt(nodoFiglio.InnerText)
                 Else
                     m_Stato = 0
                 End If
 
 
-                attributo = .SelectSingleNode("CFPersonaMittente")
-                If Not attributo Is Nothing Then
-                    m_CFPersonaMittente = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("CFPersonaMittente")
+                If Not nodoFiglio Is Nothing Then
+                    m_CFPersonaMittente = nodoFiglio.InnerText
                 Else
                     m_CFPersonaMittente = ""
                 End If
 
-                attributo = .SelectSingleNode("RagSocMittente")
-                If Not attributo Is Nothing Then
-                    m_RagSocMittente = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("RagSocMittente")
+                If Not nodoFiglio Is Nothing Then
+                    m_RagSocMittente = nodoFiglio.InnerText
                 Else
                     m_RagSocMittente = ""
                 End If
 
-                attributo = .SelectSingleNode("CFMittente")
-                If Not attributo Is Nothing Then
-                    m_CFMittente = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("CFMittente")
+                If Not nodoFiglio Is Nothing Then
+                    m_CFMittente = nodoFiglio.InnerText
                 Else
                     m_CFMittente = ""
                 End If
 
 
-                attributo = .SelectSingleNode("CFSoftwarehouse")
-                If Not attributo Is Nothing Then
-                    m_CFSoftwarehouse = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("CFSoftwarehouse")
+                If Not nodoFiglio Is Nothing Then
+                    m_CFSoftwarehouse = nodoFiglio.InnerText
                 Else
                     m_CFSoftwarehouse = ""
                 End If
 
 
-                attributo = .SelectSingleNode("SedeLANDERIO")
-                If Not attributo Is Nothing Then
-                    m_SedeLANDERIO = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("SedeLANDERIO")
+                If Not nodoFiglio Is Nothing Then
+                    m_SedeLANDERIO = nodoFiglio.InnerText
                 Else
                     m_SedeLANDERIO = ""
                 End If
@@ -406,34 +406,34 @@ Public Class Azienda
 
         Try
             With nodoXml
-                Dim attributo As XmlNode
-                attributo = .SelectSingleNode("@Stato")
-                If Not attributo Is Nothing Then
-                    m_Stato = CInt(attributo.InnerText)
+                Dim nodoFiglio As XmlNode
+                nodoFiglio = .SelectSingleNode("@Stato")
+                If Not nodoFiglio Is Nothing Then
+                    m_Stato = CInt(nodoFiglio.InnerText)
                 Else
                     m_Stato = 0
                 End If
 
 
-                attributo = .SelectSingleNode("AnnoMeseDenuncia")
-                If Not attributo Is Nothing Then
-                    m_AnnoMeseDenuncia = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("AnnoMeseDenuncia")
+                If Not nodoFiglio Is Nothing Then
+                    m_AnnoMeseDenuncia = nodoFiglio.InnerText
                 Else
                     m_AnnoMeseDenuncia = ""
                 End If
 
 
-                attributo = .SelectSingleNode("CFAzienda")
-                If Not attributo Is Nothing Then
-                    m_CFAzienda = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("CFAzienda")
+                If Not nodoFiglio Is Nothing Then
+                    m_CFAzienda = nodoFiglio.InnerText
                 Else
                     m_CFAzienda = ""
                 End If
 
 
-                attributo = .SelectSingleNode("RagSocAzienda")
-                If Not attributo Is Nothing Then
-                    m_RagSocAzienda = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("RagSocAzienda")
+                If Not nodoFiglio Is Nothing Then
+                    m_RagSocAzienda = nodoFiglio.InnerText
                 Else
                     m_RagSocAzienda = ""
                 End If
