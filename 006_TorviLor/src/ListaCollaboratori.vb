@@ -687,7 +687,6 @@ Public Class Collaboratore
 
 End Class
 
-'fe05Xxxx: CaratteristicheContributive
 Public Class CaratteristicheContributive
     ''' <summary>
     ''' Code written as the CSC element. When it is empty or Nothing, Nodo produces no element at
