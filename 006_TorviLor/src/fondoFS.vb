@@ -129,7 +129,7 @@ Public Class FondoFS
 
 #Region " Proprieta' "
 
-#Region " RaccCntribSindAnnoFS "
+#Region " RaccContribSindAnnoFS "
     ''' <summary>
     ''' Returns the item whose Anno equals the number in the Anno string; "07" converts to 7 and
     ''' matches an item with Anno 7. The test after the loop tells a real match apart from the loop
