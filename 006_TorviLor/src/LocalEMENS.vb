@@ -103,27 +103,27 @@ Public Class LocalEMENS
     ''' </summary>
     Public Function EliminaAziendaMadreVuota(ByVal chiave As Array) As Boolean
         Dim esito As Boolean = True
-        Dim DenunciadaEliminare As String = chiave(0).ToString
+        Dim CFAziendaDaEliminare As String = chiave(0).ToString
         Dim AnnoMeseDaEliminare As String = chiave(1).ToString
         Dim myAziende As Azienda
 
-        ' Despite their names, these two flags become True when the matching list has entries; the
+        ' These two flags become True when the matching list has entries; the
         ' employer is removed only when both stay False.
-        Dim DenunceIndividualivuote As Boolean
-        Dim CollaboratoriVuoti As Boolean
+        Dim DenunceIndividualiPresenti As Boolean
+        Dim CollaboratoriPresenti As Boolean
         Try
             For Each myAziende In m_ListaAziende
-                If myAziende.CFAzienda = DenunciadaEliminare And myAziende.AnnoMeseDenuncia = AnnoMeseDaEliminare Then
-                    DenunceIndividualivuote = False
-                    CollaboratoriVuoti = False
+                If myAziende.CFAzienda = CFAziendaDaEliminare And myAziende.AnnoMeseDenuncia = AnnoMeseDaEliminare Then
+                    DenunceIndividualiPresenti = False
+                    CollaboratoriPresenti = False
                     If Not myAziende.ListeDenunceIndividuali Is Nothing Then
                         If myAziende.ListeDenunceIndividuali.Count > 0 Then
-                            DenunceIndividualivuote = True
+                            DenunceIndividualiPresenti = True
                         End If
                         If myAziende.ListeCollaboratori.Count > 0 Then
-                            CollaboratoriVuoti = True
+                            CollaboratoriPresenti = True
                         End If
-                        If Not CollaboratoriVuoti And Not DenunceIndividualivuote Then
+                        If Not CollaboratoriPresenti And Not DenunceIndividualiPresenti Then
                             ' Leaving the loop right after Remove is required: the next step of an
                             ' ArrayList enumerator after the list has changed throws
                             ' InvalidOperationException.
@@ -212,50 +212,50 @@ Public Class DatiMittente
     Public Sub New(ByVal nodoXml As XmlNode)
         Try
             With nodoXml
-                Dim attributo As XmlNode
+                Dim nodoFiglio As XmlNode
 
                 ' CInt throws on non-numeric text such as "A", and that error is re-raised below.
-                attributo = .SelectSingleNode("@Stato")
-                If Not attributo Is Nothing Then
-                    m_Stato = CInt(attributo.InnerText)
+                nodoFiglio = .SelectSingleNode("@Stato")
+                If Not nodoFiglio Is Nothing Then
+                    m_Stato = CInt(nodoFiglio.InnerText)
                 Else
                     m_Stato = 0
                 End If
 
 
-                attributo = .SelectSingleNode("CFPersonaMittente")
-                If Not attributo Is Nothing Then
-                    m_CFPersonaMittente = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("CFPersonaMittente")
+                If Not nodoFiglio Is Nothing Then
+                    m_CFPersonaMittente = nodoFiglio.InnerText
                 Else
                     m_CFPersonaMittente = ""
                 End If
 
-                attributo = .SelectSingleNode("RagSocMittente")
-                If Not attributo Is Nothing Then
-                    m_RagSocMittente = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("RagSocMittente")
+                If Not nodoFiglio Is Nothing Then
+                    m_RagSocMittente = nodoFiglio.InnerText
                 Else
                     m_RagSocMittente = ""
                 End If
 
-                attributo = .SelectSingleNode("CFMittente")
-                If Not attributo Is Nothing Then
-                    m_CFMittente = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("CFMittente")
+                If Not nodoFiglio Is Nothing Then
+                    m_CFMittente = nodoFiglio.InnerText
                 Else
                     m_CFMittente = ""
                 End If
 
 
-                attributo = .SelectSingleNode("CFSoftwarehouse")
-                If Not attributo Is Nothing Then
-                    m_CFSoftwarehouse = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("CFSoftwarehouse")
+                If Not nodoFiglio Is Nothing Then
+                    m_CFSoftwarehouse = nodoFiglio.InnerText
                 Else
                     m_CFSoftwarehouse = ""
                 End If
 
 
-                attributo = .SelectSingleNode("SedeLANDERIO")
-                If Not attributo Is Nothing Then
-                    m_SedeLANDERIO = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("SedeLANDERIO")
+                If Not nodoFiglio Is Nothing Then
+                    m_SedeLANDERIO = nodoFiglio.InnerText
                 Else
                     m_SedeLANDERIO = ""
                 End If
@@ -406,34 +406,34 @@ Public Class Azienda
 
         Try
             With nodoXml
-                Dim attributo As XmlNode
-                attributo = .SelectSingleNode("@Stato")
-                If Not attributo Is Nothing Then
-                    m_Stato = CInt(attributo.InnerText)
+                Dim nodoFiglio As XmlNode
+                nodoFiglio = .SelectSingleNode("@Stato")
+                If Not nodoFiglio Is Nothing Then
+                    m_Stato = CInt(nodoFiglio.InnerText)
                 Else
                     m_Stato = 0
                 End If
 
 
-                attributo = .SelectSingleNode("AnnoMeseDenuncia")
-                If Not attributo Is Nothing Then
-                    m_AnnoMeseDenuncia = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("AnnoMeseDenuncia")
+                If Not nodoFiglio Is Nothing Then
+                    m_AnnoMeseDenuncia = nodoFiglio.InnerText
                 Else
                     m_AnnoMeseDenuncia = ""
                 End If
 
 
-                attributo = .SelectSingleNode("CFAzienda")
-                If Not attributo Is Nothing Then
-                    m_CFAzienda = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("CFAzienda")
+                If Not nodoFiglio Is Nothing Then
+                    m_CFAzienda = nodoFiglio.InnerText
                 Else
                     m_CFAzienda = ""
                 End If
 
 
-                attributo = .SelectSingleNode("RagSocAzienda")
-                If Not attributo Is Nothing Then
-                    m_RagSocAzienda = attributo.InnerText
+                nodoFiglio = .SelectSingleNode("RagSocAzienda")
+                If Not nodoFiglio Is Nothing Then
+                    m_RagSocAzienda = nodoFiglio.InnerText
                 Else
                     m_RagSocAzienda = ""
                 End If
@@ -645,7 +645,7 @@ Public Class Azienda
     Public ReadOnly Property ListaDenunceIndividuali(ByVal index As Integer) As ListaDenunceIndividuali
         Get
             If m_ListeDenunceIndividuali Is Nothing Then Return Nothing
-            If CInt(index) <= m_ListeDenunceIndividuali.Count - 1 And CInt(index) >= 0 Then
+            If index <= m_ListeDenunceIndividuali.Count - 1 And index >= 0 Then
                 Return m_ListeDenunceIndividuali.Item(index)
             Else
                 Return Nothing
