@@ -18,7 +18,7 @@ Imports System.Xml.Serialization
 <System.Diagnostics.DebuggerStepThroughAttribute(),  _
  System.ComponentModel.DesignerCategoryAttribute("code"),  _
  System.Web.Services.WebServiceBindingAttribute(Name:="CCEMENSonlineSoap", [Namespace]:="http://www.landerio.it/WS_EMENSCC/CCEMENSonline")>  _
-Public Class CEMENonsline_Int
+Public Class CCEMENSonline_Int
     Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
     
     Public Sub New()
@@ -81,7 +81,7 @@ Public Class CEMENonsline_Int
 End Class
 
 ''' <summary>
-''' This proxy has the same binding, namespace, endpoint and operations as CEMENonsline_Int,
+''' This proxy has the same binding, namespace, endpoint and operations as CCEMENSonline_Int,
 ''' member for member, so both send identical requests.
 ''' </summary>
 <System.Diagnostics.DebuggerStepThroughAttribute(),  _
