@@ -22,24 +22,24 @@ Public Class Matricola
     Private mb_Esatta As Boolean
 
     Public Function MatricolaEsatta(ByVal sMatr As String) As Boolean
-        Const psosize As String = "00"
+        Const FormatoDueCifre As String = "00"
         Dim bret As Boolean = False
         If MyIsNumeric(sMatr) AndAlso Len(Trim(sMatr)) = 10 Then
             Dim i As Integer
-            Dim sagenzia As Integer, ss As Integer = 0, msor As Integer = 0
+            Dim sagenzia As Integer, nSommaDispari As Integer = 0, nSommaPari As Integer = 0
             sagenzia = CInt(Val(Microsoft.VisualBasic.Left(sMatr, 2)))
             ' Office code must be 1 to 95, and digits three to eight must not all be zero.
             If sagenzia > 0 And sagenzia <= 95 And Val(Mid(sMatr, 3, 6)) <> 0 Then
                 For i = 1 To 7 Step 2
-                    ss = CInt(ss + Val(Mid(sMatr, i, 1)))
+                    nSommaDispari = CInt(nSommaDispari + Val(Mid(sMatr, i, 1)))
                 Next i
                 For i = 2 To 8 Step 2
-                    msor = CInt(msor + Val(Mid(sMatr, i, 1)))
+                    nSommaPari = CInt(nSommaPari + Val(Mid(sMatr, i, 1)))
                 Next i
                 ' Each check digit is the last digit of a sum: for 0112345693, odd positions give
                 ' 0+1+3+5=9 and even positions give 1+2+4+6=13, so 9 and 3.
-                If Mid(sMatr, 9, 1) = Microsoft.VisualBasic.Right(Format(ss, psosize), 1) And _
-                        Mid(sMatr, 10, 1) = Microsoft.VisualBasic.Right(Format(msor, psosize), 1) Then
+                If Mid(sMatr, 9, 1) = Microsoft.VisualBasic.Right(Format(nSommaDispari, FormatoDueCifre), 1) And _
+                        Mid(sMatr, 10, 1) = Microsoft.VisualBasic.Right(Format(nSommaPari, FormatoDueCifre), 1) Then
                     bret = True
                     m_Matr = sMatr
                 End If
