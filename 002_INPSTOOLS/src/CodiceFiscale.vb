@@ -120,7 +120,6 @@ Public Class CodiceFiscale
         Dim sDate As String
         nCurrentYear = Year(Now)
         nYear = CDbl(Mid(m_sAppoCodFisc, 7, 2))
-        Dim nCurrentCentury As Integer = CDbl(Right(Format(nCurrentYear, "0000"), 2))
         nCentury = CDbl(Left(Format(nCurrentYear, "0000"), 2))
 
         If nCentury * 100 + nYear <= nCurrentYear Then
@@ -139,8 +138,8 @@ Public Class CodiceFiscale
         Return DateSerial(CDbl(sDate), CDbl(Mese()), CDbl(Giorno()))
     End Function
     Public Overloads Function CorrispondeCognome(ByVal sCognome As String) As Boolean
-        Dim sCognomeAppoggio, sApp, sApp1, SonoVella, sCogn, sCogn1 As String
-        Dim nVocali, nConsonanti, i, State, nStartStringLen, t, r, y, u As Integer
+        Dim sCognomeAppoggio, sApp, sApp1, SonoVella, sCogn As String
+        Dim nVocali, nConsonanti, i, t, y As Integer
         Dim colVocali() As Object = New Object(4) {"A", "E", "I", "O", "U"}
         Dim colConsonanti() As Object = New Object(20) {"B", "C", "D", "F", "G", "H", "J", "K", "L", "M", "N", "P", "Q", "R", "S", "T", "V", "W", "X", "Y", "Z"}
 
@@ -219,8 +218,8 @@ Public Class CodiceFiscale
         End If
     End Function
     Public Overloads Function CorrispondeNome(ByVal sNome As String) As Boolean
-        Dim sNomeAppoggio, sApp, sApp1, SonoVella, sNom, sNom1 As String
-        Dim nVocali, nConsonanti, n, State, nStartStringLen, t, r, y, u As Integer
+        Dim sNomeAppoggio, sApp, sApp1, SonoVella, sNom As String
+        Dim nVocali, nConsonanti, n, t, y As Integer
         Dim colVocali() As Object = New Object(4) {"A", "E", "I", "O", "U"}
         Dim colConsonanti() As Object = New Object(20) {"B", "C", "D", "F", "G", "H", "J", "K", "L", "M", "N", "P", "Q", "R", "S", "T", "V", "W", "X", "Y", "Z"}
 
@@ -438,11 +437,11 @@ Public Class CodiceFiscale
     End Function
     Private Function VerCodiceGiuridica(ByVal sCodFisc) As Boolean
         Dim bEsatto As Boolean = False
-        Dim nNumber, i, n, State, nStartStringLen As Integer
+        Dim nNumber, i, n, State As Integer
 
         If MyIsNumeric(sCodFisc) Then
             If Len(Trim(CStr(sCodFisc))) = 11 Then
-                Dim v, p, t, d As Integer
+                Dim v, p As Integer
                 v = 1
                 p = 2
                 For n = 1 To 5
@@ -475,8 +474,8 @@ Public Class CodiceFiscale
     End Function
     Private Function SeOmocodice(ByVal sCodFisc As String) As Boolean
         Dim sRicordatore, elenco As String
-        Dim i, pos, state As Integer
-        Dim x, y As String
+        Dim i, pos As Integer
+        Dim y As String
 
         elenco = "LMNPQRSTUV"
         sRicordatore = Mid(sCodFisc, 7, 2)
@@ -517,8 +516,8 @@ Public Class CodiceFiscale
                                                  "I08", "J09", "K10", "L11", "M12", "N13", "O14", "P15", "Q16", "R17", "S18", "T19", _
                                                  "U20", "V21", "W22", "X23", "Y24", "Z25"}
         Dim sPrimi6Numeri As String
-        Dim a, b, bok, c, n, r, s, t, w As Integer
-        Dim fParita, bResto As Boolean
+        Dim a, b, bok, c, t As Integer
+        Dim fParita As Boolean
         Dim sVoce As Object
         Dim sAppoggio As String
         Dim sLettera As String
