@@ -123,19 +123,17 @@ Public Class CodiceFiscale
         nCentury = CDbl(Left(Format(nCurrentYear, "0000"), 2))
 
         If nCentury * 100 + nYear <= nCurrentYear Then
-            Dim x As String = Format(nCentury, "00")
-            sDate = x + Mid(m_sAppoCodFisc, 7, 2)
+            sDate = Format(nCentury, "00") + Mid(m_sAppoCodFisc, 7, 2)
         Else
             nCentury -= 1
-            Dim y As String = Format(nCentury, "00")
-            sDate = y + Mid(m_sAppoCodFisc, 7, 2)
+            sDate = Format(nCentury, "00") + Mid(m_sAppoCodFisc, 7, 2)
         End If
 
         ' An impossible month or day would roll into another date: it gives CDateZero instead.
         nMonth = Val(Mese())
         nDay = Val(Giorno())
         If nMonth < 1 OrElse nDay < 1 OrElse nDay > Date.DaysInMonth(CInt(sDate), nMonth) Then Return CDateZero
-        Return DateSerial(CDbl(sDate), CDbl(Mese()), CDbl(Giorno()))
+        Return DateSerial(CInt(sDate), nMonth, nDay)
     End Function
     Public Overloads Function CorrispondeCognome(ByVal sCognome As String) As Boolean
         Dim sCognomeAppoggio, sApp, sApp1, SonoVella, sCogn As String
@@ -405,8 +403,7 @@ Public Class CodiceFiscale
 
         For c = 7 To 8
             If Not MyIsNumeric(Mid(sCodiceValido, c, 1)) Then
-                Dim j As String = UCase(Mid(sCodiceValido, c, 1))
-                d = InStr(f, j)
+                d = InStr(f, UCase(Mid(sCodiceValido, c, 1)))
                 If d <> 0 Then
                     Mid(sCodiceValido, c, 1) = Mid(i, d, 1)
                 End If
@@ -415,8 +412,7 @@ Public Class CodiceFiscale
 
         For c = 10 To 11
             If Not MyIsNumeric(Mid(sCodiceValido, c, 1)) Then
-                Dim j As String = UCase(Mid(sCodiceValido, c, 1))
-                d = InStr(f, j)
+                d = InStr(f, UCase(Mid(sCodiceValido, c, 1)))
                 If d <> 0 Then
                     Mid(sCodiceValido, c, 1) = Mid(i, d, 1)
                 End If
@@ -425,8 +421,7 @@ Public Class CodiceFiscale
 
         For c = 13 To 15
             If Not MyIsNumeric(Mid(sCodiceValido, c, 1)) Then
-                Dim j As String = UCase(Mid(sCodiceValido, c, 1))
-                d = InStr(f, j)
+                d = InStr(f, UCase(Mid(sCodiceValido, c, 1)))
                 If d <> 0 Then
                     Mid(sCodiceValido, c, 1) = Mid(i, d, 1)
                 End If
