@@ -441,13 +441,13 @@ Public Class CodiceFiscale
                 p = 2
                 For n = 1 To 5
                     nNumber = CInt(Mid(CStr(sCodFisc), v, 1))
-                    State = State + Val(nNumber)
+                    State = State + nNumber
                     v = v + 2
 
                 Next n
                 For n = 1 To 5
                     nNumber = CInt(Mid(CStr(sCodFisc), p, 1))
-                    i = CInt(Format(Val(nNumber * 2), "00"))
+                    i = nNumber * 2
                     If i > 9 Then
                         State = State + 1
                         i = i - 10
@@ -583,7 +583,7 @@ Public Class CodiceFiscale
                 Next
                 If fParita = False Then
                     fParita = True		  'per la seconda parte
-                    t = CInt(Format(c Mod 26, "00"))
+                    t = c Mod 26
                     'selezionero il resto
                     For Each sVoce In colResto
                         If t = Val(Mid(CStr(sVoce), 2, 2)) Then
