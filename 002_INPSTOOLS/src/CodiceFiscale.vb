@@ -136,7 +136,7 @@ Public Class CodiceFiscale
         Return DateSerial(CInt(sDate), nMonth, nDay)
     End Function
     Public Overloads Function CorrispondeCognome(ByVal sCognome As String) As Boolean
-        Dim sCognomeAppoggio, sApp, sApp1, SonoVella, sCogn As String
+        Dim sCognomeAppoggio, sApp, sApp1, sLettera, sCogn As String
         Dim nVocali, nConsonanti, i, t, y As Integer
         Dim colVocali() As Object = New Object(4) {"A", "E", "I", "O", "U"}
         Dim colConsonanti() As Object = New Object(20) {"B", "C", "D", "F", "G", "H", "J", "K", "L", "M", "N", "P", "Q", "R", "S", "T", "V", "W", "X", "Y", "Z"}
@@ -148,8 +148,8 @@ Public Class CodiceFiscale
             For i = 1 To Len(Trim(sCognomeAppoggio))
                 If Mid(sCognomeAppoggio, i, 1) <> " " And Mid(sCognomeAppoggio, i, 1) <> "'" Then
                     For t = LBound(colConsonanti) To UBound(colConsonanti)
-                        SonoVella = colConsonanti(t)
-                        If Mid(sCognomeAppoggio, i, 1) = SonoVella Then
+                        sLettera = colConsonanti(t)
+                        If Mid(sCognomeAppoggio, i, 1) = sLettera Then
                             If nConsonanti < 20 Then
                                 nConsonanti = nConsonanti + 1
                                 sApp = sApp + Mid(sCognomeAppoggio, i, 1)
@@ -163,8 +163,8 @@ Public Class CodiceFiscale
             For i = 1 To Len(Trim(sCognomeAppoggio))
                 If Mid(sCognomeAppoggio, i, 1) <> " " And Mid(sCognomeAppoggio, i, 1) <> "'" Then
                     For y = LBound(colVocali) To UBound(colVocali)
-                        SonoVella = colVocali(y)
-                        If Mid(sCognomeAppoggio, i, 1) = SonoVella Then
+                        sLettera = colVocali(y)
+                        If Mid(sCognomeAppoggio, i, 1) = sLettera Then
                             If nVocali < 20 Then
                                 nVocali = nVocali + 1
                                 sApp1 = sApp1 + Mid(sCognomeAppoggio, i, 1)
@@ -216,7 +216,7 @@ Public Class CodiceFiscale
         End If
     End Function
     Public Overloads Function CorrispondeNome(ByVal sNome As String) As Boolean
-        Dim sNomeAppoggio, sApp, sApp1, SonoVella, sNom As String
+        Dim sNomeAppoggio, sApp, sApp1, sLettera, sNom As String
         Dim nVocali, nConsonanti, n, t, y As Integer
         Dim colVocali() As Object = New Object(4) {"A", "E", "I", "O", "U"}
         Dim colConsonanti() As Object = New Object(20) {"B", "C", "D", "F", "G", "H", "J", "K", "L", "M", "N", "P", "Q", "R", "S", "T", "V", "W", "X", "Y", "Z"}
@@ -228,8 +228,8 @@ Public Class CodiceFiscale
             For n = 1 To Len(Trim(sNomeAppoggio))
                 If Mid(sNomeAppoggio, n, 1) <> " " And Mid(sNomeAppoggio, n, 1) <> "'" Then
                     For t = LBound(colConsonanti) To UBound(colConsonanti)
-                        SonoVella = colConsonanti(t)
-                        If Mid(sNomeAppoggio, n, 1) = SonoVella Then
+                        sLettera = colConsonanti(t)
+                        If Mid(sNomeAppoggio, n, 1) = sLettera Then
                             If nConsonanti < 20 Then
                                 nConsonanti = nConsonanti + 1
                                 sApp = sApp + Mid(sNomeAppoggio, n, 1)
@@ -243,8 +243,8 @@ Public Class CodiceFiscale
             For n = 1 To Len(Trim(sNomeAppoggio))
                 If Mid(sNomeAppoggio, n, 1) <> " " And Mid(sNomeAppoggio, n, 1) <> "'" Then
                     For y = LBound(colVocali) To UBound(colVocali)
-                        SonoVella = colVocali(y)
-                        If Mid(sNomeAppoggio, n, 1) = SonoVella Then
+                        sLettera = colVocali(y)
+                        If Mid(sNomeAppoggio, n, 1) = sLettera Then
                             If nVocali < 20 Then
                                 nVocali = nVocali + 1
                                 sApp1 = sApp1 + Mid(sNomeAppoggio, n, 1)
@@ -304,7 +304,7 @@ Public Class CodiceFiscale
         Dim chars As String
         Dim n, pos As Integer
         Dim Lunghezza As Integer
-        Dim CD_Corrente As String
+        Dim sCarattere As String
         NomeAppoggio = Trim(Nome)
         Lunghezza = Len(NomeAppoggio)
 
@@ -312,8 +312,8 @@ Public Class CodiceFiscale
         pos = 0
         For n = 1 To Lunghezza
             pos = pos + 1
-            CD_Corrente = Mid(NomeAppoggio, n, 1)
-            Select Case CD_Corrente
+            sCarattere = Mid(NomeAppoggio, n, 1)
+            Select Case sCarattere
                 Case "à"
                     Mid(chars, pos, 1) = "A"
                     pos = pos + 1
@@ -339,7 +339,7 @@ Public Class CodiceFiscale
                     pos = pos + 1
                     Mid(chars, pos, 1) = "'"
                 Case Else
-                    Mid(chars, pos, 1) = UCase(CD_Corrente)
+                    Mid(chars, pos, 1) = UCase(sCarattere)
             End Select
 
         Next n
@@ -393,37 +393,37 @@ Public Class CodiceFiscale
     End Function
     Private Function TrasformaOmocodice(ByVal sCodFisc As String) As String
         Dim c, d As Integer
-        Dim f, i As String
+        Dim sLettere, sCifre As String
         Dim sCodiceValido As String
 
         sCodiceValido = sCodFisc
 
-        f = "LMNPQRSTUV"
-        i = "0123456789"
+        sLettere = "LMNPQRSTUV"
+        sCifre = "0123456789"
 
         For c = 7 To 8
             If Not MyIsNumeric(Mid(sCodiceValido, c, 1)) Then
-                d = InStr(f, UCase(Mid(sCodiceValido, c, 1)))
+                d = InStr(sLettere, UCase(Mid(sCodiceValido, c, 1)))
                 If d <> 0 Then
-                    Mid(sCodiceValido, c, 1) = Mid(i, d, 1)
+                    Mid(sCodiceValido, c, 1) = Mid(sCifre, d, 1)
                 End If
             End If
         Next
 
         For c = 10 To 11
             If Not MyIsNumeric(Mid(sCodiceValido, c, 1)) Then
-                d = InStr(f, UCase(Mid(sCodiceValido, c, 1)))
+                d = InStr(sLettere, UCase(Mid(sCodiceValido, c, 1)))
                 If d <> 0 Then
-                    Mid(sCodiceValido, c, 1) = Mid(i, d, 1)
+                    Mid(sCodiceValido, c, 1) = Mid(sCifre, d, 1)
                 End If
             End If
         Next
 
         For c = 13 To 15
             If Not MyIsNumeric(Mid(sCodiceValido, c, 1)) Then
-                d = InStr(f, UCase(Mid(sCodiceValido, c, 1)))
+                d = InStr(sLettere, UCase(Mid(sCodiceValido, c, 1)))
                 If d <> 0 Then
-                    Mid(sCodiceValido, c, 1) = Mid(i, d, 1)
+                    Mid(sCodiceValido, c, 1) = Mid(sCifre, d, 1)
                 End If
             End If
         Next
@@ -432,7 +432,7 @@ Public Class CodiceFiscale
     End Function
     Private Function VerCodiceGiuridica(ByVal sCodFisc) As Boolean
         Dim bEsatto As Boolean = False
-        Dim nNumber, i, n, State As Integer
+        Dim nNumber, i, n, nSomma As Integer
 
         If MyIsNumeric(sCodFisc) Then
             If Len(Trim(CStr(sCodFisc))) = 11 Then
@@ -441,7 +441,7 @@ Public Class CodiceFiscale
                 p = 2
                 For n = 1 To 5
                     nNumber = CInt(Mid(CStr(sCodFisc), v, 1))
-                    State = State + nNumber
+                    nSomma = nSomma + nNumber
                     v = v + 2
 
                 Next n
@@ -449,15 +449,15 @@ Public Class CodiceFiscale
                     nNumber = CInt(Mid(CStr(sCodFisc), p, 1))
                     i = nNumber * 2
                     If i > 9 Then
-                        State = State + 1
+                        nSomma = nSomma + 1
                         i = i - 10
                     End If
-                    State = State + i
+                    nSomma = nSomma + i
                     p = p + 2
                 Next n
 
 
-                i = 10 - CDbl(Mid(Format(State, "00"), 2, 1))
+                i = 10 - CDbl(Mid(Format(nSomma, "00"), 2, 1))
 
                 If Val(Mid(Format(i, "00"), 2, 1)) = Val(Mid(CStr(sCodFisc), 11, 1)) Then bEsatto = True
 
@@ -510,8 +510,8 @@ Public Class CodiceFiscale
         Dim colResto As Object() = New Object(25) {"A00", "B01", "C02", "D03", "E04", "F05", "G06", "H07", _
                                                  "I08", "J09", "K10", "L11", "M12", "N13", "O14", "P15", "Q16", "R17", "S18", "T19", _
                                                  "U20", "V21", "W22", "X23", "Y24", "Z25"}
-        Dim sPrimi6Numeri As String
-        Dim a, b, bok, c, t As Integer
+        Dim sSetteLettere As String
+        Dim a, b, nCoppia, c, t As Integer
         Dim fParita As Boolean
         Dim sVoce As Object
         Dim sAppoggio As String
@@ -524,13 +524,13 @@ Public Class CodiceFiscale
 
         If Len(Trim(sCodFisc)) = 16 Then
             'estraggo le prime 6 cifre, e lo restituisco come stringa
-            sPrimi6Numeri = Mid(sCodFisc, 1, 6)
+            sSetteLettere = Mid(sCodFisc, 1, 6)
             'estraggo il carattere 12
-            sPrimi6Numeri = sPrimi6Numeri & Mid(sCodFisc, 12, 1)
+            sSetteLettere = sSetteLettere & Mid(sCodFisc, 12, 1)
             VerCodiceFisica = True
             'Se uno dei primi 7 caratteri non è una lettera esco
             For b = 1 To 7
-                If Asc(Mid(sPrimi6Numeri, b, 1)) < 65 Or Asc(Mid(sPrimi6Numeri, b, 1)) > 90 Then
+                If Asc(Mid(sSetteLettere, b, 1)) < 65 Or Asc(Mid(sSetteLettere, b, 1)) > 90 Then
                     VerCodiceFisica = False
                     Exit For
                 End If
@@ -551,7 +551,7 @@ Public Class CodiceFiscale
                 VerCodiceFisica = False
                 a = 1				  'per la prima parte
                 b = 2				  'per tutta la parte
-                For bok = 1 To 8    'tutti i caratteri (fino a 8 che è l'ultimo)
+                For nCoppia = 1 To 8    'tutti i caratteri (fino a 8 che è l'ultimo)
                     'controllo se è dispari
                     sLettera = Mid(sCodFisc, a, 1)
                     For Each sVoce In colAttr
@@ -563,7 +563,7 @@ Public Class CodiceFiscale
                             Exit For
                         End If
                     Next
-                    If fParita = True OrElse bok = 8 Then
+                    If fParita = True OrElse nCoppia = 8 Then
                         Exit For
                     End If
                     fParita = True		  'il carattere è pari quindi scorro di due
