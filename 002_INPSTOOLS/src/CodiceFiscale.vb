@@ -468,19 +468,19 @@ Public Class CodiceFiscale
         VerCodiceGiuridica = bEsatto
     End Function
     Private Function SeOmocodice(ByVal sCodFisc As String) As Boolean
-        Dim sRicordatore, elenco As String
+        Dim sParteNumerica, elenco As String
         Dim i, pos As Integer
         Dim y As String
 
         elenco = "LMNPQRSTUV"
-        sRicordatore = Mid(sCodFisc, 7, 2)
-        sRicordatore = sRicordatore & Mid(sCodFisc, 10, 2)
-        sRicordatore = sRicordatore & Mid(sCodFisc, 13, 3)
+        sParteNumerica = Mid(sCodFisc, 7, 2)
+        sParteNumerica = sParteNumerica & Mid(sCodFisc, 10, 2)
+        sParteNumerica = sParteNumerica & Mid(sCodFisc, 13, 3)
 
         SeOmocodice = False
-        For i = 1 To Len(sRicordatore)
-            If Not MyIsNumeric(Mid(sRicordatore, i, 1)) Then
-                y = UCase(Mid(sRicordatore, i, 1))
+        For i = 1 To Len(sParteNumerica)
+            If Not MyIsNumeric(Mid(sParteNumerica, i, 1)) Then
+                y = UCase(Mid(sParteNumerica, i, 1))
                 pos = InStr(elenco, y)
                 If pos <> 0 Then
                     SeOmocodice = True
