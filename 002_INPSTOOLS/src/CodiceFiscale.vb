@@ -470,7 +470,6 @@ Public Class CodiceFiscale
     Private Function SeOmocodice(ByVal sCodFisc As String) As Boolean
         Dim sParteNumerica, elenco As String
         Dim i, pos As Integer
-        Dim y As String
 
         elenco = "LMNPQRSTUV"
         sParteNumerica = Mid(sCodFisc, 7, 2)
@@ -480,8 +479,7 @@ Public Class CodiceFiscale
         SeOmocodice = False
         For i = 1 To Len(sParteNumerica)
             If Not MyIsNumeric(Mid(sParteNumerica, i, 1)) Then
-                y = UCase(Mid(sParteNumerica, i, 1))
-                pos = InStr(elenco, y)
+                pos = InStr(elenco, UCase(Mid(sParteNumerica, i, 1)))
                 If pos <> 0 Then
                     SeOmocodice = True
                 Else
