@@ -120,27 +120,24 @@ Public Class CodiceFiscale
         Dim sDate As String
         nCurrentYear = Year(Now)
         nYear = CDbl(Mid(m_sAppoCodFisc, 7, 2))
-        Dim nCurrentCentury As Integer = CDbl(Right(Format(nCurrentYear, "0000"), 2))
         nCentury = CDbl(Left(Format(nCurrentYear, "0000"), 2))
 
         If nCentury * 100 + nYear <= nCurrentYear Then
-            Dim x As String = Format(nCentury, "00")
-            sDate = x + Mid(m_sAppoCodFisc, 7, 2)
+            sDate = Format(nCentury, "00") + Mid(m_sAppoCodFisc, 7, 2)
         Else
             nCentury -= 1
-            Dim y As String = Format(nCentury, "00")
-            sDate = y + Mid(m_sAppoCodFisc, 7, 2)
+            sDate = Format(nCentury, "00") + Mid(m_sAppoCodFisc, 7, 2)
         End If
 
         ' An impossible month or day would roll into another date: it gives CDateZero instead.
         nMonth = Val(Mese())
         nDay = Val(Giorno())
         If nMonth < 1 OrElse nDay < 1 OrElse nDay > Date.DaysInMonth(CInt(sDate), nMonth) Then Return CDateZero
-        Return DateSerial(CDbl(sDate), CDbl(Mese()), CDbl(Giorno()))
+        Return DateSerial(CInt(sDate), nMonth, nDay)
     End Function
     Public Overloads Function CorrispondeCognome(ByVal sCognome As String) As Boolean
-        Dim sCognomeAppoggio, sApp, sApp1, SonoVella, sCogn, sCogn1 As String
-        Dim nVocali, nConsonanti, i, State, nStartStringLen, t, r, y, u As Integer
+        Dim sCognomeAppoggio, sApp, sApp1, sLettera, sCogn As String
+        Dim nVocali, nConsonanti, i, t, y As Integer
         Dim colVocali() As Object = New Object(4) {"A", "E", "I", "O", "U"}
         Dim colConsonanti() As Object = New Object(20) {"B", "C", "D", "F", "G", "H", "J", "K", "L", "M", "N", "P", "Q", "R", "S", "T", "V", "W", "X", "Y", "Z"}
 
@@ -151,8 +148,8 @@ Public Class CodiceFiscale
             For i = 1 To Len(Trim(sCognomeAppoggio))
                 If Mid(sCognomeAppoggio, i, 1) <> " " And Mid(sCognomeAppoggio, i, 1) <> "'" Then
                     For t = LBound(colConsonanti) To UBound(colConsonanti)
-                        SonoVella = colConsonanti(t)
-                        If Mid(sCognomeAppoggio, i, 1) = SonoVella Then
+                        sLettera = colConsonanti(t)
+                        If Mid(sCognomeAppoggio, i, 1) = sLettera Then
                             If nConsonanti < 20 Then
                                 nConsonanti = nConsonanti + 1
                                 sApp = sApp + Mid(sCognomeAppoggio, i, 1)
@@ -166,8 +163,8 @@ Public Class CodiceFiscale
             For i = 1 To Len(Trim(sCognomeAppoggio))
                 If Mid(sCognomeAppoggio, i, 1) <> " " And Mid(sCognomeAppoggio, i, 1) <> "'" Then
                     For y = LBound(colVocali) To UBound(colVocali)
-                        SonoVella = colVocali(y)
-                        If Mid(sCognomeAppoggio, i, 1) = SonoVella Then
+                        sLettera = colVocali(y)
+                        If Mid(sCognomeAppoggio, i, 1) = sLettera Then
                             If nVocali < 20 Then
                                 nVocali = nVocali + 1
                                 sApp1 = sApp1 + Mid(sCognomeAppoggio, i, 1)
@@ -219,8 +216,8 @@ Public Class CodiceFiscale
         End If
     End Function
     Public Overloads Function CorrispondeNome(ByVal sNome As String) As Boolean
-        Dim sNomeAppoggio, sApp, sApp1, SonoVella, sNom, sNom1 As String
-        Dim nVocali, nConsonanti, n, State, nStartStringLen, t, r, y, u As Integer
+        Dim sNomeAppoggio, sApp, sApp1, sLettera, sNom As String
+        Dim nVocali, nConsonanti, n, t, y As Integer
         Dim colVocali() As Object = New Object(4) {"A", "E", "I", "O", "U"}
         Dim colConsonanti() As Object = New Object(20) {"B", "C", "D", "F", "G", "H", "J", "K", "L", "M", "N", "P", "Q", "R", "S", "T", "V", "W", "X", "Y", "Z"}
 
@@ -231,8 +228,8 @@ Public Class CodiceFiscale
             For n = 1 To Len(Trim(sNomeAppoggio))
                 If Mid(sNomeAppoggio, n, 1) <> " " And Mid(sNomeAppoggio, n, 1) <> "'" Then
                     For t = LBound(colConsonanti) To UBound(colConsonanti)
-                        SonoVella = colConsonanti(t)
-                        If Mid(sNomeAppoggio, n, 1) = SonoVella Then
+                        sLettera = colConsonanti(t)
+                        If Mid(sNomeAppoggio, n, 1) = sLettera Then
                             If nConsonanti < 20 Then
                                 nConsonanti = nConsonanti + 1
                                 sApp = sApp + Mid(sNomeAppoggio, n, 1)
@@ -246,8 +243,8 @@ Public Class CodiceFiscale
             For n = 1 To Len(Trim(sNomeAppoggio))
                 If Mid(sNomeAppoggio, n, 1) <> " " And Mid(sNomeAppoggio, n, 1) <> "'" Then
                     For y = LBound(colVocali) To UBound(colVocali)
-                        SonoVella = colVocali(y)
-                        If Mid(sNomeAppoggio, n, 1) = SonoVella Then
+                        sLettera = colVocali(y)
+                        If Mid(sNomeAppoggio, n, 1) = sLettera Then
                             If nVocali < 20 Then
                                 nVocali = nVocali + 1
                                 sApp1 = sApp1 + Mid(sNomeAppoggio, n, 1)
@@ -307,7 +304,7 @@ Public Class CodiceFiscale
         Dim chars As String
         Dim n, pos As Integer
         Dim Lunghezza As Integer
-        Dim CD_Corrente As String
+        Dim sCarattere As String
         NomeAppoggio = Trim(Nome)
         Lunghezza = Len(NomeAppoggio)
 
@@ -315,8 +312,8 @@ Public Class CodiceFiscale
         pos = 0
         For n = 1 To Lunghezza
             pos = pos + 1
-            CD_Corrente = Mid(NomeAppoggio, n, 1)
-            Select Case CD_Corrente
+            sCarattere = Mid(NomeAppoggio, n, 1)
+            Select Case sCarattere
                 Case "à"
                     Mid(chars, pos, 1) = "A"
                     pos = pos + 1
@@ -342,7 +339,7 @@ Public Class CodiceFiscale
                     pos = pos + 1
                     Mid(chars, pos, 1) = "'"
                 Case Else
-                    Mid(chars, pos, 1) = UCase(CD_Corrente)
+                    Mid(chars, pos, 1) = UCase(sCarattere)
             End Select
 
         Next n
@@ -396,40 +393,37 @@ Public Class CodiceFiscale
     End Function
     Private Function TrasformaOmocodice(ByVal sCodFisc As String) As String
         Dim c, d As Integer
-        Dim f, i As String
+        Dim sLettere, sCifre As String
         Dim sCodiceValido As String
 
         sCodiceValido = sCodFisc
 
-        f = "LMNPQRSTUV"
-        i = "0123456789"
+        sLettere = "LMNPQRSTUV"
+        sCifre = "0123456789"
 
         For c = 7 To 8
             If Not MyIsNumeric(Mid(sCodiceValido, c, 1)) Then
-                Dim j As String = UCase(Mid(sCodiceValido, c, 1))
-                d = InStr(f, j)
+                d = InStr(sLettere, UCase(Mid(sCodiceValido, c, 1)))
                 If d <> 0 Then
-                    Mid(sCodiceValido, c, 1) = Mid(i, d, 1)
+                    Mid(sCodiceValido, c, 1) = Mid(sCifre, d, 1)
                 End If
             End If
         Next
 
         For c = 10 To 11
             If Not MyIsNumeric(Mid(sCodiceValido, c, 1)) Then
-                Dim j As String = UCase(Mid(sCodiceValido, c, 1))
-                d = InStr(f, j)
+                d = InStr(sLettere, UCase(Mid(sCodiceValido, c, 1)))
                 If d <> 0 Then
-                    Mid(sCodiceValido, c, 1) = Mid(i, d, 1)
+                    Mid(sCodiceValido, c, 1) = Mid(sCifre, d, 1)
                 End If
             End If
         Next
 
         For c = 13 To 15
             If Not MyIsNumeric(Mid(sCodiceValido, c, 1)) Then
-                Dim j As String = UCase(Mid(sCodiceValido, c, 1))
-                d = InStr(f, j)
+                d = InStr(sLettere, UCase(Mid(sCodiceValido, c, 1)))
                 If d <> 0 Then
-                    Mid(sCodiceValido, c, 1) = Mid(i, d, 1)
+                    Mid(sCodiceValido, c, 1) = Mid(sCifre, d, 1)
                 End If
             End If
         Next
@@ -438,32 +432,32 @@ Public Class CodiceFiscale
     End Function
     Private Function VerCodiceGiuridica(ByVal sCodFisc) As Boolean
         Dim bEsatto As Boolean = False
-        Dim nNumber, i, n, State, nStartStringLen As Integer
+        Dim nNumber, i, n, nSomma As Integer
 
         If MyIsNumeric(sCodFisc) Then
             If Len(Trim(CStr(sCodFisc))) = 11 Then
-                Dim v, p, t, d As Integer
+                Dim v, p As Integer
                 v = 1
                 p = 2
                 For n = 1 To 5
                     nNumber = CInt(Mid(CStr(sCodFisc), v, 1))
-                    State = State + Val(nNumber)
+                    nSomma = nSomma + nNumber
                     v = v + 2
 
                 Next n
                 For n = 1 To 5
                     nNumber = CInt(Mid(CStr(sCodFisc), p, 1))
-                    i = CInt(Format(Val(nNumber * 2), "00"))
+                    i = nNumber * 2
                     If i > 9 Then
-                        State = State + 1
+                        nSomma = nSomma + 1
                         i = i - 10
                     End If
-                    State = State + i
+                    nSomma = nSomma + i
                     p = p + 2
                 Next n
 
 
-                i = 10 - CDbl(Mid(Format(State, "00"), 2, 1))
+                i = 10 - CDbl(Mid(Format(nSomma, "00"), 2, 1))
 
                 If Val(Mid(Format(i, "00"), 2, 1)) = Val(Mid(CStr(sCodFisc), 11, 1)) Then bEsatto = True
 
@@ -474,20 +468,18 @@ Public Class CodiceFiscale
         VerCodiceGiuridica = bEsatto
     End Function
     Private Function SeOmocodice(ByVal sCodFisc As String) As Boolean
-        Dim sRicordatore, elenco As String
-        Dim i, pos, state As Integer
-        Dim x, y As String
+        Dim sParteNumerica, elenco As String
+        Dim i, pos As Integer
 
         elenco = "LMNPQRSTUV"
-        sRicordatore = Mid(sCodFisc, 7, 2)
-        sRicordatore = sRicordatore & Mid(sCodFisc, 10, 2)
-        sRicordatore = sRicordatore & Mid(sCodFisc, 13, 3)
+        sParteNumerica = Mid(sCodFisc, 7, 2)
+        sParteNumerica = sParteNumerica & Mid(sCodFisc, 10, 2)
+        sParteNumerica = sParteNumerica & Mid(sCodFisc, 13, 3)
 
         SeOmocodice = False
-        For i = 1 To Len(sRicordatore)
-            If Not MyIsNumeric(Mid(sRicordatore, i, 1)) Then
-                y = UCase(Mid(sRicordatore, i, 1))
-                pos = InStr(elenco, y)
+        For i = 1 To Len(sParteNumerica)
+            If Not MyIsNumeric(Mid(sParteNumerica, i, 1)) Then
+                pos = InStr(elenco, UCase(Mid(sParteNumerica, i, 1)))
                 If pos <> 0 Then
                     SeOmocodice = True
                 Else
@@ -516,9 +508,9 @@ Public Class CodiceFiscale
         Dim colResto As Object() = New Object(25) {"A00", "B01", "C02", "D03", "E04", "F05", "G06", "H07", _
                                                  "I08", "J09", "K10", "L11", "M12", "N13", "O14", "P15", "Q16", "R17", "S18", "T19", _
                                                  "U20", "V21", "W22", "X23", "Y24", "Z25"}
-        Dim sPrimi6Numeri As String
-        Dim a, b, bok, c, n, r, s, t, w As Integer
-        Dim fParita, bResto As Boolean
+        Dim sSetteLettere As String
+        Dim a, b, nCoppia, c, t As Integer
+        Dim fParita As Boolean
         Dim sVoce As Object
         Dim sAppoggio As String
         Dim sLettera As String
@@ -530,13 +522,13 @@ Public Class CodiceFiscale
 
         If Len(Trim(sCodFisc)) = 16 Then
             'estraggo le prime 6 cifre, e lo restituisco come stringa
-            sPrimi6Numeri = Mid(sCodFisc, 1, 6)
+            sSetteLettere = Mid(sCodFisc, 1, 6)
             'estraggo il carattere 12
-            sPrimi6Numeri = sPrimi6Numeri & Mid(sCodFisc, 12, 1)
+            sSetteLettere = sSetteLettere & Mid(sCodFisc, 12, 1)
             VerCodiceFisica = True
             'Se uno dei primi 7 caratteri non è una lettera esco
             For b = 1 To 7
-                If Asc(Mid(sPrimi6Numeri, b, 1)) < 65 Or Asc(Mid(sPrimi6Numeri, b, 1)) > 90 Then
+                If Asc(Mid(sSetteLettere, b, 1)) < 65 Or Asc(Mid(sSetteLettere, b, 1)) > 90 Then
                     VerCodiceFisica = False
                     Exit For
                 End If
@@ -557,7 +549,7 @@ Public Class CodiceFiscale
                 VerCodiceFisica = False
                 a = 1				  'per la prima parte
                 b = 2				  'per tutta la parte
-                For bok = 1 To 8    'tutti i caratteri (fino a 8 che è l'ultimo)
+                For nCoppia = 1 To 8    'tutti i caratteri (fino a 8 che è l'ultimo)
                     'controllo se è dispari
                     sLettera = Mid(sCodFisc, a, 1)
                     For Each sVoce In colAttr
@@ -569,7 +561,7 @@ Public Class CodiceFiscale
                             Exit For
                         End If
                     Next
-                    If fParita = True OrElse bok = 8 Then
+                    If fParita = True OrElse nCoppia = 8 Then
                         Exit For
                     End If
                     fParita = True		  'il carattere è pari quindi scorro di due
@@ -589,7 +581,7 @@ Public Class CodiceFiscale
                 Next
                 If fParita = False Then
                     fParita = True		  'per la seconda parte
-                    t = CInt(Format(c Mod 26, "00"))
+                    t = c Mod 26
                     'selezionero il resto
                     For Each sVoce In colResto
                         If t = Val(Mid(CStr(sVoce), 2, 2)) Then
