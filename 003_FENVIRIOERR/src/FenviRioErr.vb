@@ -520,43 +520,43 @@ esci1:
                 Dim navLog As XPathNavigator = XPDOCLog.CreateNavigator()
 
 
-                Dim ExprAzie As XPathExpression = navLog.Compile("*//Errore[@contesto='ListaDenunceIndividuali']")
-                Dim itAzie As XPathNodeIterator = navLog.Select(ExprAzie)
+                Dim ExprLista As XPathExpression = navLog.Compile("*//Errore[@contesto='ListaDenunceIndividuali']")
+                Dim itLista As XPathNodeIterator = navLog.Select(ExprLista)
 
-                If itAzie.Count > 0 Then
+                If itLista.Count > 0 Then
 
-                    While itAzie.MoveNext
+                    While itLista.MoveNext
                         AnnoMeseDenLog = Nothing : CFAzLog = Nothing : MatrLog = Nothing
 
-                        itAzie.Current.SelectChildren("chiave", "")
-                        itAzie.Current.MoveToFirstChild()
+                        itLista.Current.SelectChildren("chiave", "")
+                        itLista.Current.MoveToFirstChild()
 
-                        Dim valo As String = itAzie.Current.GetAttribute("valore", "")
+                        Dim valo As String = itLista.Current.GetAttribute("valore", "")
 
                         ' Stores the first child's key, if it is one of the three compared; every
                         ' branch continues at the sibling walk.
                         If valo = "AnnoMeseDenuncia" Then
-                            AnnoMeseDenLog = itAzie.Current.Value
+                            AnnoMeseDenLog = itLista.Current.Value
                             GoTo esci1
                         End If
 
                         If valo = "CFAzienda" Then
-                            CFAzLog = itAzie.Current.Value
+                            CFAzLog = itLista.Current.Value
                             GoTo esci1
                         End If
 
                         If valo = "Matricola" Then
-                            MatrLog = itAzie.Current.Value
+                            MatrLog = itLista.Current.Value
                             GoTo esci1
                         End If
 
 esci1:
-                        While itAzie.Current.MoveToNext
+                        While itLista.Current.MoveToNext
 
-                            Select Case itAzie.Current.GetAttribute("valore", "")
-                                Case "AnnoMeseDenuncia" : AnnoMeseDenLog = itAzie.Current.Value
-                                Case "CFAzienda" : CFAzLog = itAzie.Current.Value
-                                Case "Matricola" : MatrLog = itAzie.Current.Value
+                            Select Case itLista.Current.GetAttribute("valore", "")
+                                Case "AnnoMeseDenuncia" : AnnoMeseDenLog = itLista.Current.Value
+                                Case "CFAzienda" : CFAzLog = itLista.Current.Value
+                                Case "Matricola" : MatrLog = itLista.Current.Value
                             End Select
 
                             ' This runs after the Select on every sibling, so a matricola read in
@@ -566,7 +566,7 @@ esci1:
                                 MatrLog = ""
                             End If
 
-                            If itAzie.Current.Clone.MoveToNext Then Continue While
+                            If itLista.Current.Clone.MoveToNext Then Continue While
                             'se sono uguali le variabili di confronto ho già trovato l'errore rispetto ad una tabella
                             If AnnoMeseDenLog = AnnoMeseDen And CFAzLog = CfAz And MatrLog = matr Then
 
@@ -945,40 +945,40 @@ esci1:
                 If EsisteErrore = False Then
                     Dim XPDOCLog As New XPathDocument(NomefileLOG)
                     Dim navLog As XPathNavigator = XPDOCLog.CreateNavigator()
-                    Dim ExprMitt As XPathExpression = navLog.Compile("*//Errore[@contesto='ListaDenunceIndividuali']")
-                    Dim itMitt As XPathNodeIterator = navLog.Select(ExprMitt)
-                    If itMitt.Count > 0 Then
+                    Dim ExprLista As XPathExpression = navLog.Compile("*//Errore[@contesto='ListaDenunceIndividuali']")
+                    Dim itLista As XPathNodeIterator = navLog.Select(ExprLista)
+                    If itLista.Count > 0 Then
 
-                        While itMitt.MoveNext
+                        While itLista.MoveNext
                             AnnoMeseDenLog = Nothing : CFAzLog = Nothing : MatrLog = Nothing
 
-                            itMitt.Current.SelectChildren("chiave", "")
-                            itMitt.Current.MoveToFirstChild()
+                            itLista.Current.SelectChildren("chiave", "")
+                            itLista.Current.MoveToFirstChild()
 
-                            Dim valo As String = itMitt.Current.GetAttribute("valore", "")
+                            Dim valo As String = itLista.Current.GetAttribute("valore", "")
 
                             If valo = "AnnoMeseDenuncia" Then
-                                AnnoMeseDenLog = itMitt.Current.Value
+                                AnnoMeseDenLog = itLista.Current.Value
                                 GoTo esci1
                             End If
 
                             If valo = "CFAzienda" Then
-                                CFAzLog = itMitt.Current.Value
+                                CFAzLog = itLista.Current.Value
                                 GoTo esci1
                             End If
 
                             If valo = "Matricola" Then
-                                MatrLog = itMitt.Current.Value
+                                MatrLog = itLista.Current.Value
                                 GoTo esci1
                             End If
 esci1:
-                            While itMitt.Current.MoveToNext
-                                Select Case itMitt.Current.GetAttribute("valore", "")
-                                    Case "AnnoMeseDenuncia" : AnnoMeseDenLog = itMitt.Current.Value
-                                    Case "CFAzienda" : CFAzLog = itMitt.Current.Value
-                                    Case "Matricola" : MatrLog = itMitt.Current.Value
+                            While itLista.Current.MoveToNext
+                                Select Case itLista.Current.GetAttribute("valore", "")
+                                    Case "AnnoMeseDenuncia" : AnnoMeseDenLog = itLista.Current.Value
+                                    Case "CFAzienda" : CFAzLog = itLista.Current.Value
+                                    Case "Matricola" : MatrLog = itLista.Current.Value
                                 End Select
-                                If itMitt.Current.Clone.MoveToNext Then Continue While
+                                If itLista.Current.Clone.MoveToNext Then Continue While
                                 ' All three keys must agree; matr "" matches only a list error
                                 ' whose Matricola was never read or holds empty text.
                                 If AnnoMeseDenLog = AnnoMeseDen And CFAzLog = CfAz And MatrLog = matr Then
@@ -1036,49 +1036,49 @@ esci1:
 
                     Dim navLog As XPathNavigator = XPDOCLog.CreateNavigator()
 
-                    Dim ExprMitt As XPathExpression = navLog.Compile("*//Errore[@contesto='ListaCollaboratori']")
-                    Dim itMitt As XPathNodeIterator = navLog.Select(ExprMitt)
+                    Dim ExprLista As XPathExpression = navLog.Compile("*//Errore[@contesto='ListaCollaboratori']")
+                    Dim itLista As XPathNodeIterator = navLog.Select(ExprLista)
 
-                    If itMitt.Count > 0 Then
+                    If itLista.Count > 0 Then
 
-                        While itMitt.MoveNext
+                        While itLista.MoveNext
                             AnnoMeseDenLog = Nothing : CapLog = Nothing : CFAzLog = Nothing : IstatLog = Nothing
 
-                            itMitt.Current.SelectChildren("chiave", "")
-                            itMitt.Current.MoveToFirstChild()
+                            itLista.Current.SelectChildren("chiave", "")
+                            itLista.Current.MoveToFirstChild()
 
-                            Dim valo As String = itMitt.Current.GetAttribute("valore", "")
+                            Dim valo As String = itLista.Current.GetAttribute("valore", "")
 
                             If valo = "AnnoMeseDenuncia" Then
-                                AnnoMeseDenLog = itMitt.Current.Value
+                                AnnoMeseDenLog = itLista.Current.Value
                                 GoTo esci1
                             End If
 
                             If valo = "CFAzienda" Then
-                                CFAzLog = itMitt.Current.Value
+                                CFAzLog = itLista.Current.Value
                                 GoTo esci1
                             End If
 
                             If valo = "CAP" Then
-                                CapLog = itMitt.Current.Value
+                                CapLog = itLista.Current.Value
                                 GoTo esci1
                             End If
 
                             If valo = "ISTAT" Then
-                                IstatLog = itMitt.Current.Value
+                                IstatLog = itLista.Current.Value
                                 GoTo esci1
                             End If
 
 esci1:
-                            While itMitt.Current.MoveToNext
+                            While itLista.Current.MoveToNext
 
-                                Select Case itMitt.Current.GetAttribute("valore", "")
-                                    Case "AnnoMeseDenuncia" : AnnoMeseDenLog = itMitt.Current.Value
-                                    Case "CFAzienda" : CFAzLog = itMitt.Current.Value
-                                    Case "CAP" : CapLog = itMitt.Current.Value
-                                    Case "ISTAT" : IstatLog = itMitt.Current.Value
+                                Select Case itLista.Current.GetAttribute("valore", "")
+                                    Case "AnnoMeseDenuncia" : AnnoMeseDenLog = itLista.Current.Value
+                                    Case "CFAzienda" : CFAzLog = itLista.Current.Value
+                                    Case "CAP" : CapLog = itLista.Current.Value
+                                    Case "ISTAT" : IstatLog = itLista.Current.Value
                                 End Select
-                                If itMitt.Current.Clone.MoveToNext Then Continue While
+                                If itLista.Current.Clone.MoveToNext Then Continue While
 
                                 ' CAP and ISTAT are compared as given here, so an empty argument
                                 ' matches only a list error where that key is absent or has empty
@@ -1165,10 +1165,10 @@ esci1:
 
                 ' Matches every Errore element at any depth under the document element, so sender,
                 ' company, list, declaration and collaborator errors all count.
-                Dim ExprDen As XPathExpression = navLog.Compile("*//Errore")
-                Dim itDen As XPathNodeIterator = navLog.Select(ExprDen)
+                Dim ExprErrori As XPathExpression = navLog.Compile("*//Errore")
+                Dim itErrori As XPathNodeIterator = navLog.Select(ExprErrori)
 
-                If itDen.Count > 0 Then
+                If itErrori.Count > 0 Then
                     EsisteErrore = True
                 End If
 
