@@ -365,7 +365,7 @@ esci:
     ''' method is called with 0 directly.
     ''' </summary>
     Public Function EsisteErroreAzienda(ByVal TipoControllo As Short, ByVal AnnoMeseDen As String, ByVal cf As String) As Boolean
-        Dim AnnoMeseDenLog, CFLog As String
+        Dim AnnoMeseDenLog, CFAzLog As String
         Dim EsisteErrore As Boolean = False
 
         Try
@@ -394,7 +394,7 @@ esci:
                     If itAzie.Count > 0 Then
 
                         While itAzie.MoveNext
-                            AnnoMeseDenLog = Nothing : CFLog = Nothing
+                            AnnoMeseDenLog = Nothing : CFAzLog = Nothing
 
                             itAzie.Current.SelectChildren("chiave", "")
                             itAzie.Current.MoveToFirstChild()
@@ -404,7 +404,7 @@ esci:
                             ' Only CFAzienda and AnnoMeseDenuncia are recognised, so a first child
                             ' holding any other key is passed over here.
                             If valo = "CFAzienda" Then
-                                CFLog = itAzie.Current.Value
+                                CFAzLog = itAzie.Current.Value
                                 GoTo esci1
                             End If
 
@@ -421,13 +421,13 @@ esci1:
                             While itAzie.Current.MoveToNext
 
                                 Select Case itAzie.Current.GetAttribute("valore", "")
-                                    Case "CFAzienda" : CFLog = itAzie.Current.Value
+                                    Case "CFAzienda" : CFAzLog = itAzie.Current.Value
                                     Case "AnnoMeseDenuncia" : AnnoMeseDenLog = itAzie.Current.Value
                                 End Select
                                 If itAzie.Current.Clone.MoveToNext Then Continue While
 
                                 'se sono uguali le variabili di confronto ho già trovato l'errore rispetto ad una tabella
-                                If CFLog = cf And AnnoMeseDenLog = AnnoMeseDen Then
+                                If CFAzLog = cf And AnnoMeseDenLog = AnnoMeseDen Then
                                     EsisteErrore = True
                                     Exit While
                                 End If
