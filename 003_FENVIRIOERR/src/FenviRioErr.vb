@@ -47,12 +47,10 @@ Public Class FenviRioErr
 
         Try
 
-            Dim CurrentDir As String = System.AppDomain.CurrentDomain.BaseDirectory
-            ' BaseDirectory normally ends with a path separator, so appending "Temp" and then
-            ' "\LogVal.xml" yields the LogVal.xml file inside the Temp folder under the
+            ' BaseDirectory normally ends with a path separator, so appending "Temp\LogVal.xml"
+            ' yields the LogVal.xml file inside the Temp folder under the
             ' application base.
-            Dim newDir As String = CurrentDir & "Temp"
-            NomefileLOG = newDir & "\LogVal.xml"
+            NomefileLOG = System.AppDomain.CurrentDomain.BaseDirectory & "Temp\LogVal.xml"
 
             ' Without the file, the method returns False and raises nothing, so "no log" and "no
             ' errors" look the same to the caller.
@@ -200,11 +198,9 @@ esci:
         Dim AliquotaLog, AnnoMeseDenLog, CapLog, CFAzLog, CFCollLog, IstatLog, TrLog As String
         Dim EsisteErrore As Boolean = False
 
-        Dim CurrentDir As String = System.AppDomain.CurrentDomain.BaseDirectory
-        Dim newDir As String = CurrentDir & "Temp"
         ' The path is built before the Try, unlike in most of the other methods, so an exception
         ' here is not re-raised through the Err object.
-        NomefileLOG = newDir & "\LogVal.xml"
+        NomefileLOG = System.AppDomain.CurrentDomain.BaseDirectory & "Temp\LogVal.xml"
 
         Try
 
@@ -327,9 +323,7 @@ esci:
 
         Try
 
-            Dim CurrentDir As String = System.AppDomain.CurrentDomain.BaseDirectory
-            Dim newDir As String = CurrentDir & "Temp"
-            NomefileLOG = newDir & "\LogVal.xml"
+            NomefileLOG = System.AppDomain.CurrentDomain.BaseDirectory & "Temp\LogVal.xml"
 
             If File.Exists(NomefileLOG) Then
 
@@ -370,9 +364,7 @@ esci:
 
         Try
 
-            Dim CurrentDir As String = System.AppDomain.CurrentDomain.BaseDirectory
-            Dim newDir As String = CurrentDir & "Temp"
-            NomefileLOG = newDir & "\LogVal.xml"
+            NomefileLOG = System.AppDomain.CurrentDomain.BaseDirectory & "Temp\LogVal.xml"
 
             If File.Exists(NomefileLOG) Then
 
@@ -470,9 +462,7 @@ esci1:
 
         Try
 
-            Dim CurrentDir As String = System.AppDomain.CurrentDomain.BaseDirectory
-            Dim newDir As String = CurrentDir & "Temp"
-            NomefileLOG = newDir & "\LogVal.xml"
+            NomefileLOG = System.AppDomain.CurrentDomain.BaseDirectory & "Temp\LogVal.xml"
 
             If File.Exists(NomefileLOG) Then
 
@@ -510,9 +500,7 @@ esci1:
 
         Try
 
-            Dim CurrentDir As String = System.AppDomain.CurrentDomain.BaseDirectory
-            Dim newDir As String = CurrentDir & "Temp"
-            NomefileLOG = newDir & "\LogVal.xml"
+            NomefileLOG = System.AppDomain.CurrentDomain.BaseDirectory & "Temp\LogVal.xml"
 
             If File.Exists(NomefileLOG) Then
 
@@ -615,9 +603,7 @@ esci1:
 
         Try
 
-            Dim CurrentDir As String = System.AppDomain.CurrentDomain.BaseDirectory
-            Dim newDir As String = CurrentDir & "Temp"
-            NomefileLOG = newDir & "\LogVal.xml"
+            NomefileLOG = System.AppDomain.CurrentDomain.BaseDirectory & "Temp\LogVal.xml"
 
             If File.Exists(NomefileLOG) Then
 
@@ -730,9 +716,7 @@ esci1:
         Dim AnnoMeseDenLog, CapLog, CFAzLog, IstatLog As String
         Dim EsistonoErrori As Boolean = False
 
-        Dim CurrentDir As String = System.AppDomain.CurrentDomain.BaseDirectory
-        Dim newDir As String = CurrentDir & "Temp"
-        NomefileLOG = newDir & "\LogVal.xml"
+        NomefileLOG = System.AppDomain.CurrentDomain.BaseDirectory & "Temp\LogVal.xml"
 
         If File.Exists(NomefileLOG) Then
             Try
@@ -837,9 +821,7 @@ esci1:
         Dim EsistonoErrori As Boolean = False
 
         Try
-            Dim CurrentDir As String = System.AppDomain.CurrentDomain.BaseDirectory
-            Dim newDir As String = CurrentDir & "Temp"
-            NomefileLOG = newDir & "\LogVal.xml"
+            NomefileLOG = System.AppDomain.CurrentDomain.BaseDirectory & "Temp\LogVal.xml"
 
             If File.Exists(NomefileLOG) Then
 
@@ -931,9 +913,7 @@ esci1:
 
         Try
 
-            Dim CurrentDir As String = System.AppDomain.CurrentDomain.BaseDirectory
-            Dim newDir As String = CurrentDir & "Temp"
-            NomefileLOG = newDir & "\LogVal.xml"
+            NomefileLOG = System.AppDomain.CurrentDomain.BaseDirectory & "Temp\LogVal.xml"
 
             If File.Exists(NomefileLOG) Then
 
@@ -1018,9 +998,7 @@ esci1:
 
         Try
 
-            Dim CurrentDir As String = System.AppDomain.CurrentDomain.BaseDirectory
-            Dim newDir As String = CurrentDir & "Temp"
-            NomefileLOG = newDir & "\LogVal.xml"
+            NomefileLOG = System.AppDomain.CurrentDomain.BaseDirectory & "Temp\LogVal.xml"
 
             If File.Exists(NomefileLOG) Then
 
@@ -1153,9 +1131,7 @@ esci1:
         Dim EsisteErrore As Boolean = False
 
         Try
-            Dim CurrentDir As String = System.AppDomain.CurrentDomain.BaseDirectory
-            Dim newDir As String = CurrentDir & "Temp"
-            NomefileLOG = newDir & "\LogVal.xml"
+            NomefileLOG = System.AppDomain.CurrentDomain.BaseDirectory & "Temp\LogVal.xml"
 
             If File.Exists(NomefileLOG) Then
 
