@@ -717,10 +717,10 @@ Partial Public Class Main
         Select Case idfase
             Case "0"
                 ' label per la validazione 
-                DisplayFase(0, 0)
+                DisplayFase(0, StatoFase.STARTING)
                 ' SceltaFileOK always returns True, so phase 0 always moves on to phase 1.
                 If SceltaFileOK() Then
-                    DisplayFase(0, 1)
+                    DisplayFase(0, StatoFase.OK)
                     ' The recursion is synchronous, so the whole chain runs inside the original
                     ' click; the buttons stay disabled until a phase ends it.
                     Elaborazione("1")
@@ -728,28 +728,28 @@ Partial Public Class Main
                     Cursor = Cursors.Default
                     btnEsci.Enabled = True
                     btnContinua.Enabled = True
-                    DisplayFase(0, 2)
+                    DisplayFase(0, StatoFase.KO)
                 End If
 
             Case "1"
-                DisplayFase(1, 0)
+                DisplayFase(1, StatoFase.STARTING)
                 ' Phase 1 stops the chain when SchemaOK reports failure.
                 If SchemaOK() Then
-                    DisplayFase(1, 1)
+                    DisplayFase(1, StatoFase.OK)
                     Elaborazione("2")
                 Else
                     Cursor = Cursors.Default
                     btnEsci.Enabled = True
                     btnContinua.Enabled = True
-                    DisplayFase(1, 2)
+                    DisplayFase(1, StatoFase.KO)
                 End If
 
             Case "2"
-                DisplayFase(2, 0)
+                DisplayFase(2, StatoFase.STARTING)
                 ' On failure, phase 2 resets the form when m_bEsci is set and otherwise reports
                 ' the phase with code 4.
                 If CCOK() Then
-                    DisplayFase(2, 1)
+                    DisplayFase(2, StatoFase.OK)
                     Elaborazione("3")
                 Else
                     btnEsci.Enabled = True
@@ -758,12 +758,12 @@ Partial Public Class Main
                     If m_bEsci Then
                         ReimpostaForm()
                     Else
-                        DisplayFase(2, 4)
+                        DisplayFase(2, StatoFase.OK_WARNING)
                     End If
                     Exit Sub
                 End If
             Case "3"
-                DisplayFase(3, 0)
+                DisplayFase(3, StatoFase.STARTING)
                 ' ControlliOK returns a severity level that is also kept in m_Gravita; 0 continues
                 ' to phase 4, 1 ends the chain with the btn_CCGest button hidden, 4 (the controls
                 ' could not run) ends it in red.
@@ -773,18 +773,18 @@ Partial Public Class Main
                 ' transmitted and for a check that could not run.
                 Select Case m_Gravita
                     Case 0
-                        DisplayFase(3, 1)
+                        DisplayFase(3, StatoFase.OK)
                         Elaborazione("4")
                     Case 1
                         btnEsci.Enabled = True
                         btnContinua.Enabled = True
-                        DisplayFase(3, 3)
+                        DisplayFase(3, StatoFase.WARNING)
                         Cursor = Cursors.Default
                         btn_CCGest.Visible = False
                     Case 2, 4
                         btnEsci.Enabled = True
                         btnContinua.Enabled = True
-                        DisplayFase(3, 2)
+                        DisplayFase(3, StatoFase.KO)
                         Cursor = Cursors.Default
                     Case 3
                         btnEsci.Enabled = True
@@ -793,7 +793,7 @@ Partial Public Class Main
                         ' only when the data can be sent and CCDaGestire finds entries in
                         ' NomefileCC.
                         If DatiTrasmettibili() Then
-                            DisplayFase(3, 3)
+                            DisplayFase(3, StatoFase.WARNING)
                             '13/06/2006 nuova function 
                             If CCDaGestire(NomefileCC) Then
                                 ' The cursor is restored in both branches, since phase 3 ends the
@@ -805,17 +805,17 @@ Partial Public Class Main
                                 btn_CCGest.Visible = False
                             End If
                         Else
-                            DisplayFase(3, 2)
+                            DisplayFase(3, StatoFase.KO)
                             Cursor = Cursors.Default
                             btn_CCGest.Visible = False
                         End If
                 End Select
             Case "4"
-                DisplayFase(4, 0)
+                DisplayFase(4, StatoFase.STARTING)
                 ' Phase 4 is the last; success or failure, it re-enables the buttons and restores
                 ' the cursor.
                 If SecurityOK() Then
-                    DisplayFase(4, 1)
+                    DisplayFase(4, StatoFase.OK)
                     btnEsci.Enabled = True
                     btnContinua.Enabled = True
                     Cursor = Cursors.Default
@@ -823,7 +823,7 @@ Partial Public Class Main
                     btnEsci.Enabled = True
                     btnContinua.Enabled = True
                     Cursor = Cursors.Default
-                    DisplayFase(4, 2)
+                    DisplayFase(4, StatoFase.KO)
                 End If
         End Select
     End Sub

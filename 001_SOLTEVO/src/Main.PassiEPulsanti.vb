@@ -542,7 +542,7 @@ Partial Public Class Main
                 NomefileCC = NomefileSenzaErrori
                 m_bSoloEsatti = True
                 elmna.Dispose()
-                DisplayFase(3, 4)
+                DisplayFase(3, StatoFase.OK_WARNING)
                 Elaborazione(4)
             Else
                 elmna.Dispose()
@@ -591,7 +591,7 @@ Partial Public Class Main
 
                 'Se arriva qui significa che aveva scelto di togliere tutti gli individuali
                 'senza CC quindi si salta il recupero nelle pensioni
-                DisplayFase(2, 3)
+                DisplayFase(2, StatoFase.WARNING)
                 Elaborazione(3)
 
             Else
@@ -647,7 +647,7 @@ Partial Public Class Main
     ''' </summary>
     Private Sub btn_Gest1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_Gest1.Click
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-        DisplayFase(3, 4)
+        DisplayFase(3, StatoFase.OK_WARNING)
         Elaborazione(4)
         Me.Cursor = System.Windows.Forms.Cursors.Default
         btnEsci.Enabled = True
