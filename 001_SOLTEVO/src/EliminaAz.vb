@@ -147,7 +147,7 @@ Public Class EliminaAz
         If Not bContinua Then
             strmsg = "L'eliminazione delle Posizione DM "
             strmsg &= "non consentirebbe la continuazione dell'elaborazione del file."
-            MsgBox(strmsg, 16)
+            MsgBox(strmsg, MsgBoxStyle.Critical)
         End If
         ' The dialog closes both on success and on failure; the caller learns which one happened
         ' through Continua.

@@ -124,8 +124,8 @@ Public Class Log
             ' A failed transform leaves the writer open; closing it lets the next report
             ' overwrite the file.
             If Not writer Is Nothing Then writer.Close()
-            ' In VB, Err is filled from the caught exception, and 16 is MsgBoxStyle.Critical.
-            MsgBox("errore n." & Err.Number & "Err.Description: " & Err.Description & "Err.Source : " & Err.Source & "Err.HelpFile : " & Err.HelpFile, 16)
+            ' In VB, Err is filled from the caught exception.
+            MsgBox("errore n." & Err.Number & "Err.Description: " & Err.Description & "Err.Source : " & Err.Source & "Err.HelpFile : " & Err.HelpFile, MsgBoxStyle.Critical)
         End Try
 
         Return retVal

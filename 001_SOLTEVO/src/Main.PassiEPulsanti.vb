@@ -320,7 +320,7 @@ Partial Public Class Main
         Dim elmdr As New Log
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
         elmdr.Text = "LANDERIO - EMENS        Visualizzazione errori presenti nel file " & m_NomeFile
-        elmdr.Display(NomefileLOG, 3, "")
+        elmdr.Display(NomefileLOG, cstFaseControlli, "")
         If Not elmdr Is Nothing Then elmdr.Dispose()
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
@@ -356,7 +356,7 @@ Partial Public Class Main
         btnEsci.Enabled = False
         btnContinua.Enabled = False
         elmdr.Text = "LANDERIO - EMENS     Visualizzazione errori presenti nel file " & m_NomeFile
-        elmdr.Display(NomefileLOG, 1, "")
+        elmdr.Display(NomefileLOG, cstFaseValidazione, "")
         If Not elmdr Is Nothing Then elmdr.Dispose()
         btnEsci.Enabled = True
         btnContinua.Enabled = True
@@ -623,7 +623,7 @@ Partial Public Class Main
         Dim elmdr As New Log
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
         elmdr.Text = "LANDERIO - EMENS        Distinta del contenuto del file " & NomeFileDaTrasmettere
-        elmdr.Display(NomefileCC, 2, "")
+        elmdr.Display(NomefileCC, cstFaseDistinta, "")
         If Not elmdr Is Nothing Then elmdr.Dispose()
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
