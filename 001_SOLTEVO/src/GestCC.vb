@@ -302,7 +302,6 @@ Public Class GestCC
                         If ChiaveMatricola = oDen.Matricola Then
 
                             m_CarContr = oDen.CaratteristicheContributive
-                            Dim RecCount As Integer = (oAz.ListeDenunceIndividuali.Count)
                             bOK = True
                             ' Leaves the declaration loop. The check on bOK below then leaves the
                             ' company loop too, so a duplicate matricola is never reached.
@@ -324,10 +323,9 @@ Public Class GestCC
                     txtMatricola.Text = ChiaveMatricola
                     txtCSC.Text = m_CarContr.CSC
                     ' Carica stringa codici Autorizzazione
-                    Dim appo As String = m_CarContr.StringaCA
                     ' txtStringaCA and m_StringaCa were cleared above, so ImpostaTxtCA rebuilds
                     ' both from this string.
-                    ImpostaTxtCA(appo)
+                    ImpostaTxtCA(m_CarContr.StringaCA)
                 End If
             End If
 

@@ -197,8 +197,7 @@ Public Class GestConn
                 End With
             End With
             With doc
-                Dim n As XmlNode = .AppendChild(nodeRoot)
-                n = Nothing
+                .AppendChild(nodeRoot)
             End With
             doc.Save(m_nomeFileConn)
             ret = True

@@ -120,7 +120,6 @@ Partial Public Class Main
         Dim bRes As Boolean = False
         Dim bImpostatiDatiConn As Boolean
         Dim strMsg As String
-        Dim strPath As String = AppDomain.CurrentDomain.BaseDirectory
         Dim strCurrentPath As String
 
         ' The wait cursor and the setup group are shown here; btnOK_Click hides or restores them
@@ -276,7 +275,7 @@ Partial Public Class Main
                 ' block.
                 bRes = False
                 bImpostatiDatiConn = False
-                NomefileConn = Path.Combine(strPath, "Conn.xml")
+                NomefileConn = Path.Combine(strCurrentPath, "Conn.xml")
                 ' When Conn.xml already exists the user is asked for the connection data first,
                 ' and CopiaFiles receives True and skips its unauthenticated attempts. When no
                 ' such data results, CopiaFiles gets False and tries a direct download.
@@ -868,8 +867,6 @@ Partial Public Class Main
                 For Each Azienda In Aziende
                     For Each DENUNCIA As ListaDenunceIndividuali In Azienda.ListeDenunceIndividuali
                         With DENUNCIA
-                            Dim mnt1 As String = ""
-                            Dim mnt2 As String = ""
                             ' An entry is flagged when CaratteristicheContributive is missing or
                             ' its CSC is empty; the flag is never cleared once set.
                             If Not .CaratteristicheContributive Is Nothing Then

@@ -659,8 +659,6 @@ Partial Public Class Main
     ''' </summary>
     Private Function ImpostaTCTL() As Boolean
 
-        Dim By As Boolean
-
         Dim sPath As String = System.AppDomain.CurrentDomain.BaseDirectory
         Dim nomefileXSL As String = System.IO.Path.Combine(sPath, "Controlli\XSLT\EMens_TCTL.xslt")
         Dim sw As System.IO.StreamWriter
@@ -673,9 +671,7 @@ Partial Public Class Main
             If IsNothing(tr) = False Then
 
 
-                By = tr.TransformXML(m_NomeFile, sw)
-
-                If By Then
+                If tr.TransformXML(m_NomeFile, sw) Then
 
                     ImpostaTCTL = True
 

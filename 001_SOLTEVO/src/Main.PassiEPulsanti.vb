@@ -534,9 +534,7 @@ Partial Public Class Main
             elmna = New Gest
             elmna.Display(NomefileConErrori, NomefileSenzaErrori, NomefileLOG, m_NomeFile)
             If elmna.Continua Then
-                Dim tmp As String
                 'vuole trasmettere i soli DENUNCE ESATTE
-                tmp = NomefileCC
                 ' From here on, every step that reads NomefileCC works on the correct records
                 ' only. The path is not switched back by ReimpostaForm.
                 NomefileCC = NomefileSenzaErrori
@@ -633,9 +631,8 @@ Partial Public Class Main
     ''' </summary>
     Private Sub btn_ctrl1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_ctrl1.Click
         Dim elmdr As New LogGravita1
-        Dim b_gra1 As Boolean = True
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-        elmdr.Display(NomefileLOG, b_gra1)
+        elmdr.Display(NomefileLOG, True)
         If Not elmdr Is Nothing Then elmdr.Dispose()
         btn_Gest1.Enabled = True
         Me.Cursor = System.Windows.Forms.Cursors.Default

@@ -7,13 +7,11 @@ Public Class Security
 		Dim strmFileSrc As Stream
 		Dim strmFileDest As Stream
 		Try
-			Dim fs As New ZipClass
 			strmFileSrc = File.OpenRead(NameFileSrc)
 			strmFileDest = File.Create(NameFileDest)
 
 			GeneraEMens = Me.GeneraEMens(NameFileSrc, strmFileSrc, strmFileDest)
 			strmFileDest.Flush()
-			fs = Nothing
 		Catch
 			GeneraEMens = False
 			With Err()
@@ -142,7 +140,6 @@ Public Class Security
             Dim strmFileDest As MemoryStream
             Dim strNameFileDest As String
             Dim strNameFileSrc As String
-            Dim zip_cls As New ZipClass
 
             'Scompatta firmato
             strmFileSrc = File.OpenRead(NameFileSrc)

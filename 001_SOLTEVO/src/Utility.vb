@@ -87,7 +87,6 @@ Public Class Utility
         Dim sec As Security
         Dim DirName As String = ""
         Dim dirCorrente As String
-        Dim exist As Boolean = False
         Dim tmp1 As String
 
         sec = New Security
@@ -97,8 +96,7 @@ Public Class Utility
         Dim tmpFolder As String = IO.Path.Combine(dirCorrente, "Temp")
 
         MostraDistinta = False
-        exist = File.Exists(m_nomefile)
-        If exist = True Then
+        If File.Exists(m_nomefile) Then
             ' The expected extraction output is Temp\<name without extension>.xml under the
             ' application folder. For example, D:\dati\feb.emens maps to <app>\Temp\feb.xml.
             ' Deleting it first keeps a file left over from an earlier run from being displayed.
