@@ -277,10 +277,10 @@ Partial Public Class Main
     ''' </summary>
     Private Sub btn_CC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_CC.Click
 
-        Dim elmdr As New EliminaAz
+        Dim frmEliminaAz As New EliminaAz
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-        elmdr.Display(NomefileCC)
-        If elmdr.Continua Then
+        frmEliminaAz.Display(NomefileCC)
+        If frmEliminaAz.Continua Then
             lbl_P.Text = "Gestione delle caratteristiche contributive"
             picCarConOK.Visible = True
             lblPrelievo.Text = msgGest_OK
@@ -300,11 +300,11 @@ Partial Public Class Main
             btn_ctrl1.Visible = False
             btn_Gest1.Visible = False
 
-            elmdr.Dispose()
+            frmEliminaAz.Dispose()
             Me.Refresh()
             Elaborazione(3)
         Else
-            elmdr.Dispose()
+            frmEliminaAz.Dispose()
             Me.Cursor = System.Windows.Forms.Cursors.Default
             Me.Refresh()
 
@@ -317,11 +317,11 @@ Partial Public Class Main
     ''' uses mode 2 on the same viewer.
     ''' </summary>
     Private Sub btn_ctrl_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_ctrl.Click
-        Dim elmdr As New Log
+        Dim frmLog As New Log
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-        elmdr.Text = "LANDERIO - EMENS        Visualizzazione errori presenti nel file " & m_NomeFile
-        elmdr.Display(NomefileLOG, cstFaseControlli, "")
-        If Not elmdr Is Nothing Then elmdr.Dispose()
+        frmLog.Text = "LANDERIO - EMENS        Visualizzazione errori presenti nel file " & m_NomeFile
+        frmLog.Display(NomefileLOG, cstFaseControlli, "")
+        If Not frmLog Is Nothing Then frmLog.Dispose()
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
 
@@ -351,13 +351,13 @@ Partial Public Class Main
     Private Sub btn_V_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_V.Click
 
 
-        Dim elmdr As New Log
+        Dim frmLog As New Log
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
         btnEsci.Enabled = False
         btnContinua.Enabled = False
-        elmdr.Text = "LANDERIO - EMENS     Visualizzazione errori presenti nel file " & m_NomeFile
-        elmdr.Display(NomefileLOG, cstFaseValidazione, "")
-        If Not elmdr Is Nothing Then elmdr.Dispose()
+        frmLog.Text = "LANDERIO - EMENS     Visualizzazione errori presenti nel file " & m_NomeFile
+        frmLog.Display(NomefileLOG, cstFaseValidazione, "")
+        If Not frmLog Is Nothing Then frmLog.Dispose()
         btnEsci.Enabled = True
         btnContinua.Enabled = True
         Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -526,24 +526,24 @@ Partial Public Class Main
     Private Sub btn_Gest_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_Gest.Click
 
 
-        Dim elmna As Gest
+        Dim frmGest As Gest
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
         btnEsci.Enabled = False
         btnContinua.Enabled = False
         If System.IO.File.Exists(NomefileConErrori) And System.IO.File.Exists(NomefileSenzaErrori) Then
-            elmna = New Gest
-            elmna.Display(NomefileConErrori, NomefileSenzaErrori, NomefileLOG, m_NomeFile)
-            If elmna.Continua Then
+            frmGest = New Gest
+            frmGest.Display(NomefileConErrori, NomefileSenzaErrori, NomefileLOG, m_NomeFile)
+            If frmGest.Continua Then
                 'vuole trasmettere i soli DENUNCE ESATTE
                 ' From here on, every step that reads NomefileCC works on the correct records
                 ' only. The path is not switched back by ReimpostaForm.
                 NomefileCC = NomefileSenzaErrori
                 m_bSoloEsatti = True
-                elmna.Dispose()
+                frmGest.Dispose()
                 DisplayFase(3, StatoFase.OK_WARNING)
                 Elaborazione(4)
             Else
-                elmna.Dispose()
+                frmGest.Dispose()
             End If
         Else
             Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -576,16 +576,16 @@ Partial Public Class Main
         btnContinua.Enabled = False
         m_bCCGestite = True
         '********************Gestione***************************
-        Dim elmna As GestCC
-        elmna = New GestCC
-        elmna.Display(NomefileCC)
-        If elmna.Continua Then
+        Dim frmGestCC As GestCC
+        frmGestCC = New GestCC
+        frmGestCC.Display(NomefileCC)
+        If frmGestCC.Continua Then
             m_bCCGestite = True
 
             '1 ALLORA VEDO SE CI SONO PERSONE SENZA CC
             Dim Iterator As System.Xml.XPath.XPathNodeIterator
             If Not AssentiCC(Iterator, NomefileCC) Then
-                elmna.Dispose()
+                frmGestCC.Dispose()
 
                 'Se arriva qui significa che aveva scelto di togliere tutti gli individuali
                 'senza CC quindi si salta il recupero nelle pensioni
@@ -597,7 +597,7 @@ Partial Public Class Main
                 'gestione dell'errore assente caratteristiche contributive
                 'riconding nella pratica contributiva
                 '**************************************************
-                elmna.Dispose()
+                frmGestCC.Dispose()
                 Me.Cursor = System.Windows.Forms.Cursors.Default
                 btn_CCOK.Visible = False
                 btn_CCGest.Visible = False
@@ -607,7 +607,7 @@ Partial Public Class Main
             End If
 
         Else
-            elmna.Dispose()
+            frmGestCC.Dispose()
             Me.Cursor = System.Windows.Forms.Cursors.Default
         End If
         btnEsci.Enabled = True
@@ -618,11 +618,11 @@ Partial Public Class Main
     ''' Displays NomefileCC in mode 2, with NomeFileDaTrasmettere in the title.
     ''' </summary>
     Private Sub btn_ZipOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_ZipOK.Click
-        Dim elmdr As New Log
+        Dim frmLog As New Log
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-        elmdr.Text = "LANDERIO - EMENS        Distinta del contenuto del file " & NomeFileDaTrasmettere
-        elmdr.Display(NomefileCC, cstFaseDistinta, "")
-        If Not elmdr Is Nothing Then elmdr.Dispose()
+        frmLog.Text = "LANDERIO - EMENS        Distinta del contenuto del file " & NomeFileDaTrasmettere
+        frmLog.Display(NomefileCC, cstFaseDistinta, "")
+        If Not frmLog Is Nothing Then frmLog.Dispose()
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
 
@@ -630,10 +630,10 @@ Partial Public Class Main
     ''' Shows the log in LogGravita1 with the flag set to True, then enables btn_Gest1.
     ''' </summary>
     Private Sub btn_ctrl1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_ctrl1.Click
-        Dim elmdr As New LogGravita1
+        Dim frmLogGravita1 As New LogGravita1
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-        elmdr.Display(NomefileLOG, True)
-        If Not elmdr Is Nothing Then elmdr.Dispose()
+        frmLogGravita1.Display(NomefileLOG, True)
+        If Not frmLogGravita1 Is Nothing Then frmLogGravita1.Dispose()
         btn_Gest1.Enabled = True
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
