@@ -438,9 +438,9 @@ Partial Public Class Main
                     End If
                     ' The credentialed resolver stays on doc, so the later downloads of the listed
                     ' files, which reuse doc, are authenticated too.
-                    Dim xx As New XmlUrlResolver
-                    xx.Credentials = NetworkCredential
-                    doc.XmlResolver = xx
+                    Dim resolver As New XmlUrlResolver
+                    resolver.Credentials = NetworkCredential
+                    doc.XmlResolver = resolver
                     Try
                         ' Third attempt, through the proxy and credentials configured above.
                         doc.Load(NomefileIndex)

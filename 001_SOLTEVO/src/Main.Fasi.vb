@@ -75,7 +75,7 @@ Partial Public Class Main
         Dim sBackupPath As String
 
 
-        Const estensioneInput As String = "Landerio"
+        Const estensioneDaTrasmettere As String = "Landerio"
         mySecurity = New Security
         bOk = False
         ' ImpostaQuanteDenunce must succeed before any file is touched. If it fails, nothing is
@@ -93,12 +93,12 @@ Partial Public Class Main
             'definizione dei file locali
             sInputFileName = ImpostaNomeFile(System.IO.Path.GetFileNameWithoutExtension(m_NomeFile))
 
-            Dim sImpostazione As String
+            Dim sFileAppoggio As String
             NomefileBS = sInputFileName & ".xml"
-            sImpostazione = Path.Combine(NomeFilePath, NomefileBS)
+            sFileAppoggio = Path.Combine(NomeFilePath, NomefileBS)
             ' The staging XML and the output file share one base name and differ only in
             ' extension: ".xml" against ".Landerio".
-            NomeFileDaTrasmettere = sInputFileName & "." & estensioneInput
+            NomeFileDaTrasmettere = sInputFileName & "." & estensioneDaTrasmettere
 
             NomeFileDaTrasmettere = Path.Combine(sOutPutpath, NomeFileDaTrasmettere)
             ' Substring(sOutPutpath.Length + 1) drops the output folder and its separator, leaving
@@ -108,8 +108,8 @@ Partial Public Class Main
 
             ' Leftovers with the same names are deleted first. Names are stamped only to the
             ' minute, so two runs in the same minute on the same input produce identical paths.
-            If File.Exists(sImpostazione) Then
-                File.Delete(sImpostazione)
+            If File.Exists(sFileAppoggio) Then
+                File.Delete(sFileAppoggio)
             End If
             If File.Exists(NomeFileDaTrasmettere) Then
                 File.Delete(NomeFileDaTrasmettere)
@@ -120,19 +120,19 @@ Partial Public Class Main
 
             ' File.Copy is called without the overwrite flag, which is why the deletes above have
             ' to come first.
-            File.Copy(NomeFileOK, sImpostazione)
-            bOk = File.Exists(sImpostazione)
+            File.Copy(NomeFileOK, sFileAppoggio)
+            bOk = File.Exists(sFileAppoggio)
             If bOk = True Then
 
                 Try
                     ' GeneraEMens reads the staging XML and writes NomeFileDaTrasmettere.
                     ' Exceptions from here onward are caught in this method; the file operations
                     ' above sit outside the Try.
-                    bOk = mySecurity.GeneraEMens(sImpostazione, NomeFileDaTrasmettere)
+                    bOk = mySecurity.GeneraEMens(sFileAppoggio, NomeFileDaTrasmettere)
                     If bOk = True Then
                         ' The staging XML is removed only after GeneraEMens succeeds; on failure
                         ' it stays beside NomeFileOK.
-                        File.Delete(sImpostazione)
+                        File.Delete(sFileAppoggio)
                         'Mantiene il file nella cartella di appoggio
                         'e ne crea un backup nella cartella di Backup
                         File.Copy(NomeFileDaTrasmettere, NomeFileBackup)
@@ -177,14 +177,14 @@ Partial Public Class Main
         ' one, not its uppercase form.
         cCaratteriValidi = "ABCDEFGHKIJLMNOPQRSTUVZWXY0123456789-_"
         Dim I As Integer
-        Dim cNit As String
+        Dim cCarattere As String
 
         ' Mid is 1-based, so the loop runs from 1 to Length. NomeDef starts as Nothing, which VB
         ' concatenation treats as an empty string. If no character survives, the result starts
         ' directly with "_" and the stamp.
         For I = 1 To nomefile.Length
-            cNit = UCase(Mid(nomefile, I, 1))
-            If Not ((InStr(cCaratteriValidi, cNit)) = 0) Then
+            cCarattere = UCase(Mid(nomefile, I, 1))
+            If Not ((InStr(cCaratteriValidi, cCarattere)) = 0) Then
                 NomeDef = NomeDef & Mid(nomefile, I, 1)
             End If
         Next
@@ -211,7 +211,7 @@ Partial Public Class Main
     ''' </summary>
     Private Function SalvafileDaTrasmettere(ByRef Nomefile As String) As Boolean
         Dim bOK As Boolean = False
-        Dim NomeTemp As String
+        Dim NomeScelto As String
         SaveFileDialog1.CheckPathExists = True
         SaveFileDialog1.ValidateNames = True
         ' No prompt: the proposed folder always holds the file itself. A file of the same name in
@@ -228,28 +228,28 @@ Partial Public Class Main
         Try
             Dim risultato As DialogResult = SaveFileDialog1.ShowDialog()
             If risultato = DialogResult.OK Then
-                NomeTemp = SaveFileDialog1.FileName
+                NomeScelto = SaveFileDialog1.FileName
             ElseIf risultato = DialogResult.Cancel Then
                 bOK = False
                 Return bOK
             End If
 
         Catch
-            ' If the dialog throws, NomeTemp is set to empty. The name comparison below then
+            ' If the dialog throws, NomeScelto is set to empty. The name comparison below then
             ' fails, and the user is shown the message and asked again.
-            NomeTemp = ""
+            NomeScelto = ""
         End Try
 
         ' Only the file names are compared, ignoring case. Example: original
         ' "C:\App\output\A_1.Landerio" and chosen "D:\Out\a_1.landerio" have equal names but different
         ' paths, so the file is copied. If the chosen path equals the original, the result is True
         ' with no copy, and the file stays in the output folder.
-        If System.IO.Path.GetFileName(NomeTemp).ToUpper = _
+        If System.IO.Path.GetFileName(NomeScelto).ToUpper = _
            System.IO.Path.GetFileName(Nomefile).ToUpper Then
-            If Not (Nomefile.ToUpper = NomeTemp.ToUpper) Then
-                System.IO.File.Copy(Nomefile, NomeTemp, True)
-                If System.IO.File.Exists(NomeTemp) Then
-                    Nomefile = NomeTemp
+            If Not (Nomefile.ToUpper = NomeScelto.ToUpper) Then
+                System.IO.File.Copy(Nomefile, NomeScelto, True)
+                If System.IO.File.Exists(NomeScelto) Then
+                    Nomefile = NomeScelto
                     bOK = True
                 Else
                     bOK = False

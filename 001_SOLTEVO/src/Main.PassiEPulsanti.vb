@@ -389,28 +389,28 @@ Partial Public Class Main
     ''' it succeeded, and any exception gives False.
     ''' </summary>
     Private Function CreaFiles_Esatto_Errato() As Boolean
-        Dim nomedir, NomeXSL As String
-        Dim nomeXSLtmp, NomeDirErr As String
+        Dim nomedir, NomeXSLErrato As String
+        Dim NomeXSLEsatto, NomeDirErr As String
         Dim nSW As System.IO.StreamWriter
-        Dim strNomefile, ext As String
+        Dim strNomefile, NomeBase As String
         nomedir = System.AppDomain.CurrentDomain.BaseDirectory()
-        nomeXSLtmp = System.IO.Path.Combine(nomedir, "Controlli\XSLT\EMens_NoERR.xslt")
-        NomeXSL = System.IO.Path.Combine(nomedir, "Controlli\XSLT\EMens_SiERR.xslt")
+        NomeXSLEsatto = System.IO.Path.Combine(nomedir, "Controlli\XSLT\EMens_NoERR.xslt")
+        NomeXSLErrato = System.IO.Path.Combine(nomedir, "Controlli\XSLT\EMens_SiERR.xslt")
         ' BaseDirectory normally ends with a separator, so this gives <application
         ' folder>\GestErr.
         NomeDirErr = nomedir & "GestErr"
-        ' ext holds the file name without its folder or extension. For NomefileCC =
+        ' NomeBase holds the file name without its folder or extension. For NomefileCC =
         ' C:\d\den_CC.xml it is den_CC, which gives GestErr\den_CC_Errato.xml and
         ' GestErr\den_CC_Esatto.xml.
-        ext = System.IO.Path.GetFileNameWithoutExtension(NomefileCC)
-        strNomefile = ext & "_Errato.xml"
+        NomeBase = System.IO.Path.GetFileNameWithoutExtension(NomefileCC)
+        strNomefile = NomeBase & "_Errato.xml"
         NomefileConErrori = NomeDirErr & "\" & strNomefile
-        strNomefile = ext & "_Esatto.xml"
+        strNomefile = NomeBase & "_Esatto.xml"
         NomefileSenzaErrori = NomeDirErr & "\" & strNomefile
         Try
             'CREAZIONE FILE ERRATO
             nSW = New System.IO.StreamWriter(NomefileConErrori, False, System.Text.Encoding.UTF8)
-            tr = New Validatore.Transform(NomeXSL)
+            tr = New Validatore.Transform(NomeXSLErrato)
             If Not IsNothing(tr) Then
                 If tr.TransformXML(NomefileCC, nSW, , , -1) Then
                     CreaFiles_Esatto_Errato = True
@@ -425,7 +425,7 @@ Partial Public Class Main
             If CreaFiles_Esatto_Errato Then
                 nSW = New System.IO.StreamWriter(NomefileSenzaErrori, False, System.Text.Encoding.UTF8)
                 tr.Dispose()
-                tr = New Validatore.Transform(nomeXSLtmp)
+                tr = New Validatore.Transform(NomeXSLEsatto)
                 If Not IsNothing(tr) Then
                     If tr.TransformXML(NomefileCC, nSW, , , -1) Then
                         CreaFiles_Esatto_Errato = True
