@@ -41,9 +41,9 @@ Public Class Utility
     ''' </summary>
     Private Sub Utility_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim dirCorrente As String = AppDomain.CurrentDomain.BaseDirectory
-        Dim m_nomefile As String = ""
-        m_nomefile = System.IO.Path.Combine(dirCorrente, "Controlli\XSLT\LogDistinta.xslt")
-        Me.btnDistinta.Enabled = File.Exists(m_nomefile)
+        Dim NomefileXSLT As String = ""
+        NomefileXSLT = System.IO.Path.Combine(dirCorrente, "Controlli\XSLT\LogDistinta.xslt")
+        Me.btnDistinta.Enabled = File.Exists(NomefileXSLT)
         Me.lblVers.Text = "versione: 3.2"
     End Sub
 
@@ -87,7 +87,7 @@ Public Class Utility
         Dim sec As Security
         Dim DirName As String = ""
         Dim dirCorrente As String
-        Dim tmp1 As String
+        Dim NomefileXML As String
 
         sec = New Security
 
@@ -100,9 +100,9 @@ Public Class Utility
             ' The expected extraction output is Temp\<name without extension>.xml under the
             ' application folder. For example, D:\dati\feb.emens maps to <app>\Temp\feb.xml.
             ' Deleting it first keeps a file left over from an earlier run from being displayed.
-            tmp1 = IO.Path.Combine(tmpFolder, IO.Path.GetFileNameWithoutExtension(m_nomefile) & ".xml")
-            If File.Exists(tmp1) Then
-                File.Delete(tmp1)
+            NomefileXML = IO.Path.Combine(tmpFolder, IO.Path.GetFileNameWithoutExtension(m_nomefile) & ".xml")
+            If File.Exists(NomefileXML) Then
+                File.Delete(NomefileXML)
             End If
             Try
                 ' Extraction into tmpFolder runs only after the certification check passes. Both
@@ -119,7 +119,7 @@ Public Class Utility
                     distinta.Text = "LANDERIO - EMENS        Distinta del contenuto del file " & m_nomefile
                     ' The Log form gets the extracted XML, the phase code and the original path.
                     ' It is disposed as soon as Display returns.
-                    distinta.Display(tmp1, cstFaseDistinta, m_nomefile)
+                    distinta.Display(NomefileXML, cstFaseDistinta, m_nomefile)
                     If Not distinta Is Nothing Then
                         distinta.Dispose()
                     End If
@@ -155,7 +155,7 @@ Public Class Utility
     ''' Returns False only when all five values are empty.
     ''' </summary>
     Private Function ImpostaParametriConnessione() As Boolean
-        Dim GC As GestConn
+        Dim frmGestConn As GestConn
         Dim Utente As String
         Dim Dominio As String
         Dim NomeServer As String
@@ -170,13 +170,13 @@ Public Class Utility
         NomeServer = ""
         Porta = ""
         Password = ""
-        Dim parConnexioneFILE As String = IO.Path.Combine(dirCorrente, "Conn.xml")
-        GC = New GestConn
-        GC.Display(parConnexioneFILE, True)
-        If Not GC Is Nothing AndAlso GC.Continua Then
-            If File.Exists(parConnexioneFILE) Then
-                Password = GC.Password
-                Dim m_xmlDocumentParConn As New System.Xml.XPath.XPathDocument(parConnexioneFILE)
+        Dim NomefileConn As String = IO.Path.Combine(dirCorrente, "Conn.xml")
+        frmGestConn = New GestConn
+        frmGestConn.Display(NomefileConn, True)
+        If Not frmGestConn Is Nothing AndAlso frmGestConn.Continua Then
+            If File.Exists(NomefileConn) Then
+                Password = frmGestConn.Password
+                Dim m_xmlDocumentParConn As New System.Xml.XPath.XPathDocument(NomefileConn)
                 Dim m_XPathNavigater As System.Xml.XPath.XPathNavigator
                 m_XPathNavigater = m_xmlDocumentParConn.CreateNavigator()
                 Dim m_XPathExpression_PAR As System.Xml.XPath.XPathExpression
@@ -207,8 +207,8 @@ Public Class Utility
                 End If
             End If
         End If
-        If Not GC Is Nothing Then
-            GC.Dispose()
+        If Not frmGestConn Is Nothing Then
+            frmGestConn.Dispose()
         End If
         If Utente = "" And Password = "" And Dominio = "" And NomeServer = "" And Porta = "" Then
             Return False
