@@ -77,7 +77,7 @@ Public Class EliminaAz
         Me.Close()
     End Sub
 
-    Private Sub Utente_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub EliminaAz_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
     Private Sub btOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btOK.Click
@@ -223,7 +223,7 @@ Public Class EliminaAz
         Dim strAnno As String
         Dim objAzienda As TorviLor.Azienda
         Dim strContributivo As String
-        Dim listaDenAzienda As System.Collections.ArrayList
+        Dim listaAziende As System.Collections.ArrayList
         Dim strMese As String
         Dim I As Integer
         Dim objListView As System.Windows.Forms.ListViewItem()
@@ -238,8 +238,8 @@ Public Class EliminaAz
             Next
         End If
         '
-        listaDenAzienda = m_Dati.ListaAziende
-        For Each objAzienda In listaDenAzienda
+        listaAziende = m_Dati.ListaAziende
+        For Each objAzienda In listaAziende
             strMese = CStr(objAzienda.Mese)
             strAnno = CStr(objAzienda.Anno)
             strAnnoMese = objAzienda.AnnoMeseDenuncia

@@ -578,22 +578,22 @@ Public Class GestCC
         If m_bFileElaborabile Then
             Dim indice As Integer
             Dim chiave As String()
-            Dim elemto As String = ""
-            Dim Columns As Integer = list.Columns.Count - 1
+            Dim strChiave As String = ""
+            Dim ColonnaChiave As Integer = list.Columns.Count - 1
 
             ' Reimposta elementi
             InizializzaGBCC()
 
             For indice = 0 To list.Items.Count - 1
                 If list.Items(indice).Selected Then
-                    elemto = list.Items(indice).SubItems(Columns).Text
+                    strChiave = list.Items(indice).SubItems(ColonnaChiave).Text
                     m_Indexlist = indice
                     Exit For
                 End If
             Next
 
-            If elemto <> "" Then
-                chiave = Split(elemto, ",", , CompareMethod.Binary)
+            If strChiave <> "" Then
+                chiave = Split(strChiave, ",", , CompareMethod.Binary)
             End If
 
             If CaricaCC(chiave) Then

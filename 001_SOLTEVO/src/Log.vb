@@ -46,7 +46,7 @@ Public Class Log
     Public Function Display(ByVal NomeFile As String, ByVal idFase As Integer, Optional ByVal NomeFileZippato As String = "") As Boolean
         Dim retVal As Boolean
         ' Using UnicodeEncoding makes the writer produce the HTML file in UTF-16.
-        Dim swXML As New System.Text.UnicodeEncoding
+        Dim codifica As New System.Text.UnicodeEncoding
         'Costruzione nome file log html
         Dim StrDirExe As String = System.AppDomain.CurrentDomain.BaseDirectory
         Dim strStyleLog As String
@@ -103,7 +103,7 @@ Public Class Log
 
         Try
             xsl.Load(strStyleLog)
-            writer = New System.Xml.XmlTextWriter(strFileLog, swXML)
+            writer = New System.Xml.XmlTextWriter(strFileLog, codifica)
             ' Only the declaration stylesheet receives the NomeFile argument.
             If idFase = cstFaseDistinta Then
                 xsl.Transform(xPath, argsToXSLT, writer, Nothing)

@@ -852,7 +852,7 @@ Partial Public Class Main
     ''' individual declarations for missing contribution data. Returns False when such an entry is
     ''' found in a qualifying company, or when reading fails.
     ''' </summary>
-    Private Function FileElaborabile(ByVal m_NomeFile As String) As Boolean
+    Private Function FileElaborabile(ByVal NomeFile As String) As Boolean
         ' effettua delle verifiche sul file ogni ente deve essere censito 
         Dim bResult As Boolean = False
         Dim bOK As Boolean = True
