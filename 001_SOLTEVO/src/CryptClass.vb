@@ -146,13 +146,13 @@ Public Class CryptClass
 	End Function 'ExecuteDecrypt
 
     Public Function EncryptMessage(ByVal text As String) As String
-        Dim decryptMsg As New CipherMessage
+        Dim cipherMsg As New CipherMessage
         Dim plainBytes() As Byte = Encoding.Unicode.GetBytes(text.ToCharArray())
 
-        decryptMsg.rc2IV = rc2.IV()
+        cipherMsg.rc2IV = rc2.IV()
 
         Try
-            decryptMsg.rc2Key = rsa.Encrypt(rc2.Key(), False)
+            cipherMsg.rc2Key = rsa.Encrypt(rc2.Key(), False)
         Catch e As CryptographicException
             Err.Raise(Err.Number, Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
 
@@ -171,7 +171,7 @@ Public Class CryptClass
             encryptStream.Write(plainBytes, 0, plainBytes.Length)
             encryptStream.FlushFinalBlock()
 
-            decryptMsg.cipherBytes = msEncrypt.ToArray()
+            cipherMsg.cipherBytes = msEncrypt.ToArray()
         Catch e As Exception
             Err.Raise(Err.Number, Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
             Console.WriteLine(e.Message)
@@ -180,7 +180,7 @@ Public Class CryptClass
             encryptStream.Close()
         End Try
 
-        Return BitConverter.ToString(decryptMsg.cipherBytes)
+        Return BitConverter.ToString(cipherMsg.cipherBytes)
     End Function 'EncryptMessage
 
 
@@ -227,7 +227,7 @@ Public Class CryptClass
     End Function
 
 	Private Function Crypta(ByVal InputStream As Stream) As Stream
-		Dim decryptMsg As New CipherMessage
+		Dim cipherMsg As New CipherMessage
 
 		Dim encryptStream As CryptoStream
 		Dim msEncrypt As MemoryStream
@@ -241,10 +241,10 @@ Public Class CryptClass
         InputStream.Read(byteRead, 0, byteRead.LongLength)
 
 
-        decryptMsg.rc2IV = rc2.IV()
+        cipherMsg.rc2IV = rc2.IV()
 
         Try
-            decryptMsg.rc2Key = rsa.Encrypt(rc2.Key(), False)
+            cipherMsg.rc2Key = rsa.Encrypt(rc2.Key(), False)
         Catch e As CryptographicException
             Err.Raise(Err.Number, Err.Source, Err.Description & vbCrLf & "Assicurarsi che High Encryption Pack sia installato", Err.HelpFile, Err.HelpContext)
             Environment.Exit(0)
@@ -259,7 +259,7 @@ Public Class CryptClass
             encryptStream.Write(byteRead, 0, byteRead.Length)
             encryptStream.FlushFinalBlock()
 
-            decryptMsg.cipherBytes = msEncrypt.ToArray()
+            cipherMsg.cipherBytes = msEncrypt.ToArray()
         Catch e As Exception
             Err.Raise(Err.Number, Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
         Finally
@@ -270,7 +270,7 @@ Public Class CryptClass
         Dim MemStrm As MemoryStream
 
         MemStrm = New MemoryStream
-        MemStrm.Write(decryptMsg.cipherBytes, 0, decryptMsg.cipherBytes.Length)
+        MemStrm.Write(cipherMsg.cipherBytes, 0, cipherMsg.cipherBytes.Length)
         MemStrm.Flush()
 
         Return MemStrm
@@ -279,8 +279,8 @@ Public Class CryptClass
 	Private Function Decrypta(ByVal InputStream As Stream) As Stream
 		Dim byteRead() As Byte
 
-		Dim encryptStream As CryptoStream
-		Dim msEncrypt As MemoryStream
+		Dim decryptStream As CryptoStream
+		Dim msDecrypt As MemoryStream
 
 		Dim decryptor As ICryptoTransform = rc2.CreateDecryptor()
 
@@ -290,20 +290,20 @@ Public Class CryptClass
 		InputStream.Seek(0, SeekOrigin.Begin)
 		InputStream.Read(byteRead, 0, byteRead.LongLength)
 
-		msEncrypt = New MemoryStream(byteRead)
+		msDecrypt = New MemoryStream(byteRead)
 
-		encryptStream = New CryptoStream(msEncrypt, decryptor, _
+		decryptStream = New CryptoStream(msDecrypt, decryptor, _
 			CryptoStreamMode.Read)
 		Dim plainBytes(inSize) As Byte
 		Dim nRead As Integer = 0
 
 		Try
-			nRead = encryptStream.Read(plainBytes, 0, plainBytes.Length)
+			nRead = decryptStream.Read(plainBytes, 0, plainBytes.Length)
 		Catch e As Exception
             Err.Raise(Err.Number, Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
             Console.WriteLine(e.Message)
 		Finally
-			encryptStream.Close()
+			decryptStream.Close()
 		End Try
 
         Dim MemStrm As MemoryStream
