@@ -11,7 +11,7 @@ Partial Public Class Main
 	Inherits System.Windows.Forms.Form
 
 
-#Region " codice generato dal designer che import ore dati "
+#Region " Validatore e Transform "
 
 	Private WithEvents vv As Validatore.Validatore
 	Private WithEvents tr As Validatore.Transform
