@@ -333,11 +333,11 @@ Public Class Gest
     Private Sub btnMostraKO_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMostraKO.Click
         Me.Cursor = Cursors.WaitCursor
 
-        Dim fl As New Log
-        fl.Text = "LANDERIO - EMENS        Visualizzazione errori presenti nel file " + m_NomeFile
-        fl.Display(m_NomeFileLog, cstFaseControlli, "")
-        If Not fl Is Nothing Then
-            fl.Dispose()
+        Dim frmLog As New Log
+        frmLog.Text = "LANDERIO - EMENS        Visualizzazione errori presenti nel file " + m_NomeFile
+        frmLog.Display(m_NomeFileLog, cstFaseControlli, "")
+        If Not frmLog Is Nothing Then
+            frmLog.Dispose()
         End If
 
         Me.Cursor = Cursors.Default

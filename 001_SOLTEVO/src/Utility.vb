@@ -176,17 +176,17 @@ Public Class Utility
         If Not frmGestConn Is Nothing AndAlso frmGestConn.Continua Then
             If File.Exists(NomefileConn) Then
                 Password = frmGestConn.Password
-                Dim m_xmlDocumentParConn As New System.Xml.XPath.XPathDocument(NomefileConn)
-                Dim m_XPathNavigater As System.Xml.XPath.XPathNavigator
-                m_XPathNavigater = m_xmlDocumentParConn.CreateNavigator()
-                Dim m_XPathExpression_PAR As System.Xml.XPath.XPathExpression
-                m_XPathExpression_PAR = m_XPathNavigater.Compile("/Connessione")
+                Dim doc As New System.Xml.XPath.XPathDocument(NomefileConn)
+                Dim nav As System.Xml.XPath.XPathNavigator
+                nav = doc.CreateNavigator()
+                Dim expr As System.Xml.XPath.XPathExpression
+                expr = nav.Compile("/Connessione")
                 ' esegue la query
-                Dim m_XPathNodeIterator_PAR As System.Xml.XPath.XPathNodeIterator
-                m_XPathNodeIterator_PAR = m_XPathNavigater.Select(m_XPathExpression_PAR)
-                If m_XPathNodeIterator_PAR.Count > 0 Then
+                Dim iterator As System.Xml.XPath.XPathNodeIterator
+                iterator = nav.Select(expr)
+                If iterator.Count > 0 Then
                     Dim strEl As String
-                    With m_XPathNodeIterator_PAR
+                    With iterator
                         .MoveNext()
                         ' The loop checks the children by name from the first, and unknown names
                         ' are ignored.
