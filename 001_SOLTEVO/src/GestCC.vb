@@ -302,7 +302,6 @@ Public Class GestCC
                         If ChiaveMatricola = oDen.Matricola Then
 
                             m_CarContr = oDen.CaratteristicheContributive
-                            Dim RecCount As Integer = (oAz.ListeDenunceIndividuali.Count)
                             bOK = True
                             ' Leaves the declaration loop. The check on bOK below then leaves the
                             ' company loop too, so a duplicate matricola is never reached.
@@ -324,10 +323,9 @@ Public Class GestCC
                     txtMatricola.Text = ChiaveMatricola
                     txtCSC.Text = m_CarContr.CSC
                     ' Carica stringa codici Autorizzazione
-                    Dim appo As String = m_CarContr.StringaCA
                     ' txtStringaCA and m_StringaCa were cleared above, so ImpostaTxtCA rebuilds
                     ' both from this string.
-                    ImpostaTxtCA(appo)
+                    ImpostaTxtCA(m_CarContr.StringaCA)
                 End If
             End If
 
@@ -580,22 +578,22 @@ Public Class GestCC
         If m_bFileElaborabile Then
             Dim indice As Integer
             Dim chiave As String()
-            Dim elemto As String = ""
-            Dim Columns As Integer = list.Columns.Count - 1
+            Dim strChiave As String = ""
+            Dim ColonnaChiave As Integer = list.Columns.Count - 1
 
             ' Reimposta elementi
             InizializzaGBCC()
 
             For indice = 0 To list.Items.Count - 1
                 If list.Items(indice).Selected Then
-                    elemto = list.Items(indice).SubItems(Columns).Text
+                    strChiave = list.Items(indice).SubItems(ColonnaChiave).Text
                     m_Indexlist = indice
                     Exit For
                 End If
             Next
 
-            If elemto <> "" Then
-                chiave = Split(elemto, ",", , CompareMethod.Binary)
+            If strChiave <> "" Then
+                chiave = Split(strChiave, ",", , CompareMethod.Binary)
             End If
 
             If CaricaCC(chiave) Then

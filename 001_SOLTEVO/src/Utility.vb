@@ -41,9 +41,9 @@ Public Class Utility
     ''' </summary>
     Private Sub Utility_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim dirCorrente As String = AppDomain.CurrentDomain.BaseDirectory
-        Dim m_nomefile As String = ""
-        m_nomefile = System.IO.Path.Combine(dirCorrente, "Controlli\XSLT\LogDistinta.xslt")
-        Me.btnDistinta.Enabled = File.Exists(m_nomefile)
+        Dim NomefileXSLT As String = ""
+        NomefileXSLT = System.IO.Path.Combine(dirCorrente, "Controlli\XSLT\LogDistinta.xslt")
+        Me.btnDistinta.Enabled = File.Exists(NomefileXSLT)
         Me.lblVers.Text = "versione: 3.2"
     End Sub
 
@@ -87,8 +87,7 @@ Public Class Utility
         Dim sec As Security
         Dim DirName As String = ""
         Dim dirCorrente As String
-        Dim exist As Boolean = False
-        Dim tmp1 As String
+        Dim NomefileXML As String
 
         sec = New Security
 
@@ -97,14 +96,13 @@ Public Class Utility
         Dim tmpFolder As String = IO.Path.Combine(dirCorrente, "Temp")
 
         MostraDistinta = False
-        exist = File.Exists(m_nomefile)
-        If exist = True Then
+        If File.Exists(m_nomefile) Then
             ' The expected extraction output is Temp\<name without extension>.xml under the
             ' application folder. For example, D:\dati\feb.emens maps to <app>\Temp\feb.xml.
             ' Deleting it first keeps a file left over from an earlier run from being displayed.
-            tmp1 = IO.Path.Combine(tmpFolder, IO.Path.GetFileNameWithoutExtension(m_nomefile) & ".xml")
-            If File.Exists(tmp1) Then
-                File.Delete(tmp1)
+            NomefileXML = IO.Path.Combine(tmpFolder, IO.Path.GetFileNameWithoutExtension(m_nomefile) & ".xml")
+            If File.Exists(NomefileXML) Then
+                File.Delete(NomefileXML)
             End If
             Try
                 ' Extraction into tmpFolder runs only after the certification check passes. Both
@@ -121,7 +119,7 @@ Public Class Utility
                     distinta.Text = "LANDERIO - EMENS        Distinta del contenuto del file " & m_nomefile
                     ' The Log form gets the extracted XML, the phase code and the original path.
                     ' It is disposed as soon as Display returns.
-                    distinta.Display(tmp1, cstFaseDistinta, m_nomefile)
+                    distinta.Display(NomefileXML, cstFaseDistinta, m_nomefile)
                     If Not distinta Is Nothing Then
                         distinta.Dispose()
                     End If
@@ -157,7 +155,7 @@ Public Class Utility
     ''' Returns False only when all five values are empty.
     ''' </summary>
     Private Function ImpostaParametriConnessione() As Boolean
-        Dim GC As GestConn
+        Dim frmGestConn As GestConn
         Dim Utente As String
         Dim Dominio As String
         Dim NomeServer As String
@@ -172,23 +170,23 @@ Public Class Utility
         NomeServer = ""
         Porta = ""
         Password = ""
-        Dim parConnexioneFILE As String = IO.Path.Combine(dirCorrente, "Conn.xml")
-        GC = New GestConn
-        GC.Display(parConnexioneFILE, True)
-        If Not GC Is Nothing AndAlso GC.Continua Then
-            If File.Exists(parConnexioneFILE) Then
-                Password = GC.Password
-                Dim m_xmlDocumentParConn As New System.Xml.XPath.XPathDocument(parConnexioneFILE)
-                Dim m_XPathNavigater As System.Xml.XPath.XPathNavigator
-                m_XPathNavigater = m_xmlDocumentParConn.CreateNavigator()
-                Dim m_XPathExpression_PAR As System.Xml.XPath.XPathExpression
-                m_XPathExpression_PAR = m_XPathNavigater.Compile("/Connessione")
+        Dim NomefileConn As String = IO.Path.Combine(dirCorrente, "Conn.xml")
+        frmGestConn = New GestConn
+        frmGestConn.Display(NomefileConn, True)
+        If Not frmGestConn Is Nothing AndAlso frmGestConn.Continua Then
+            If File.Exists(NomefileConn) Then
+                Password = frmGestConn.Password
+                Dim doc As New System.Xml.XPath.XPathDocument(NomefileConn)
+                Dim nav As System.Xml.XPath.XPathNavigator
+                nav = doc.CreateNavigator()
+                Dim expr As System.Xml.XPath.XPathExpression
+                expr = nav.Compile("/Connessione")
                 ' esegue la query
-                Dim m_XPathNodeIterator_PAR As System.Xml.XPath.XPathNodeIterator
-                m_XPathNodeIterator_PAR = m_XPathNavigater.Select(m_XPathExpression_PAR)
-                If m_XPathNodeIterator_PAR.Count > 0 Then
+                Dim iterator As System.Xml.XPath.XPathNodeIterator
+                iterator = nav.Select(expr)
+                If iterator.Count > 0 Then
                     Dim strEl As String
-                    With m_XPathNodeIterator_PAR
+                    With iterator
                         .MoveNext()
                         ' The loop checks the children by name from the first, and unknown names
                         ' are ignored.
@@ -209,8 +207,8 @@ Public Class Utility
                 End If
             End If
         End If
-        If Not GC Is Nothing Then
-            GC.Dispose()
+        If Not frmGestConn Is Nothing Then
+            frmGestConn.Dispose()
         End If
         If Utente = "" And Password = "" And Dominio = "" And NomeServer = "" And Porta = "" Then
             Return False

@@ -277,10 +277,10 @@ Partial Public Class Main
     ''' </summary>
     Private Sub btn_CC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_CC.Click
 
-        Dim elmdr As New EliminaAz
+        Dim frmEliminaAz As New EliminaAz
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-        elmdr.Display(NomefileCC)
-        If elmdr.Continua Then
+        frmEliminaAz.Display(NomefileCC)
+        If frmEliminaAz.Continua Then
             lbl_P.Text = "Gestione delle caratteristiche contributive"
             picCarConOK.Visible = True
             lblPrelievo.Text = msgGest_OK
@@ -300,11 +300,11 @@ Partial Public Class Main
             btn_ctrl1.Visible = False
             btn_Gest1.Visible = False
 
-            elmdr.Dispose()
+            frmEliminaAz.Dispose()
             Me.Refresh()
             Elaborazione(3)
         Else
-            elmdr.Dispose()
+            frmEliminaAz.Dispose()
             Me.Cursor = System.Windows.Forms.Cursors.Default
             Me.Refresh()
 
@@ -317,11 +317,11 @@ Partial Public Class Main
     ''' uses mode 2 on the same viewer.
     ''' </summary>
     Private Sub btn_ctrl_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_ctrl.Click
-        Dim elmdr As New Log
+        Dim frmLog As New Log
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-        elmdr.Text = "LANDERIO - EMENS        Visualizzazione errori presenti nel file " & m_NomeFile
-        elmdr.Display(NomefileLOG, 3, "")
-        If Not elmdr Is Nothing Then elmdr.Dispose()
+        frmLog.Text = "LANDERIO - EMENS        Visualizzazione errori presenti nel file " & m_NomeFile
+        frmLog.Display(NomefileLOG, cstFaseControlli, "")
+        If Not frmLog Is Nothing Then frmLog.Dispose()
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
 
@@ -351,13 +351,13 @@ Partial Public Class Main
     Private Sub btn_V_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_V.Click
 
 
-        Dim elmdr As New Log
+        Dim frmLog As New Log
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
         btnEsci.Enabled = False
         btnContinua.Enabled = False
-        elmdr.Text = "LANDERIO - EMENS     Visualizzazione errori presenti nel file " & m_NomeFile
-        elmdr.Display(NomefileLOG, 1, "")
-        If Not elmdr Is Nothing Then elmdr.Dispose()
+        frmLog.Text = "LANDERIO - EMENS     Visualizzazione errori presenti nel file " & m_NomeFile
+        frmLog.Display(NomefileLOG, cstFaseValidazione, "")
+        If Not frmLog Is Nothing Then frmLog.Dispose()
         btnEsci.Enabled = True
         btnContinua.Enabled = True
         Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -389,28 +389,28 @@ Partial Public Class Main
     ''' it succeeded, and any exception gives False.
     ''' </summary>
     Private Function CreaFiles_Esatto_Errato() As Boolean
-        Dim nomedir, NomeXSL As String
-        Dim nomeXSLtmp, NomeDirErr As String
+        Dim nomedir, NomeXSLErrato As String
+        Dim NomeXSLEsatto, NomeDirErr As String
         Dim nSW As System.IO.StreamWriter
-        Dim strNomefile, ext As String
+        Dim strNomefile, NomeBase As String
         nomedir = System.AppDomain.CurrentDomain.BaseDirectory()
-        nomeXSLtmp = System.IO.Path.Combine(nomedir, "Controlli\XSLT\EMens_NoERR.xslt")
-        NomeXSL = System.IO.Path.Combine(nomedir, "Controlli\XSLT\EMens_SiERR.xslt")
+        NomeXSLEsatto = System.IO.Path.Combine(nomedir, "Controlli\XSLT\EMens_NoERR.xslt")
+        NomeXSLErrato = System.IO.Path.Combine(nomedir, "Controlli\XSLT\EMens_SiERR.xslt")
         ' BaseDirectory normally ends with a separator, so this gives <application
         ' folder>\GestErr.
         NomeDirErr = nomedir & "GestErr"
-        ' ext holds the file name without its folder or extension. For NomefileCC =
+        ' NomeBase holds the file name without its folder or extension. For NomefileCC =
         ' C:\d\den_CC.xml it is den_CC, which gives GestErr\den_CC_Errato.xml and
         ' GestErr\den_CC_Esatto.xml.
-        ext = System.IO.Path.GetFileNameWithoutExtension(NomefileCC)
-        strNomefile = ext & "_Errato.xml"
+        NomeBase = System.IO.Path.GetFileNameWithoutExtension(NomefileCC)
+        strNomefile = NomeBase & "_Errato.xml"
         NomefileConErrori = NomeDirErr & "\" & strNomefile
-        strNomefile = ext & "_Esatto.xml"
+        strNomefile = NomeBase & "_Esatto.xml"
         NomefileSenzaErrori = NomeDirErr & "\" & strNomefile
         Try
             'CREAZIONE FILE ERRATO
             nSW = New System.IO.StreamWriter(NomefileConErrori, False, System.Text.Encoding.UTF8)
-            tr = New Validatore.Transform(NomeXSL)
+            tr = New Validatore.Transform(NomeXSLErrato)
             If Not IsNothing(tr) Then
                 If tr.TransformXML(NomefileCC, nSW, , , -1) Then
                     CreaFiles_Esatto_Errato = True
@@ -425,7 +425,7 @@ Partial Public Class Main
             If CreaFiles_Esatto_Errato Then
                 nSW = New System.IO.StreamWriter(NomefileSenzaErrori, False, System.Text.Encoding.UTF8)
                 tr.Dispose()
-                tr = New Validatore.Transform(nomeXSLtmp)
+                tr = New Validatore.Transform(NomeXSLEsatto)
                 If Not IsNothing(tr) Then
                     If tr.TransformXML(NomefileCC, nSW, , , -1) Then
                         CreaFiles_Esatto_Errato = True
@@ -526,26 +526,24 @@ Partial Public Class Main
     Private Sub btn_Gest_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_Gest.Click
 
 
-        Dim elmna As Gest
+        Dim frmGest As Gest
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
         btnEsci.Enabled = False
         btnContinua.Enabled = False
         If System.IO.File.Exists(NomefileConErrori) And System.IO.File.Exists(NomefileSenzaErrori) Then
-            elmna = New Gest
-            elmna.Display(NomefileConErrori, NomefileSenzaErrori, NomefileLOG, m_NomeFile)
-            If elmna.Continua Then
-                Dim tmp As String
+            frmGest = New Gest
+            frmGest.Display(NomefileConErrori, NomefileSenzaErrori, NomefileLOG, m_NomeFile)
+            If frmGest.Continua Then
                 'vuole trasmettere i soli DENUNCE ESATTE
-                tmp = NomefileCC
                 ' From here on, every step that reads NomefileCC works on the correct records
                 ' only. The path is not switched back by ReimpostaForm.
                 NomefileCC = NomefileSenzaErrori
                 m_bSoloEsatti = True
-                elmna.Dispose()
-                DisplayFase(3, 4)
+                frmGest.Dispose()
+                DisplayFase(3, StatoFase.OK_WARNING)
                 Elaborazione(4)
             Else
-                elmna.Dispose()
+                frmGest.Dispose()
             End If
         Else
             Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -578,20 +576,20 @@ Partial Public Class Main
         btnContinua.Enabled = False
         m_bCCGestite = True
         '********************Gestione***************************
-        Dim elmna As GestCC
-        elmna = New GestCC
-        elmna.Display(NomefileCC)
-        If elmna.Continua Then
+        Dim frmGestCC As GestCC
+        frmGestCC = New GestCC
+        frmGestCC.Display(NomefileCC)
+        If frmGestCC.Continua Then
             m_bCCGestite = True
 
             '1 ALLORA VEDO SE CI SONO PERSONE SENZA CC
             Dim Iterator As System.Xml.XPath.XPathNodeIterator
             If Not AssentiCC(Iterator, NomefileCC) Then
-                elmna.Dispose()
+                frmGestCC.Dispose()
 
                 'Se arriva qui significa che aveva scelto di togliere tutti gli individuali
                 'senza CC quindi si salta il recupero nelle pensioni
-                DisplayFase(2, 3)
+                DisplayFase(2, StatoFase.WARNING)
                 Elaborazione(3)
 
             Else
@@ -599,7 +597,7 @@ Partial Public Class Main
                 'gestione dell'errore assente caratteristiche contributive
                 'riconding nella pratica contributiva
                 '**************************************************
-                elmna.Dispose()
+                frmGestCC.Dispose()
                 Me.Cursor = System.Windows.Forms.Cursors.Default
                 btn_CCOK.Visible = False
                 btn_CCGest.Visible = False
@@ -609,7 +607,7 @@ Partial Public Class Main
             End If
 
         Else
-            elmna.Dispose()
+            frmGestCC.Dispose()
             Me.Cursor = System.Windows.Forms.Cursors.Default
         End If
         btnEsci.Enabled = True
@@ -620,11 +618,11 @@ Partial Public Class Main
     ''' Displays NomefileCC in mode 2, with NomeFileDaTrasmettere in the title.
     ''' </summary>
     Private Sub btn_ZipOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_ZipOK.Click
-        Dim elmdr As New Log
+        Dim frmLog As New Log
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-        elmdr.Text = "LANDERIO - EMENS        Distinta del contenuto del file " & NomeFileDaTrasmettere
-        elmdr.Display(NomefileCC, 2, "")
-        If Not elmdr Is Nothing Then elmdr.Dispose()
+        frmLog.Text = "LANDERIO - EMENS        Distinta del contenuto del file " & NomeFileDaTrasmettere
+        frmLog.Display(NomefileCC, cstFaseDistinta, "")
+        If Not frmLog Is Nothing Then frmLog.Dispose()
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
 
@@ -632,11 +630,10 @@ Partial Public Class Main
     ''' Shows the log in LogGravita1 with the flag set to True, then enables btn_Gest1.
     ''' </summary>
     Private Sub btn_ctrl1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_ctrl1.Click
-        Dim elmdr As New LogGravita1
-        Dim b_gra1 As Boolean = True
+        Dim frmLogGravita1 As New LogGravita1
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-        elmdr.Display(NomefileLOG, b_gra1)
-        If Not elmdr Is Nothing Then elmdr.Dispose()
+        frmLogGravita1.Display(NomefileLOG, True)
+        If Not frmLogGravita1 Is Nothing Then frmLogGravita1.Dispose()
         btn_Gest1.Enabled = True
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
@@ -647,7 +644,7 @@ Partial Public Class Main
     ''' </summary>
     Private Sub btn_Gest1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_Gest1.Click
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-        DisplayFase(3, 4)
+        DisplayFase(3, StatoFase.OK_WARNING)
         Elaborazione(4)
         Me.Cursor = System.Windows.Forms.Cursors.Default
         btnEsci.Enabled = True

@@ -11,7 +11,7 @@ Partial Public Class Main
 	Inherits System.Windows.Forms.Form
 
 
-#Region " codice generato dal designer che import ore dati "
+#Region " Validatore e Transform "
 
 	Private WithEvents vv As Validatore.Validatore
 	Private WithEvents tr As Validatore.Transform
@@ -120,7 +120,6 @@ Partial Public Class Main
         Dim bRes As Boolean = False
         Dim bImpostatiDatiConn As Boolean
         Dim strMsg As String
-        Dim strPath As String = AppDomain.CurrentDomain.BaseDirectory
         Dim strCurrentPath As String
 
         ' The wait cursor and the setup group are shown here; btnOK_Click hides or restores them
@@ -276,7 +275,7 @@ Partial Public Class Main
                 ' block.
                 bRes = False
                 bImpostatiDatiConn = False
-                NomefileConn = Path.Combine(strPath, "Conn.xml")
+                NomefileConn = Path.Combine(strCurrentPath, "Conn.xml")
                 ' When Conn.xml already exists the user is asked for the connection data first,
                 ' and CopiaFiles receives True and skips its unauthenticated attempts. When no
                 ' such data results, CopiaFiles gets False and tries a direct download.
@@ -439,9 +438,9 @@ Partial Public Class Main
                     End If
                     ' The credentialed resolver stays on doc, so the later downloads of the listed
                     ' files, which reuse doc, are authenticated too.
-                    Dim xx As New XmlUrlResolver
-                    xx.Credentials = NetworkCredential
-                    doc.XmlResolver = xx
+                    Dim resolver As New XmlUrlResolver
+                    resolver.Credentials = NetworkCredential
+                    doc.XmlResolver = resolver
                     Try
                         ' Third attempt, through the proxy and credentials configured above.
                         doc.Load(NomefileIndex)
@@ -717,10 +716,10 @@ Partial Public Class Main
         Select Case idfase
             Case "0"
                 ' label per la validazione 
-                DisplayFase(0, 0)
+                DisplayFase(0, StatoFase.STARTING)
                 ' SceltaFileOK always returns True, so phase 0 always moves on to phase 1.
                 If SceltaFileOK() Then
-                    DisplayFase(0, 1)
+                    DisplayFase(0, StatoFase.OK)
                     ' The recursion is synchronous, so the whole chain runs inside the original
                     ' click; the buttons stay disabled until a phase ends it.
                     Elaborazione("1")
@@ -728,28 +727,28 @@ Partial Public Class Main
                     Cursor = Cursors.Default
                     btnEsci.Enabled = True
                     btnContinua.Enabled = True
-                    DisplayFase(0, 2)
+                    DisplayFase(0, StatoFase.KO)
                 End If
 
             Case "1"
-                DisplayFase(1, 0)
+                DisplayFase(1, StatoFase.STARTING)
                 ' Phase 1 stops the chain when SchemaOK reports failure.
                 If SchemaOK() Then
-                    DisplayFase(1, 1)
+                    DisplayFase(1, StatoFase.OK)
                     Elaborazione("2")
                 Else
                     Cursor = Cursors.Default
                     btnEsci.Enabled = True
                     btnContinua.Enabled = True
-                    DisplayFase(1, 2)
+                    DisplayFase(1, StatoFase.KO)
                 End If
 
             Case "2"
-                DisplayFase(2, 0)
+                DisplayFase(2, StatoFase.STARTING)
                 ' On failure, phase 2 resets the form when m_bEsci is set and otherwise reports
                 ' the phase with code 4.
                 If CCOK() Then
-                    DisplayFase(2, 1)
+                    DisplayFase(2, StatoFase.OK)
                     Elaborazione("3")
                 Else
                     btnEsci.Enabled = True
@@ -758,12 +757,12 @@ Partial Public Class Main
                     If m_bEsci Then
                         ReimpostaForm()
                     Else
-                        DisplayFase(2, 4)
+                        DisplayFase(2, StatoFase.OK_WARNING)
                     End If
                     Exit Sub
                 End If
             Case "3"
-                DisplayFase(3, 0)
+                DisplayFase(3, StatoFase.STARTING)
                 ' ControlliOK returns a severity level that is also kept in m_Gravita; 0 continues
                 ' to phase 4, 1 ends the chain with the btn_CCGest button hidden, 4 (the controls
                 ' could not run) ends it in red.
@@ -773,18 +772,18 @@ Partial Public Class Main
                 ' transmitted and for a check that could not run.
                 Select Case m_Gravita
                     Case 0
-                        DisplayFase(3, 1)
+                        DisplayFase(3, StatoFase.OK)
                         Elaborazione("4")
                     Case 1
                         btnEsci.Enabled = True
                         btnContinua.Enabled = True
-                        DisplayFase(3, 3)
+                        DisplayFase(3, StatoFase.WARNING)
                         Cursor = Cursors.Default
                         btn_CCGest.Visible = False
                     Case 2, 4
                         btnEsci.Enabled = True
                         btnContinua.Enabled = True
-                        DisplayFase(3, 2)
+                        DisplayFase(3, StatoFase.KO)
                         Cursor = Cursors.Default
                     Case 3
                         btnEsci.Enabled = True
@@ -793,7 +792,7 @@ Partial Public Class Main
                         ' only when the data can be sent and CCDaGestire finds entries in
                         ' NomefileCC.
                         If DatiTrasmettibili() Then
-                            DisplayFase(3, 3)
+                            DisplayFase(3, StatoFase.WARNING)
                             '13/06/2006 nuova function 
                             If CCDaGestire(NomefileCC) Then
                                 ' The cursor is restored in both branches, since phase 3 ends the
@@ -805,17 +804,17 @@ Partial Public Class Main
                                 btn_CCGest.Visible = False
                             End If
                         Else
-                            DisplayFase(3, 2)
+                            DisplayFase(3, StatoFase.KO)
                             Cursor = Cursors.Default
                             btn_CCGest.Visible = False
                         End If
                 End Select
             Case "4"
-                DisplayFase(4, 0)
+                DisplayFase(4, StatoFase.STARTING)
                 ' Phase 4 is the last; success or failure, it re-enables the buttons and restores
                 ' the cursor.
                 If SecurityOK() Then
-                    DisplayFase(4, 1)
+                    DisplayFase(4, StatoFase.OK)
                     btnEsci.Enabled = True
                     btnContinua.Enabled = True
                     Cursor = Cursors.Default
@@ -823,7 +822,7 @@ Partial Public Class Main
                     btnEsci.Enabled = True
                     btnContinua.Enabled = True
                     Cursor = Cursors.Default
-                    DisplayFase(4, 2)
+                    DisplayFase(4, StatoFase.KO)
                 End If
         End Select
     End Sub
@@ -853,7 +852,7 @@ Partial Public Class Main
     ''' individual declarations for missing contribution data. Returns False when such an entry is
     ''' found in a qualifying company, or when reading fails.
     ''' </summary>
-    Private Function FileElaborabile(ByVal m_NomeFile As String) As Boolean
+    Private Function FileElaborabile(ByVal NomeFile As String) As Boolean
         ' effettua delle verifiche sul file ogni ente deve essere censito 
         Dim bResult As Boolean = False
         Dim bOK As Boolean = True
@@ -868,8 +867,6 @@ Partial Public Class Main
                 For Each Azienda In Aziende
                     For Each DENUNCIA As ListaDenunceIndividuali In Azienda.ListeDenunceIndividuali
                         With DENUNCIA
-                            Dim mnt1 As String = ""
-                            Dim mnt2 As String = ""
                             ' An entry is flagged when CaratteristicheContributive is missing or
                             ' its CSC is empty; the flag is never cleared once set.
                             If Not .CaratteristicheContributive Is Nothing Then
